@@ -1,0 +1,34 @@
+Option Strict On
+Option Explicit On
+Imports System.Net
+Imports System.IO
+
+Public Class Internet
+
+    ''' <summary>
+    ''' This function retrives the public ip address of the current machine
+    ''' </summary>
+    ''' <returns>A String that contains the public IP of the current machine</returns>
+    Public Shared Function getPublicIP() As String
+        ' Returned as "unknown" when the request fails; all exceptions are swallowed.
+        Dim ipAddress As String = "unknown"
+        Try
+            Dim request As WebRequest = WebRequest.Create("http://checkip.dyndns.org/")
+            Using response As WebResponse = request.GetResponse()
+                Using stream As StreamReader = New StreamReader(response.GetResponseStream())
+                    ipAddress = stream.ReadToEnd()
+                End Using
+            End Using
+
+            ' 9 is the length of "Address: ". If parsing throws after the read, the raw response
+            ' body is returned instead of "unknown".
+            Dim first As Integer = ipAddress.IndexOf("Address: ") + 9
+            Dim last As Integer = ipAddress.LastIndexOf("</body>")
+            ipAddress = ipAddress.Substring(first, (last - first))
+        Catch ex As Exception
+        End Try
+
+        Return ipAddress
+    End Function
+
+End Class

@@ -1,0 +1,3 @@
+Public Class MinimizedMemoryCollection
+
+End Class

@@ -1,0 +1,41 @@
+Imports System.Runtime.Remoting
+Imports System.Runtime.Remoting.Channels
+Imports System.Runtime.Serialization.Formatters
+Imports Belikov.GenuineChannels.GenuineTcp
+
+Public Class Remoting
+    Public Sub RegisterType(ByVal type As Type, ByVal url As String)
+        If mRegisteredTypes.ContainsKey(type.FullName) Then
+            Exit Sub
+        End If
+        mRegisteredTypes.Add(type.FullName, Nothing)
+        RemotingConfiguration.RegisterActivatedClientType(type, url)
+    End Sub
+
+    Public Shared ReadOnly Property DefaultInstance() As Object
+        Get
+            If mInstance Is Nothing Then
+                mInstance = New Remoting
+            End If
+            Return mInstance
+        End Get
+    End Property
+
+    Private Shared mInstance As Remoting
+
+    Private Sub New()
+        Dim properties As System.Collections.IDictionary = New System.Collections.Hashtable
+        properties("MaxContentSize") = 160000000
+        properties("MaxTotalSize") = 160000000
+        properties("InvocationTimeout") = 1000000
+        'ми создаём провайдеры только для тогО, чтобы изменить TypeFilterLevel.
+        mRegisteredTypes = New Dictionary(Of String, Object)
+        Dim serverProvider As New BinaryServerFormatterSinkProvider
+        serverProvider.TypeFilterLevel = TypeFilterLevel.Full
+        Dim clientProvider As New BinaryClientFormatterSinkProvider
+        Dim channel As New GenuineTcpChannel(properties, clientProvider, serverProvider)
+        ChannelServices.RegisterChannel(channel, False)
+    End Sub
+
+    Private mRegisteredTypes As Dictionary(Of String, Object)
+End Class

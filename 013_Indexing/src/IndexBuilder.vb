@@ -1,0 +1,86 @@
+Imports System.Linq
+Imports System.Data.Linq
+Imports System.Data.Linq.SqlClient
+Imports System.Data.OleDb
+Imports System.Data.Common
+Imports System.IO
+
+Public Class IndexBuilder
+    Private mDatabaseGuid As String
+    Private mConnectionPRovider As Func(Of String, DbConnection)
+    Private mIndexBasePath As String
+    Private mWriteLog As Func(Of String, Object)
+
+
+    Public Sub New(connectionProvider As Func(Of String, DbConnection), databaseGuid As String, indexBasePath As String, writeLog As Func(Of String, Object))
+        mDatabaseGuid = databaseGuid
+        mConnectionPRovider = connectionProvider
+        mIndexBasePath = indexBasePath
+        mWriteLog = writeLog
+    End Sub
+
+
+    Private Function GenerateIndexDirectory() As String
+        mWriteLog("IndexTable:GenerateIndexDirectory() ")
+        ' The ticks suffix gives each build its own folder under base\Xapian\databaseGuid.
+        Return mIndexBasePath & "\Xapian\" & mDatabaseGuid & "\" & DateTime.Now.Ticks.ToString
+    End Function
+
+    Public Function BuildIndexer() As Indexer
+        mWriteLog("IndexTable:InitiateIndexer()")
+
+        Dim indexDir As String = GenerateIndexDirectory()
+
+        Directory.CreateDirectory(indexDir)
+
+        ' Starting at version 0 means every buffer row with a positive id is read.
+        Dim indexer As Indexer = New XapianIndexer(indexDir, 0, mWriteLog)
+
+        UpdateIndex(indexer, 1000)
+
+        Return indexer
+    End Function
+
+    Private Sub UpdateIndex(index As Indexer, maxRowsPrChunk As Integer)
+        mWriteLog("IndexTable:UpdateIndex()")
+
+        Using th As DbConnection = mConnectionPRovider.Invoke(mDatabaseGuid)
+
+            Using db As New DataContext(th)
+
+                Dim lastIndexedId As Integer
+
+                ' Needs at least one row above IndexVersion; with none, Min has no value and
+                ' throws.
+                lastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion Select r.id).Min
+
+                ' Only the indexer changes IndexVersion, so the loop ends once it reaches the
+                ' highest buffered id.
+                While (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion Select r).Count > 0
+
+                    Dim rowsAfterLastIndexedId
+
+                    mWriteLog("IndexTable:UpdateIndex - GetTable(Of BufferTable)")
+
+                    ' OleDb connections read a window bounded by lastIndexedId instead of
+                    ' using Take.
+                    If th.ConnectionString.ToUpper.Contains("OLEDB") Then
+                        ' The window starts at the lowest pending id and grows by
+                        ' maxRowsPrChunk each pass.
+                        rowsAfterLastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion And r.id < lastIndexedId Select r Order By r.id)
+                    Else
+                        ' Other providers read the next maxRowsPrChunk rows in id order.
+                        rowsAfterLastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion Select r Order By r.id).Take(maxRowsPrChunk)
+                    End If
+
+                    For Each row In rowsAfterLastIndexedId
+                        ' The row id is passed on so the indexer can advance IndexVersion.
+                        index.AddToIndex(New IndexDocData(row.docdata), row.doccontent, row.id)
+                    Next
+
+                    lastIndexedId += maxRowsPrChunk
+                End While
+            End Using
+        End Using
+    End Sub
+End Class

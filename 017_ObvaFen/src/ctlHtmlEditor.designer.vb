@@ -1,0 +1,53 @@
+Partial Class ctlHtmlEditor
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TabelEgenskaber As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SkrifttypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AfsnitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PunktopstillingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RulerBar2 As TXTextControl.RulerBar
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TextControl2 As TXTextControl.TextControl
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents tlbStandard As System.Windows.Forms.ToolStrip
+    Friend WithEvents _tlbStandard_Button1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbStandard_Button3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbStandard_Button7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbStandard_Button10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button13 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button14 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button16 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button17 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbStandard_Button18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbStandard_Button19 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnTrackChanges As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnNextChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnPrevChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnAcceptChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnRejectChange As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tlbFormat As System.Windows.Forms.ToolStrip
+    Friend WithEvents _tlbFormat_Button2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbFormat_Button8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _tlbFormat_Button13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _tlbFormat_Button14 As System.Windows.Forms.ToolStripButton
+End Class
