@@ -18,20 +18,20 @@ namespace Privelia.Rtf.Core
 		#region Implement IRtfDocumentProcessor
 		public void OnVisitTextBlock(IRtfDocumentState state)
 		{
-			ChapterVisitor.Alignment align;
+			Alignment align;
 			switch (state.ParagraphAlignment)
 			{
 				case ParagraphAlignmentType.Center:
-					align = ChapterVisitor.Alignment.CENTER;
+					align = Alignment.CENTER;
 					break;
 				case ParagraphAlignmentType.Right:
-					align = ChapterVisitor.Alignment.RIGHT;
+					align = Alignment.RIGHT;
 					break;
 				case ParagraphAlignmentType.Justify:
-					align = ChapterVisitor.Alignment.JUSTIFY;
+					align = Alignment.JUSTIFY;
 					break;
 				default:
-					align = ChapterVisitor.Alignment.LEFT;
+					align = Alignment.LEFT;
 					break;
 			}
 			this.cv.VisitParagraph(state.ParagraphTextIndent, state.ParagraphMarginLeft, align);
@@ -126,19 +126,19 @@ namespace Privelia.Rtf.Core
 
 		public void OnVisitList(RtfListNumberingFormat? numberingFormat, int startNumberingAt)
 		{
-			ChapterVisitor.ListType listType;
+			ListType listType;
 
 			switch(numberingFormat)
 			{
 				case RtfListNumberingFormat.Bullet:
-					listType = ChapterVisitor.ListType.BULLET;
+					listType = ListType.BULLET;
 					break;
 				case RtfListNumberingFormat.UppercaseLetter:
 				case RtfListNumberingFormat.LowercaseLetter:
-					listType = ChapterVisitor.ListType.LETTER;
+					listType = ListType.LETTER;
 					break;
 				default:
-					listType = ChapterVisitor.ListType.NUMBERS;
+					listType = ListType.NUMBERS;
 					break;
 			}
 

@@ -60,7 +60,7 @@ namespace Privelia.Rtf.Writing
 			int id = listTable.GetListId(visitorListType, startNumberingAt);
 
 			// For bullets list, we always coalesce into a single list style.
-			if (visitorListType == ListType.Bullets)
+			if (visitorListType == ListType.BULLET)
 			{
 				// Every bullets list shares one style, so a bullets list never takes a start
 				// number.

@@ -1,0 +1,13 @@
+namespace Enums
+{
+	/// <summary>
+	/// The kind of a project in a Velvotro XML: Draft is a project ("projekt"), Production a
+	/// product bank ("produktbank"). Project is the name the database parser uses for Draft.
+	/// </summary>
+	public enum enmProjectType
+	{
+		Draft,
+		Production,
+		Project = Draft,
+	}
+}
