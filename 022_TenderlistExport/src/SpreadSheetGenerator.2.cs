@@ -117,7 +117,6 @@ namespace TenderlistExport
             if (!TillaegFradragGenerated)
             {
                 GenerateTillaegFradragSheet();
-                TillaegFradragGenerated = true;
             }
 
             // If new page, beware the offset size be greaten by one

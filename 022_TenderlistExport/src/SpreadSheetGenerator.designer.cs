@@ -5,15 +5,7 @@ namespace TenderlistExport {
     /// </summary>
     public partial class SpreadSheetGenerator {
 
-        private DocumentFormat.OpenXml.Spreadsheet.SheetData _currentWorkSheetData;
-
-        private DocumentFormat.OpenXml.Spreadsheet.MergeCells _currentWorkMergeCells;
-
-        private DocumentFormat.OpenXml.Spreadsheet.SheetData _enhedsprisSheetData;
-
-        private DocumentFormat.OpenXml.Spreadsheet.MergeCells _enhedsprisMergeCells;
-
-        private DocumentFormat.OpenXml.UInt32Value _buildingPartTotalNo;
+        private uint _buildingPartTotalNo;
 
         private string spreadsheetPrinterSettingsPart3Data;
 
