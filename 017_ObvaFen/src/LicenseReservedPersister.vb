@@ -50,11 +50,11 @@ Public Class LicenseReservedPersister
         Return plainText
     End Function
 
-    Public Sub PersistReservedDate(reservedTo As Date)
+    Public Overrides Sub PersistReservedDate(reservedTo As Date)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Velvotro\settings", "reservation", Encrypt(reservedTo.ToString))
     End Sub
 
-    Public Function ReadReservedDate() As Date
+    Public Overrides Function ReadReservedDate() As Date
         Dim bytArr As Byte() = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Velvotro\settings", "reservation", New Byte(0) {}), Byte())
         If (bytArr.Length <= 1) Then
             Dim dateRet As New Date(0)
