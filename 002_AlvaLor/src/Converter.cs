@@ -1,6 +1,7 @@
 using System.Xml.Linq;
 
 using Enums;
+using ZennoLio;
 
 namespace AlvaLor
 {

@@ -11,6 +11,7 @@ Public Module Visitors
         ''' DocumentType.
         ''' </summary>
         DOCUMENT = 0
+        All = DOCUMENT
     End Enum
 
     ''' <summary>
@@ -21,6 +22,7 @@ Public Module Visitors
         ''' PROJECTTEXT is implicitly 0, so an uninitialised DescriptionType reads as PROJECTTEXT.
         ''' </summary>
         PROJECTTEXT
+        Project = PROJECTTEXT
     End Enum
 
     ''' <summary>

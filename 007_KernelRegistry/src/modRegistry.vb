@@ -285,6 +285,8 @@ Module modRegistry
 				RegValueType = RegistryValueKind.ExpandString
 			Case RegObj.RegValueType.QWRD     ' Numeric value
 				RegValueType = RegistryValueKind.QWord
+			Case RegObj.RegValueType.REG_DWORD
+				RegValueType = RegistryValueKind.DWord
 			Case RegObj.RegValueType.MSZ           ' Multi-string value
 				RegValueType = RegistryValueKind.MultiString
 			Case RegObj.RegValueType.NONE          ' No value type

@@ -10,7 +10,7 @@ Public Class VisitorCounter
     End Sub
 
     Public Function Count() As Integer
-        Return mCounter.Count
+        Return mCounter.Values.Sum()
     End Function
 
     Public Function Count(ByVal method As String) As Integer

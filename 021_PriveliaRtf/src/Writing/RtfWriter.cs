@@ -441,6 +441,8 @@ namespace Privelia.Rtf.Writing {
 				{
                 body.WriteControlWord("pard");
                 prevParagraphParams = new ParagraphParamsInfo();
+                if (paragraphParams.InTable)
+                    body.WriteControlWord("intbl");
 				}
 
             // Emit changed paragraph params.
