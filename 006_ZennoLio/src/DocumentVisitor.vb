@@ -30,7 +30,7 @@ Public Module Visitors
     ''' the output to close correctly.
     ''' </summary>
     Public Interface DocumentVisitor
-        Inherits Privelia.Rtf.ChapterVisitor
+        Inherits Privelia.Rtf.ChapterVisitor, DocumentTracker
 
         'Start document visit
         Sub VisitDocument(ByVal docType As DocumentType, ByVal title As String)
@@ -44,9 +44,6 @@ Public Module Visitors
         'End stamdata visit.
         Sub LeaveStamdata()
 
-        'Start prefacesection
-        Sub VisitPrefaceSection(ByVal strChapterName As String)
-
         'End prefacesection
         Sub LeavePrefaceSection()
 
@@ -55,6 +52,15 @@ Public Module Visitors
 
         'End section visit
         Sub LeaveSection()
+
+    End Interface
+
+    ''' <summary>
+    ''' The preface and description part of a document visit; every DocumentVisitor is one.
+    ''' </summary>
+    Public Interface DocumentTracker
+        'Start prefacesection
+        Sub VisitPrefaceSection(ByVal strChapterName As String)
 
         'Start description visit
         Sub VisitDescription(ByVal descriptionType As String, ByVal strChapterName As String)

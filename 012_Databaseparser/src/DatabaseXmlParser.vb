@@ -54,7 +54,7 @@ Public Class DatabaseXmlParser
             Case "projekt"
                 Return Enums.enmProjectType.Project
             Case "produktbank"
-                Return Enums.enmProjectType.Project
+                Return Enums.enmProjectType.Production
         End Select
     End Function
 End Class

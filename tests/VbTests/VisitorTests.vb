@@ -1,36 +1,9 @@
 Imports System.Xml.Linq
 Imports Xunit
 Imports AlvaLor
+Imports Databaseparser
 
 Public Class VisitorTests
-    ''' <summary>
-    ''' Walks a database XML the way the database parser does: each project, its folders (nested,
-    ''' each with its own documents), then the project's documents.
-    ''' </summary>
-    Private Shared Sub Walk(ByVal database As XElement, ByVal visitor As DatabaseXmlVisitor)
-        For Each project In database.<project>
-            visitor.VisitProject(project.@name, Global.Enums.enmProjectType.Draft)
-            For Each folder In project.<folder>
-                WalkFolder(folder, visitor)
-            Next
-            For Each document In project.<bipsdocument>
-                visitor.AddDescription(document)
-            Next
-            visitor.LeaveProject()
-        Next
-    End Sub
-
-    Private Shared Sub WalkFolder(ByVal folder As XElement, ByVal visitor As DatabaseXmlVisitor)
-        visitor.VisitFolder(folder.@name)
-        For Each subFolder In folder.<folder>
-            WalkFolder(subFolder, visitor)
-        Next
-        For Each document In folder.<bipsdocument>
-            visitor.AddDescription(document)
-        Next
-        visitor.LeaveFolder()
-    End Sub
-
     <Fact>
     Public Sub CounterCountsEveryNodeTheImportPassReports()
         Dim database =
@@ -47,7 +20,8 @@ Public Class VisitorTests
             </database>
 
         Dim counter As New Utility.VisitorCounter(New Utility.VisitorSink)
-        Walk(database, counter)
+        Dim reader = Function() New DatabaseXmlParser(database.CreateReader())
+        reader().visit(counter)
 
         Assert.Equal(1, counter.Count("VisitProject"))
         Assert.Equal(2, counter.Count("VisitFolder"))
@@ -57,8 +31,25 @@ Public Class VisitorTests
         Dim importPass As New Utility.VisitorEvent(New Utility.VisitorSink)
         Dim lastNode As Integer = 0
         AddHandler importPass.VisitNode, Sub(name As String, visits As Integer) lastNode = visits
-        Walk(database, importPass)
+        reader().visit(importPass)
         Assert.Equal(9, counter.Count())
         Assert.True(lastNode <= counter.Count())
+    End Sub
+    <Fact>
+    Public Sub DatabaseXmlWrittenBackKeepsProjectsFoldersAndProductBanks()
+        Dim database =
+            <database>
+                <project type="projekt" name="Skole">
+                    <folder name="Råhus">
+                        <bipsdocument><beskrivelsestitel>Fundamenter</beskrivelsestitel></bipsdocument>
+                    </folder>
+                </project>
+                <project type="produktbank" name="Varer"/>
+            </database>
+
+        Dim generator As New DatabaseXMLGenerator
+        Call New DatabaseXmlParser(database.CreateReader()).visit(generator)
+
+        Assert.Equal(database.ToString(), generator.Document.Root.ToString())
     End Sub
 End Class
