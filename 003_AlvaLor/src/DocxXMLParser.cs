@@ -6,12 +6,8 @@ using System.Drawing.Imaging;
 using System.IO;
 using System.IO.Compression;
 
-using Independentsoft.Office.Word.Headers;
-using Independentsoft.Office.Word.Footers;
-using Independentsoft.Office.Word.Notes;
 using Independentsoft.Office.Word.Sections;
 using Independentsoft.Office.Word;
-using Independentsoft.Office.Word.Comments;
 
 namespace AlvaLor
 {

@@ -182,4 +182,16 @@ namespace AlvaLor
             get { return mHeaderContent.NumberOfPages; }
         }
     }
+
+    /// <summary>
+    /// The Tortalin header content for the layout with page numbers restarting per chapter: the
+    /// same bookmarked fields as TortalinHeaderContent.
+    /// </summary>
+    public class TortalinLayout1HeaderContent : TortalinHeaderContent
+    {
+        internal TortalinLayout1HeaderContent(HeaderContent headerContent, int headerNumber)
+            : base(headerContent, headerNumber)
+        {
+        }
+    }
 }

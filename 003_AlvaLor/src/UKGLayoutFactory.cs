@@ -12,7 +12,8 @@ namespace AlvaLor
         public enum UKGType
         {
             Normal,
-            Appendix
+            Appendix,
+            RestartPagenumberAppendixSection = Appendix
         }
         private UKGLayout mUKGLayout;
         private UKGLayout mUKGAppendixLayout;
