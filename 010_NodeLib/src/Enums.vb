@@ -15,6 +15,32 @@ Option Strict On
         bsChecked = 8
         bsPressed = 16
         bsMixedState = 32
+        ' The names the callers use for the same states.
+        Enabled = bsEnabled
+        btnEnabled = bsEnabled
+        actEnabled = bsEnabled
+        BUTTON_ENABLED = bsEnabled
+        buttonEnabled = bsEnabled
+        bsActive = bsEnabled
+        stEnabled = bsEnabled
+        stTRUE = bsEnabled
+        BTS_ENABLED = bsEnabled
+        actSubOptions = bsEnabled
+        Visible = bsVisible
+        Checked = bsChecked
+        btnChecked = bsChecked
+        actChecked = bsChecked
+        btnHidden = bsHidden
+        BTS_HIDDEN = bsHidden
+        enmInvisibleNow = bsHidden
+        actHidden = bsHidden
+        ' Shown but not enabled.
+        Disabled = bsVisible
+        bsDisabled = bsVisible
+        bsInactive = bsVisible
+        BUTTON_DISABLE = bsVisible
+        BTS_DISABLED = bsVisible
+        csDefault = bsNoChange
     End Enum
 
 #End Region

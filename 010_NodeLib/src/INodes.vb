@@ -9,5 +9,6 @@ Public Interface INodes
     ''' </summary>
     ReadOnly Property Contains(ByVal vKey As Object) As Boolean
     ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode
+    Default ReadOnly Property Item(ByVal vKey As Object) As INode
 
 End Interface

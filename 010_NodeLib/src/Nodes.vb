@@ -103,7 +103,7 @@
     'used to retrieve an element from the collection
     'vKey contains either the Key or the Index number
     'of the element to be retrieved
-    Public ReadOnly Property Item(ByVal vKey As Object) As INode
+    Default Public ReadOnly Property Item(ByVal vKey As Object) As INode Implements INodes.Item
         Get
             ' vKey is either a String key or a 1-based Integer index. A missing entry raises an
             ' error.

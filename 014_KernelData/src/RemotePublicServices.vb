@@ -438,10 +438,10 @@ Public Class RemotePublicServices
     ''' It logs at debugging level, so the log shows how often remoting creates instances.
     ''' </summary>
     Public Sub New()
-        mService = New PublicServices(KernelData.EventManager.DefaultInstance)
+        mService = New PublicServices(EventManager.DefaultInstance)
         mWatch = New Utility.Watch("RemotePublicService")
         mStopWatch = New Utility.Stopwatch("RemotePublicService")
-        LogCallback.DefaultInstance.Log("Created Remote Object", Global.Enums.enmLogGroup.debugging)
+        LogCallback.DefaultInstance.Log("Created Remote Object", Enums.enmLogGroup.debugging)
     End Sub
     ''' <summary>
     ''' This copies a reader into a DataTable: one column per schema row, taking its name and type

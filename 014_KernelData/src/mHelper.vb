@@ -10,7 +10,52 @@ Public Module Enums
 		acUser = 3
 		acProjectAdmin = 4
 		acDatabaseAdmin = 5
+		' The names the callers use, by level: 1 read only (guest), 2 limited user, 3 user,
+		' 4 project administrator; for the database level 2 is full control.
+		Gæst = acGuest
+		[ReadOnly] = acGuest
+		acReadOnly = acGuest
+		acRead = acGuest
+		READ_ONLY = acGuest
+		reader = acGuest
+		Begrænset = acStampUser
+		User = acStampUser
+		NoExclusiveAccess = acStampUser
+		acFullControl = acStampUser
+		Standard = acUser
+		ProjectLeader = acUser
+		CanWrite = acUser
+		ProjektAdminstrator = acProjectAdmin
+		ProjectAdministrator = acProjectAdmin
+		acAdministrator = acProjectAdmin
+		CanAdministrate = acProjectAdmin
+		MANAGE = acProjectAdmin
+		ACCESS_CHIEF_USER = acProjectAdmin
+		acSuperAccess = acProjectAdmin
+		administrator = acProjectAdmin
 	End Enum
+
+	''' <summary>
+	''' Groups of the lines that LogCallback hands to its listeners.
+	''' </summary>
+	Public Enum enmLogGroup
+		Debug
+		[Error]
+		Sql
+		KERNEL
+		debugging = Debug
+	End Enum
+
+	Public Enum enmMessageType
+		SystemInfo = 0
+	End Enum
+End Module
+
+''' <summary>
+''' The log group each service logs its own lines under.
+''' </summary>
+Public Module Components
+	Public Const MODULE_DATABASESERVICES As Enums.enmLogGroup = Enums.enmLogGroup.Debug
 End Module
 
 ''' <summary>
@@ -1180,7 +1225,7 @@ ErrHandler:
 
 	Public Sub WriteLog(ByRef sLogText As String, Optional ByRef bOverwrite As Boolean = False)
 
-		LogCallback.DefaultInstance.Log(sLogText, Global.Enums.enmLogGroup.KERNEL)
+		LogCallback.DefaultInstance.Log(sLogText, Enums.enmLogGroup.KERNEL)
 
 	End Sub
 

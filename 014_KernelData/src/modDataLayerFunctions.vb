@@ -16,7 +16,7 @@ Public Module modDataLayerFunctions
         If TypeOf refConn Is OleDb.OleDbConnection Then
             Return "?"
         ElseIf MACRO_ISMYSQL(refConn) Then
-            Return ":" & strName
+            Return "@" & strName
         End If
         Return "@" & strName
     End Function
