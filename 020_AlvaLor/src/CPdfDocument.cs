@@ -47,7 +47,7 @@ namespace AlvaLor
 			this.CreateHeading(columnNo, headingText, level, ignoreToc, ignorePrefaceTOC, "", false, false, "");
 		}
 
-		protected void CreateHeading(int columnNo, string headingText, int level, bool ignoreToc, bool ignorePrefaceTOC, string headingNo, bool buildingPart, bool bilag, string revisionText)
+		protected void CreateHeading(int columnNo, string headingText, int level, bool ignoreToc, bool ignorePrefaceTOC, string headingNo, bool buildingPart, bool bilag = false, string revisionText = "")
 		{
 			CPdfHeading heading = new CPdfHeading();
 			// An empty headingNo leaves OptionalHeadingNo at its default instead of setting an

@@ -61,7 +61,7 @@ namespace AlvaLor
         /// OffSet, textIndent and the first-line indent. When resetOffSet is false, OffSet keeps
         /// the width left by the previous call, so a run of fragments can continue one line.
         /// </summary>
-        public static string HyphenateText(string text, Font font, double fontSize, bool italic, double columnWidth, bool resetOffSet, double firstLineIndent, double textIndent)
+        public static string HyphenateText(string text, Font font, double fontSize, bool italic, double columnWidth, bool resetOffSet, double firstLineIndent = 0, double textIndent = 0)
         {
             if (firstLineIndent != 0)
             {

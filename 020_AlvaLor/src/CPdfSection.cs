@@ -1,25 +1,8 @@
 using System;
 using System.Collections.Generic;
 using TallComponents.PDF;
-using TallComponents.PDF.Colors;
-using TallComponents.PDF.Fonts;
 using TallComponents.PDF.Layout;
-using TallComponents.PDF.Layout.Blocks;
-using TallComponents.PDF.Layout.Forms;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Paragraphs.Actions;
-using TallComponents.PDF.Layout.Paragraphs.Borders;
-using TallComponents.PDF.Layout.Tables;
-using TallComponents.PDF.Layout.Tables.Columns;
-using TallComponents.PDF.Layout.Tables.Rows;
-using TallComponents.PDF.Layout.TOCs;
-using TallComponents.PDF.Projects;
-using TallComponents.PDF.Rendering;
-using TallComponents.PDF.Text;
-using TallComponents.PDF.Forms;
-using TallComponents.PDF.Layout.Controls;
-using TallComponents.PDF.Optionals;
-using TallComponents.PDF.Projects.Actions;
 
 namespace AlvaLor
 {

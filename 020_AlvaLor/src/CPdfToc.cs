@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using TallComponents.PDF.Layout.Shapes;
 using TallComponents.PDF.Layout;
-using TallComponents.PDF.Fonts;
 using TallComponents.PDF.Layout.Paragraphs;
 using TallComponents.PDF.Layout.Pens;
 using TallComponents.PDF.Layout.Colors;

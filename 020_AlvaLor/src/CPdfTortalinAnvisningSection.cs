@@ -35,7 +35,7 @@ namespace AlvaLor
             {
                 // These holders get no paragraph list of their own; AddRow points them at cells of
                 // the newest row.
-                columnParagraph = new CPdfParagraphs(this, columnName);
+                columnParagraph = new CPdfParagraphs(this, columnName, null);
                 ColumnsArray.Add(columnParagraph);
             }
         }

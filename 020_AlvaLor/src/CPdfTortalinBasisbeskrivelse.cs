@@ -2,8 +2,6 @@ using System.Xml;
 
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Tables;
-using TallComponents.PDF.Layout.ShapesFolder;
 
 namespace AlvaLor
 {

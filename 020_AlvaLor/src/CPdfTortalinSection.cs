@@ -1,9 +1,7 @@
 using System;
 using TallComponents.PDF.Layout;
-using TallComponents.PDF.Layout.Fields;
 using TallComponents.PDF.Layout.Paragraphs;
 using TallComponents.PDF.Layout.Shapes;
-using TallComponents.PDF.Layout.Shapes.Barcodes;
 using TallComponents.PDF.Layout.Brushes;
 using TallComponents.PDF.Layout.Colors;
 using TallComponents.PDF.Layout.Fonts;
@@ -45,10 +43,10 @@ namespace AlvaLor
             PageSize = PageSize.A4;
 
             // set the margins
-            Margin.Left = pdfDocument.layout.Document.Preface.Cover.Margin.Left_mm;
-            Margin.Right = pdfDocument.layout.Document.Preface.Cover.Margin.Right_mm;
-            Margin.Top = pdfDocument.layout.Document.Preface.Cover.Margin.Top_mm;
-            Margin.Bottom = pdfDocument.layout.Document.Preface.Cover.Margin.Bottom_mm;
+            Margin.Left = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Left_mm;
+            Margin.Right = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Right_mm;
+            Margin.Top = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Top_mm;
+            Margin.Bottom = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Bottom_mm;
 
             // top grey
             Area backgroundArea = new Area(0, (Unit)297.0.Millimeter(), (Unit)210.0.Millimeter(), (Unit)130.0.Millimeter());
@@ -86,7 +84,7 @@ namespace AlvaLor
             sampaTextByggeri.Bold = true;
             sampaTextByggeri.TextColor = RgbColor.Black;
             sampaTextByggeri.Font = pdfDocument.layout.Document.DefaultFont;
-            sampaTextByggeri.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            sampaTextByggeri.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             sampaText.Fragments.Add(sampaTextByggeri);
 
             // Each line break forces the next word onto its own line, so the block always shows
@@ -99,7 +97,7 @@ namespace AlvaLor
             sampaTextInformationsteknologi.Bold = true;
             sampaTextInformationsteknologi.TextColor = RgbColor.Black;
             sampaTextInformationsteknologi.Font = pdfDocument.layout.Document.DefaultFont;
-            sampaTextInformationsteknologi.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            sampaTextInformationsteknologi.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             sampaText.Fragments.Add(sampaTextInformationsteknologi);
 
             LineBreakFragment sampaTextLineBreak2 = new LineBreakFragment();
@@ -110,7 +108,7 @@ namespace AlvaLor
             sampaTextProduktivitet.Bold = true;
             sampaTextProduktivitet.TextColor = RgbColor.Black;
             sampaTextProduktivitet.Font = pdfDocument.layout.Document.DefaultFont;
-            sampaTextProduktivitet.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            sampaTextProduktivitet.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             sampaText.Fragments.Add(sampaTextProduktivitet);
 
             LineBreakFragment sampaTextLineBreak3 = new LineBreakFragment();
@@ -121,7 +119,7 @@ namespace AlvaLor
             sampaTextSamarbejde.Bold = true;
             sampaTextSamarbejde.TextColor = RgbColor.Black;
             sampaTextSamarbejde.Font = pdfDocument.layout.Document.DefaultFont;
-            sampaTextSamarbejde.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            sampaTextSamarbejde.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             sampaText.Fragments.Add(sampaTextSamarbejde);
 
             backgroundRect.Shapes.Add(sampaText);
@@ -137,7 +135,7 @@ namespace AlvaLor
             backgroundRect2.Height = (Unit)30.0.Millimeter();
             // The middle band colour comes from the layout settings, unlike the fixed greys of the
             // other two bands.
-            backgroundRect2.Border = new Border(new SolidBrush(pdfDocument.layout.Document.Preface.Cover.Color));
+            backgroundRect2.Border = new Border(new SolidBrush(((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Color));
 
             // title
             if (pdfDocument.layout.Document.DocInfo.IncludeDocTypeInTitle)
@@ -148,14 +146,14 @@ namespace AlvaLor
                 // publication number, which starts at X = 158.5 mm.
                 titleText.Width = (Unit)146.0.Millimeter();
                 titleText.X = (Unit)0.0.Millimeter();
-                titleText.Y = (Unit)26.5.Millimeter() + (Unit)pdfDocument.layout.Document.Preface.Cover.TitleVerticalOffSet.Millimeter();
+                titleText.Y = (Unit)26.5.Millimeter() + (Unit)((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TitleVerticalOffSet.Millimeter();
                 titleText.HorizontalAlignment = HorizontalAlignment.Right;
                 Fragment titleTextType = new Fragment();
                 titleTextType.Text = pdfDocument.layout.Document.DocInfo.DocTypeTitle;
                 titleTextType.Bold = true;
                 titleTextType.TextColor = RgbColor.White;
                 titleTextType.Font = pdfDocument.layout.Document.DefaultFont;
-                titleTextType.FontSize = pdfDocument.layout.Document.Preface.Cover.TitleFontSize_points;
+                titleTextType.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TitleFontSize_points;
                 titleText.Fragments.Add(titleTextType);
 
                 LineBreakFragment titleTextLineBreak = new LineBreakFragment();
@@ -171,7 +169,7 @@ namespace AlvaLor
                 titleTextBeskrivelsestitel.Bold = true;
                 titleTextBeskrivelsestitel.TextColor = RgbColor.White;
                 titleTextBeskrivelsestitel.Font = pdfDocument.layout.Document.DefaultFont;
-                titleTextBeskrivelsestitel.FontSize = pdfDocument.layout.Document.Preface.Cover.TitleFontSize_points;
+                titleTextBeskrivelsestitel.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TitleFontSize_points;
                 titleText.Fragments.Add(titleTextBeskrivelsestitel);
 
                 backgroundRect2.Shapes.Add(titleText);
@@ -182,14 +180,14 @@ namespace AlvaLor
                 titleText.Height = (Unit)25.0.Millimeter();
                 titleText.Width = (Unit)146.0.Millimeter();
                 titleText.X = (Unit)0.0.Millimeter();
-                titleText.Y = (Unit)21.0.Millimeter() + (Unit)pdfDocument.layout.Document.Preface.Cover.TitleVerticalOffSet.Millimeter();
+                titleText.Y = (Unit)21.0.Millimeter() + (Unit)((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TitleVerticalOffSet.Millimeter();
                 titleText.HorizontalAlignment = HorizontalAlignment.Right;
                 Fragment titleTextBeskrivelsestitel = new Fragment();
                 titleTextBeskrivelsestitel.Text = pdfDocument.parser.stamdata.Beskrivelsestitel;
                 titleTextBeskrivelsestitel.Bold = true;
                 titleTextBeskrivelsestitel.TextColor = RgbColor.White;
                 titleTextBeskrivelsestitel.Font = pdfDocument.layout.Document.DefaultFont;
-                titleTextBeskrivelsestitel.FontSize = pdfDocument.layout.Document.Preface.Cover.TitleFontSize_points;
+                titleTextBeskrivelsestitel.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TitleFontSize_points;
                 titleText.Fragments.Add(titleTextBeskrivelsestitel);
 
                 backgroundRect2.Shapes.Add(titleText);
@@ -200,14 +198,14 @@ namespace AlvaLor
             bTalText.Width = (Unit)50.0.Millimeter();
             bTalText.Height = (Unit)15.0.Millimeter();
             bTalText.X = (Unit)158.5.Millimeter();
-            bTalText.Y = (Unit)24.0.Millimeter() + (Unit)pdfDocument.layout.Document.Preface.Cover.BTalVerticalOffSet.Millimeter();
+            bTalText.Y = (Unit)24.0.Millimeter() + (Unit)((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.BTalVerticalOffSet.Millimeter();
             bTalText.HorizontalAlignment = HorizontalAlignment.Left;
             Fragment bTalTextNo = new Fragment();
             bTalTextNo.Text = pdfDocument.parser.stamdata.Bipsstamdata.Publikationsnummer;
             bTalTextNo.Bold = true;
             bTalTextNo.TextColor = RgbColor.White;
             bTalTextNo.Font = pdfDocument.layout.Document.DefaultFont;
-            bTalTextNo.FontSize = pdfDocument.layout.Document.Preface.Cover.BTalFontSize_points;
+            bTalTextNo.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.BTalFontSize_points;
             bTalText.Fragments.Add(bTalTextNo);
             backgroundRect2.Shapes.Add(bTalText);
 
@@ -251,7 +249,7 @@ namespace AlvaLor
             udgtetTextLabel.Text = pdfDocument.parser.stamdata.PublikationsDato;
             udgtetTextLabel.TextColor = RgbColor.White;
             udgtetTextLabel.Font = pdfDocument.layout.Document.DefaultFont;
-            udgtetTextLabel.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            udgtetTextLabel.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             udgtetText.Fragments.Add(udgtetTextLabel);
 
             backgroundRect3.Shapes.Add(udgtetText);
@@ -265,10 +263,10 @@ namespace AlvaLor
             PageSize = PageSize.A4;
 
             // set the margins
-            Margin.Left = pdfDocument.layout.Document.Preface.Cover.Margin.Left_mm;
-            Margin.Right = pdfDocument.layout.Document.Preface.Cover.Margin.Right_mm;
-            Margin.Top = pdfDocument.layout.Document.Preface.Cover.Margin.Top_mm;
-            Margin.Bottom = pdfDocument.layout.Document.Preface.Cover.Margin.Bottom_mm;
+            Margin.Left = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Left_mm;
+            Margin.Right = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Right_mm;
+            Margin.Top = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Top_mm;
+            Margin.Bottom = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Margin.Bottom_mm;
 
             // top grey
             Area backgroundArea = new Area(0, (Unit)297.0.Millimeter(), (Unit)210.0.Millimeter(), (Unit)130.0.Millimeter());
@@ -290,7 +288,7 @@ namespace AlvaLor
             Drawing backgroundRect2 = new Drawing();
             backgroundRect2.Width = (Unit)210.0.Millimeter();
             backgroundRect2.Height = (Unit)30.0.Millimeter();
-            backgroundRect2.Border = new Border(new SolidBrush(pdfDocument.layout.Document.Preface.Cover.Color));
+            backgroundRect2.Border = new Border(new SolidBrush(((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.Color));
             backgroundArea2.Paragraphs.Add(backgroundRect2);
 
             // forsidebillede
@@ -318,7 +316,7 @@ namespace AlvaLor
             udgtetTextLabel.Text = "ISBN " + pdfDocument.parser.stamdata.Bipsstamdata.Isbn;
             udgtetTextLabel.TextColor = RgbColor.White;
             udgtetTextLabel.Font = pdfDocument.layout.Document.DefaultFont;
-            udgtetTextLabel.FontSize = pdfDocument.layout.Document.Preface.Cover.TextFontSize_points;
+            udgtetTextLabel.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Cover.TextFontSize_points;
             udgtetText.Fragments.Add(udgtetTextLabel);
 
             backgroundRect3.Shapes.Add(udgtetText);
@@ -333,10 +331,10 @@ namespace AlvaLor
             PageSize = PageSize.A4;
 
             // set the margins
-            Margin.Left = pdfDocument.layout.Document.Preface.Kolofon.Margin.Left_mm;
-            Margin.Right = pdfDocument.layout.Document.Preface.Kolofon.Margin.Right_mm;
-            Margin.Top = pdfDocument.layout.Document.Preface.Kolofon.Margin.Top_mm;
-            Margin.Bottom = pdfDocument.layout.Document.Preface.Kolofon.Margin.Bottom_mm;
+            Margin.Left = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Kolofon.Margin.Left_mm;
+            Margin.Right = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Kolofon.Margin.Right_mm;
+            Margin.Top = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Kolofon.Margin.Top_mm;
+            Margin.Bottom = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Kolofon.Margin.Bottom_mm;
 
             // logo
             Drawing kolofonLogo = new Drawing();
@@ -365,10 +363,10 @@ namespace AlvaLor
             // page format
             PageSize = PageSize.A4;
 
-            Margin.Top = pdfDocument.layout.Document.Preface.Margin.Top_mm;
-            Margin.Left = pdfDocument.layout.Document.Preface.Margin.Left_mm;
-            Margin.Right = pdfDocument.layout.Document.Preface.Margin.Right_mm;
-            Margin.Bottom = pdfDocument.layout.Document.Preface.Margin.Bottom_mm;
+            Margin.Top = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Top_mm;
+            Margin.Left = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Left_mm;
+            Margin.Right = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Right_mm;
+            Margin.Bottom = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Bottom_mm;
 
             // header
             CPdfTortalinHeader header = new CPdfTortalinHeader(PageSize, Margin, pdfDocument.layout);
@@ -380,11 +378,11 @@ namespace AlvaLor
             // The two header cells share the header width in proportion to their weights. For
             // example, weights 2 and 1 on a 170 mm header give 113.3 mm and 56.7 mm. If both
             // weights are zero, the division yields NaN widths.
-            double weightSum = pdfDocument.layout.Document.Preface.Header.LeftTextWeight + pdfDocument.layout.Document.Preface.Header.RightTextWeight;
+            double weightSum = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LeftTextWeight + ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.RightTextWeight;
 
             Row row = new Row();
             Cell leftTopTableCell = new Cell();
-            leftTopTableCell.PreferredWidth = header.Width * (pdfDocument.layout.Document.Preface.Header.LeftTextWeight / weightSum);
+            leftTopTableCell.PreferredWidth = header.Width * (((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LeftTextWeight / weightSum);
             TextParagraph leftTopTextParagraph = new TextParagraph();
             leftTopTextParagraph.HorizontalAlignment = HorizontalAlignment.Left;
             Fragment chapterLabelFragment = new Fragment();
@@ -399,12 +397,12 @@ namespace AlvaLor
             row.Cells.Add(leftTopTableCell);
 
             Cell rightTopTableCell = new Cell();
-            rightTopTableCell.PreferredWidth = header.Width * (pdfDocument.layout.Document.Preface.Header.RightTextWeight / weightSum);
+            rightTopTableCell.PreferredWidth = header.Width * (((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.RightTextWeight / weightSum);
             TextParagraph rightTopTextParagraph = new TextParagraph();
             rightTopTextParagraph.HorizontalAlignment = HorizontalAlignment.Right;
             Fragment programNameFragment = new Fragment();
             programNameFragment.Bold = true;
-            programNameFragment.FontSize = pdfDocument.layout.Document.Preface.Header.HeadingFontSize;
+            programNameFragment.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.HeadingFontSize;
             programNameFragment.Font = pdfDocument.layout.Document.DefaultBoldFont;
             programNameFragment.Text = pdfDocument.parser.stamdata.Beskrivelsestitel;
             rightTopTextParagraph.Fragments.Add(programNameFragment);
@@ -418,7 +416,7 @@ namespace AlvaLor
             bottomLineCell.ColSpan = 2;
             Drawing bottomLineDraw = new Drawing();
             bottomLineDraw.Width = header.Width;
-            bottomLineDraw.Height = pdfDocument.layout.Document.Preface.Header.LineWidth;
+            bottomLineDraw.Height = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LineWidth;
             LineShape bottomLine = new LineShape(0.0.Millimeter(), 0.0.Millimeter(), header.Width, 0.0.Millimeter());
             // The pen width is taken from the drawing height, so the line exactly fills the strip
             // reserved for it.
@@ -445,11 +443,11 @@ namespace AlvaLor
                 // Guidance sections get the first column caption; every other section gets the
                 // second.
                 if (this is CPdfTortalinVejledningSection)
-                    rightTableText.Text = pdfDocument.layout.Document.ColumnHeading1;
+                    rightTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading1;
                 else
-                    rightTableText.Text = pdfDocument.layout.Document.ColumnHeading2;
+                    rightTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading2;
                 rightTableText.Italic = true;
-                rightTableText.FontSize = pdfDocument.layout.Document.Preface.Header.TextFontSize;
+                rightTableText.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.TextFontSize;
                 rightTableText.Font = pdfDocument.layout.Document.DefaultFont;
                 bottomLeftTextPara.Fragments.Add(rightTableText);
                 bottomCell.Paragraphs.Add(bottomLeftTextPara);
@@ -554,10 +552,10 @@ namespace AlvaLor
                     PageSize = PageSize.A4;
 
                     // set the margins
-                    Margin.Left = pdfDocument.layout.Document.Preface.Margin.Left_mm;
-                    Margin.Right = pdfDocument.layout.Document.Preface.Margin.Right_mm;
-                    Margin.Top = pdfDocument.layout.Document.Preface.Margin.Top_mm;
-                    Margin.Bottom = pdfDocument.layout.Document.Preface.Margin.Bottom_mm;
+                    Margin.Left = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Left_mm;
+                    Margin.Right = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Right_mm;
+                    Margin.Top = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Top_mm;
+                    Margin.Bottom = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Margin.Bottom_mm;
 
                     // header
                     CPdfTortalinHeader header = new CPdfTortalinHeader(PageSize, Margin, pdfDocument.layout);
@@ -566,11 +564,11 @@ namespace AlvaLor
                     table.PreferredWidth = header.Width;
                     table.ForceWidth = true;
 
-                    double weightSum = pdfDocument.layout.Document.Preface.Header.LeftTextWeight + pdfDocument.layout.Document.Preface.Header.RightTextWeight;
+                    double weightSum = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LeftTextWeight + ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.RightTextWeight;
 
                     Row row = new Row();
                     Cell leftTopTableCell = new Cell();
-                    leftTopTableCell.PreferredWidth = header.Width * (pdfDocument.layout.Document.Preface.Header.LeftTextWeight / weightSum);
+                    leftTopTableCell.PreferredWidth = header.Width * (((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LeftTextWeight / weightSum);
                     // Fixed cells keep their preferred width instead of being resized to their
                     // content. This keeps the two headings at the weighted split.
                     leftTopTableCell.Fixed = true;
@@ -578,7 +576,7 @@ namespace AlvaLor
                     leftTopTextParagraph.HorizontalAlignment = HorizontalAlignment.Left;
                     Fragment chapterLabelFragment = new Fragment();
                     chapterLabelFragment.Bold = true;
-                    chapterLabelFragment.FontSize = pdfDocument.layout.Document.Preface.Header.HeadingFontSize;
+                    chapterLabelFragment.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.HeadingFontSize;
                     chapterLabelFragment.Font = pdfDocument.layout.Document.DefaultBoldFont;
                     chapterLabelFragment.Text = Name;
                     leftTopTextParagraph.Fragments.Add(chapterLabelFragment);
@@ -586,13 +584,13 @@ namespace AlvaLor
                     row.Cells.Add(leftTopTableCell);
 
                     Cell rightTopTableCell = new Cell();
-                    rightTopTableCell.PreferredWidth = header.Width * (pdfDocument.layout.Document.Preface.Header.RightTextWeight / weightSum);
+                    rightTopTableCell.PreferredWidth = header.Width * (((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.RightTextWeight / weightSum);
                     rightTopTableCell.Fixed = true;
                     TextParagraph rightTopTextParagraph = new TextParagraph();
                     rightTopTextParagraph.HorizontalAlignment = HorizontalAlignment.Right;
                     Fragment programNameFragment = new Fragment();
                     programNameFragment.Bold = true;
-                    programNameFragment.FontSize = pdfDocument.layout.Document.Preface.Header.HeadingFontSize;
+                    programNameFragment.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.HeadingFontSize;
                     programNameFragment.Font = pdfDocument.layout.Document.DefaultBoldFont;
                     programNameFragment.Text = pdfDocument.parser.stamdata.Beskrivelsestitel;
                     rightTopTextParagraph.Fragments.Add(programNameFragment);
@@ -607,9 +605,9 @@ namespace AlvaLor
                     bottomLineCell.ColSpan = 2;
                     Drawing bottomLineDraw = new Drawing();
                     bottomLineDraw.Width = header.Width;
-                    bottomLineDraw.Height = pdfDocument.layout.Document.Preface.Header.LineWidth;
+                    bottomLineDraw.Height = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LineWidth;
                     LineShape bottomLine = new LineShape(0.0.Millimeter(), 0.0.Millimeter(), header.Width, 0.0.Millimeter());
-                    bottomLine.Pen = new Pen(RgbColor.Black, pdfDocument.layout.Document.Preface.Header.LineWidth);
+                    bottomLine.Pen = new Pen(RgbColor.Black, ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Header.LineWidth);
                     bottomLineDraw.Shapes.Add(bottomLine);
                     bottomLineCell.Paragraphs.Add(bottomLineDraw);
                     bottomLineRow.Cells.Add(bottomLineCell);
@@ -626,14 +624,14 @@ namespace AlvaLor
                     // Footer width equals the text area. For example, 210 mm with 20 mm margins on
                     // each side gives 170 mm.
                     footer.Width = PageSize.Width - Margin.Left - Margin.Right;
-                    footer.Height = pdfDocument.layout.Document.Preface.Footer.Height_mm;
+                    footer.Height = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.Height_mm;
                     TextParagraph footerTextPara = new TextParagraph();
                     footerTextPara.HorizontalAlignment = HorizontalAlignment.Right;
-                    footerTextPara.SpacingBefore = pdfDocument.layout.Document.Preface.Footer.SpacingBefore_mm;
+                    footerTextPara.SpacingBefore = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.SpacingBefore_mm;
 
                     Fragment footerFileName = new Fragment("tortalin " + pdfDocument.parser.stamdata.Bipsstamdata.Publikationsnummer
                         + " / " + pdfDocument.parser.stamdata.PublikationsDato);
-                    footerFileName.FontSize = pdfDocument.layout.Document.Preface.Footer.FontSize_points;
+                    footerFileName.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.FontSize_points;
                     footerFileName.Font = pdfDocument.layout.Document.DefaultFont;
                     footerFileName.Bold = false;
                     footerTextPara.Fragments.Add(footerFileName);
@@ -641,7 +639,7 @@ namespace AlvaLor
                     footerFileName = new Fragment("  #p");
                     footerFileName.HasContextFields = true;
                     footerFileName.PreserveWhiteSpace = true;
-                    footerFileName.FontSize = pdfDocument.layout.Document.Preface.Footer.FontSize_points;
+                    footerFileName.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.FontSize_points;
                     footerFileName.Font = pdfDocument.layout.Document.DefaultBoldFont;
                     footerFileName.Bold = true;
 
@@ -652,15 +650,15 @@ namespace AlvaLor
                     // Set footer for even pages
                     Footer footerEven = new Footer();
                     footerEven.Width = PageSize.Width - Margin.Left - Margin.Right;
-                    footerEven.Height = pdfDocument.layout.Document.Preface.Footer.Height_mm;
+                    footerEven.Height = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.Height_mm;
                     TextParagraph footerTextParaEven = new TextParagraph();
-                    footerTextParaEven.SpacingBefore = pdfDocument.layout.Document.Preface.Footer.SpacingBefore_mm;
+                    footerTextParaEven.SpacingBefore = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.SpacingBefore_mm;
                     footerTextParaEven.HorizontalAlignment = HorizontalAlignment.Left;
 
                     footerFileName = new Fragment("#p ");
                     footerFileName.HasContextFields = true;
                     footerFileName.PreserveWhiteSpace = true;
-                    footerFileName.FontSize = pdfDocument.layout.Document.Preface.Footer.FontSize_points;
+                    footerFileName.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.FontSize_points;
                     footerFileName.Font = pdfDocument.layout.Document.DefaultBoldFont;
                     footerFileName.Bold = true;
 
@@ -668,7 +666,7 @@ namespace AlvaLor
 
                     footerFileName = new Fragment("tortalin " + pdfDocument.parser.stamdata.Bipsstamdata.Publikationsnummer
                         + " / " + pdfDocument.parser.stamdata.PublikationsDato);
-                    footerFileName.FontSize = pdfDocument.layout.Document.Preface.Footer.FontSize_points;
+                    footerFileName.FontSize = ((PdfTortalinDocLayout)pdfDocument.layout.Document).Preface.Footer.FontSize_points;
                     footerFileName.Font = pdfDocument.layout.Document.DefaultFont;
                     footerFileName.Bold = false;
                     footerTextParaEven.Fragments.Add(footerFileName);
@@ -859,7 +857,7 @@ namespace AlvaLor
                     if (IsBuildingPart && BuildingPartNo > 1)
                         bottomLeftTableText.Text = "";
                     else
-                        bottomLeftTableText.Text = pdfDocument.layout.Document.ColumnHeading1;
+                        bottomLeftTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading1;
                     bottomLeftTableText.Italic = true;
                     bottomLeftTableText.FontSize = pdfDocument.layout.Document.Header.TextFontSize;
                     bottomLeftTableText.Font = pdfDocument.layout.Document.DefaultFont;
@@ -897,9 +895,9 @@ namespace AlvaLor
                         bottomRightTextPara.HorizontalAlignment = HorizontalAlignment.Left;
                         Fragment bottomRightTableText = new Fragment();
                         if (IsBuildingPart || IsBilag || this is CPdfTortalinArbejdeSection)
-                            bottomRightTableText.Text = pdfDocument.layout.Document.ColumnHeading3;
+                            bottomRightTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading3;
                         else
-                            bottomRightTableText.Text = pdfDocument.layout.Document.ColumnHeading2;
+                            bottomRightTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading2;
                         bottomRightTableText.Italic = true;
                         bottomRightTableText.FontSize = pdfDocument.layout.Document.Header.TextFontSize;
                         bottomRightTableText.Font = pdfDocument.layout.Document.DefaultFont;
@@ -928,7 +926,7 @@ namespace AlvaLor
                             || this is CPdfTortalinArbejdeSection || this is CPdfTortalinVejlBasisSection)
                             bottomRightSpaceTableText.Text = "";
                         else
-                            bottomRightSpaceTableText.Text = pdfDocument.layout.Document.ColumnHeading3;
+                            bottomRightSpaceTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading3;
                         bottomRightSpaceTableText.Italic = true;
                         bottomRightSpaceTableText.FontSize = pdfDocument.layout.Document.Header.TextFontSize;
                         bottomRightSpaceTableText.Font = pdfDocument.layout.Document.DefaultFont;
@@ -1106,9 +1104,9 @@ namespace AlvaLor
                     // assigned. The caption row is still added and takes up its height with empty
                     // content.
                     if (this is CPdfTortalinVejledningSection)
-                        bottomLeftTableText.Text = pdfDocument.layout.Document.ColumnHeading1;
+                        bottomLeftTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading1;
                     else if (Name != "Indholdsfortegnelse")
-                        bottomLeftTableText.Text = pdfDocument.layout.Document.ColumnHeading2;
+                        bottomLeftTableText.Text = ((PdfTortalinDocLayout)pdfDocument.layout.Document).ColumnHeading2;
                     bottomLeftTableText.Italic = true;
                     bottomLeftTableText.FontSize = pdfDocument.layout.Document.Header.TextFontSize;
                     bottomLeftTableText.Font = pdfDocument.layout.Document.DefaultFont;

@@ -1,8 +1,5 @@
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Documents;
-using TallComponents.PDF.Layout.TableOfContents;
-using TallComponents.PDF.Layout.Images;
 using TallComponents.PDF.Layout.Actions;
 using System.Xml;
 

@@ -1,9 +1,6 @@
 using System;
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Documents;
-using TallComponents.PDF.Layout.TableOfContents;
-using TallComponents.PDF.Layout.Images;
 using TallComponents.PDF.Layout.Actions;
 
 namespace AlvaLor

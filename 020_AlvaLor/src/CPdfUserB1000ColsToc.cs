@@ -2,8 +2,6 @@ using System;
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
 using TallComponents.PDF.Layout.Actions;
-using TallComponents.PDF.Layout.Documents;
-using TallComponents.PDF.Layout.TableOfContents;
 
 namespace AlvaLor
 {
@@ -80,7 +78,7 @@ namespace AlvaLor
                 dummyCell.PreferredWidth = tocPara.PreferredWidth * 0.95;
 
                 if (!((CPdfHeading)para).Bilag)
-                    dummyCell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, dummyCell.PreferredWidth, pdfDocument.layout.Document.Toc.ChapterFontSize_points, true, out pageNoAtBottom));
+                    dummyCell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, dummyCell.PreferredWidth, pdfDocument.layout.Document.Toc.ChapterFontSize_points, true, ref pageNoAtBottom));
                 else
                     dummyCell.Paragraphs.Add(CreateText(args.CurrentParagraph, sectionCaption, dummyCell.PreferredWidth, pdfDocument.layout.Document.Toc.ChapterFontSize_points, true));
 
@@ -103,7 +101,7 @@ namespace AlvaLor
                 testcell.VerticalAlignment = VerticalAlignment.Bottom;
                 testcell.ColSpan = 5;
                 testcell.PreferredWidth = tocPara.PreferredWidth * 0.91875;
-                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.ChapterFontSize_points, true, out pageNoAtBottom));
+                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.ChapterFontSize_points, true, ref pageNoAtBottom));
                 row.Cells.Add(testcell);
             }
             else if (para.Level == 1)
@@ -135,7 +133,7 @@ namespace AlvaLor
                 testcell.VerticalAlignment = VerticalAlignment.Top;
                 testcell.ColSpan = 4;
                 testcell.PreferredWidth = tocPara.PreferredWidth * 0.85625;
-                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, ((CPdfHeading)para).BuildingPart, out pageNoAtBottom));
+                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, ((CPdfHeading)para).BuildingPart, ref pageNoAtBottom));
                 row.Cells.Add(testcell);
             }
             else if (para.Level == 2)
@@ -159,7 +157,7 @@ namespace AlvaLor
                 testcell.VerticalAlignment = VerticalAlignment.Top;
                 testcell.ColSpan = 3;
                 testcell.PreferredWidth = tocPara.PreferredWidth * 0.7625;
-                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, out pageNoAtBottom));
+                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, ref pageNoAtBottom));
                 row.Cells.Add(testcell);
             }
             else if (para.Level == 3)
@@ -183,7 +181,7 @@ namespace AlvaLor
                 testcell.VerticalAlignment = VerticalAlignment.Top;
                 testcell.ColSpan = 2;
                 testcell.PreferredWidth = tocPara.PreferredWidth * 0.6375;
-                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, out pageNoAtBottom));
+                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, ref pageNoAtBottom));
                 row.Cells.Add(testcell);
             }
             else if (para.Level == 4)
@@ -207,7 +205,7 @@ namespace AlvaLor
                 testcell.VerticalAlignment = VerticalAlignment.Top;
                 testcell.ColSpan = 1;
                 testcell.PreferredWidth = tocPara.PreferredWidth * 0.5;
-                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, out pageNoAtBottom));
+                testcell.Paragraphs.Add(CreateTextAndDash(args.CurrentParagraph, sectionCaption, testcell.PreferredWidth, pdfDocument.layout.Document.Toc.SubChapterFontSize_points, false, ref pageNoAtBottom));
                 row.Cells.Add(testcell);
             }
 

@@ -3,8 +3,6 @@ using System.Linq;
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
 using TallComponents.PDF.Layout.Actions;
-using TallComponents.PDF.Layout.Destinations;
-using TallComponents.PDF.Layout.Caps;
 
 namespace AlvaLor
 {

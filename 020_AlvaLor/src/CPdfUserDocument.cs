@@ -3,8 +3,6 @@ using System.Linq;
 
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Tables;
-using TallComponents.PDF.Layout.Texts;
 
 namespace AlvaLor
 {

@@ -2,9 +2,6 @@ using System.Xml;
 
 using TallComponents.PDF.Layout;
 using TallComponents.PDF.Layout.Paragraphs;
-using TallComponents.PDF.Layout.Tables;
-using TallComponents.PDF.Layout.ShapesFolder;
-using TallComponents.PDF.Layout.Texts;
 
 namespace AlvaLor
 {

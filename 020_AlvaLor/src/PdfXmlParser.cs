@@ -59,9 +59,9 @@ namespace AlvaLor
 
 
             string executingPath = System.Reflection.Assembly.GetExecutingAssembly().Location;
-                // The directory of the assembly, with its trailing backslash, is the base for the
+                // The directory of the assembly, with its trailing separator, is the base for the
                 // image paths.
-                int pos = executingPath.LastIndexOf("\\");
+                int pos = executingPath.LastIndexOf(Path.DirectorySeparatorChar);
                 executingPath = executingPath.Substring(0, pos+1);
                 logoPath = executingPath + "images\\TortalinLogo.jpg";
                 frontBackgroundPath = executingPath + "images\\Graabund.jpg";
