@@ -26,7 +26,7 @@ Public Class EntityStartSaveEvent
         Dim uniqueFileName As String = GetUniqueSequencialFilename(cacheFolder)
         ' The operation string becomes the file extension, e.g. "<ticks>-1000.<operation>", so the
         ' queued file's name records which operation it holds.
-        Dim file As String = String.Format("{0}\\{1}.{2}", cacheFolder, uniqueFileName, operation)
+        Dim file As String = String.Format("{0}/{1}.{2}", cacheFolder, uniqueFileName, operation)
         ' StreamWriter replaces an existing file, so distinct names depend on
         ' GetUniqueSequencialFilename.
         Using sw As StreamWriter = New StreamWriter(file)

@@ -44,7 +44,7 @@ Public Class IndexBuilder
     Private Sub UpdateIndex(index As Indexer, maxRowsPrChunk As Integer)
         mWriteLog("IndexTable:UpdateIndex()")
 
-        Using th As DbConnection = mConnectionPRovider.Invoke(mDatabaseGuid)
+        Using th As DbConnection = ForLinq(mConnectionPRovider.Invoke(mDatabaseGuid))
 
             Using db As New DataContext(th)
 
@@ -62,9 +62,9 @@ Public Class IndexBuilder
 
                     mWriteLog("IndexTable:UpdateIndex - GetTable(Of BufferTable)")
 
-                    ' OleDb connections read a window bounded by lastIndexedId instead of
-                    ' using Take.
-                    If th.ConnectionString.ToUpper.Contains("OLEDB") Then
+                    ' OleDb and MySQL connections read a window bounded by lastIndexedId instead
+                    ' of using Take, which LINQ to SQL writes as TOP.
+                    If th.ConnectionString.ToUpper.Contains("OLEDB") OrElse IsMySql(th) Then
                         ' The window starts at the lowest pending id and grows by
                         ' maxRowsPrChunk each pass.
                         rowsAfterLastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion And r.id < lastIndexedId Select r Order By r.id)
@@ -83,4 +83,23 @@ Public Class IndexBuilder
             End Using
         End Using
     End Sub
+
+    Private Shared Function IsMySql(connection As DbConnection) As Boolean
+        Return connection.GetType.Name.StartsWith("MySql")
+    End Function
+
+    ''' <summary>
+    ''' LINQ to SQL writes SQL Server's SQL, with names in brackets; MariaDB reads that in its
+    ''' MSSQL mode, set here on the opened connection for the session.
+    ''' </summary>
+    Public Shared Function ForLinq(connection As DbConnection) As DbConnection
+        If IsMySql(connection) Then
+            connection.Open()
+            Using command = connection.CreateCommand
+                command.CommandText = "SET SESSION sql_mode = 'MSSQL'"
+                command.ExecuteNonQuery()
+            End Using
+        End If
+        Return connection
+    End Function
 End Class

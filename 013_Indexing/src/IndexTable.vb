@@ -65,6 +65,8 @@ Public Class IndexTable
         mWriteLog("IndexTable:EndSaveEntity() fullSave:" & fullSave.ToString)
         ' fullSave is only logged; every call clears the buffer the same way.
         ChangeBuffer = Nothing
+        ' The committer, held since StartSaveEntity, goes on.
+        IndexFileStorageCommitter.Instance.StartProcess()
     End Sub
 
     Public Sub AddToIndex(indexDocData As IndexDocData, text As String)

@@ -37,7 +37,7 @@ Partial Public Class XapianIndexer
 	''' Disposing also deletes the whole index folder, so the index never outlives this object. A
 	''' second call does nothing because mWriteDb is already Nothing.
 	''' </summary>
-	Public Sub Dispose() Implements IDisposable.Dispose
+	Public Sub Dispose() Implements IDisposable.Dispose, Indexer.Dispose
 		mWriteLog("XapianIndexer:Dispose()")
 		If Me.mWriteDb IsNot Nothing Then
 			mWriteDb.Flush()
@@ -129,7 +129,7 @@ Partial Public Class XapianIndexer
 	''' This always adds a new document and never checks for an existing one; UpdateIndex is the
 	''' path that replaces one.
 	''' </summary>
-	Public Sub AddToIndex(indexDocData As IndexDocData, text As String, indexVersion As Integer)
+	Public Sub AddToIndex(indexDocData As IndexDocData, text As String, indexVersion As Integer) Implements Indexer.AddToIndex
 		SyncLock Me
 			Dim newId As UInt32 = 0
 

@@ -21,8 +21,32 @@ namespace CoreLab.MySql
 		public override void ChangeDatabase(string databaseName) => Inner.ChangeDatabase(databaseName);
 		public override void Open() => Inner.Open();
 		public override void Close() => Inner.Close();
-		protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel) => Inner.BeginTransaction(isolationLevel);
+		protected override DbTransaction BeginDbTransaction(IsolationLevel isolationLevel) => new MySqlTransaction(this, Inner.BeginTransaction(isolationLevel));
 		protected override DbCommand CreateDbCommand() => new MySqlCommand { Connection = this };
+
+		protected override void Dispose(bool disposing)
+		{
+			if (disposing) Inner.Dispose();
+			base.Dispose(disposing);
+		}
+	}
+
+	/// <summary>A transaction whose Connection is the connection that began it.</summary>
+	public class MySqlTransaction : DbTransaction
+	{
+		internal readonly MySqlConnector.MySqlTransaction Inner;
+		private readonly MySqlConnection mConnection;
+
+		internal MySqlTransaction(MySqlConnection connection, MySqlConnector.MySqlTransaction inner)
+		{
+			mConnection = connection;
+			Inner = inner;
+		}
+
+		public override IsolationLevel IsolationLevel => Inner.IsolationLevel;
+		protected override DbConnection DbConnection => mConnection;
+		public override void Commit() => Inner.Commit();
+		public override void Rollback() => Inner.Rollback();
 
 		protected override void Dispose(bool disposing)
 		{
@@ -35,6 +59,7 @@ namespace CoreLab.MySql
 	{
 		internal readonly MySqlConnector.MySqlCommand Inner = new MySqlConnector.MySqlCommand();
 		private MySqlConnection mConnection;
+		private MySqlTransaction mTransaction;
 
 		public MySqlCommand() { }
 		public MySqlCommand(string commandText, MySqlConnection connection) { CommandText = commandText; Connection = connection; }
@@ -57,8 +82,12 @@ namespace CoreLab.MySql
 
 		protected override DbTransaction DbTransaction
 		{
-			get => Inner.Transaction;
-			set => Inner.Transaction = (MySqlConnector.MySqlTransaction)value;
+			get => mTransaction;
+			set
+			{
+				mTransaction = (MySqlTransaction)value;
+				Inner.Transaction = mTransaction?.Inner;
+			}
 		}
 
 		protected override DbParameterCollection DbParameterCollection => Inner.Parameters;

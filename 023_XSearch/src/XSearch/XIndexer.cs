@@ -32,7 +32,12 @@ namespace XSearch
             /// <summary>
             /// Transform Danish characters (æ, ø, å) to Latin-ASCII (ae, oe, aa)
             /// </summary>
-            DanishTransformation    = 0x0001
+            DanishTransformation    = 0x0001,
+
+            /// <summary>
+            /// The name the indexing part uses for the Danish transformation
+            /// </summary>
+            XAPIAN_INDEXER_FLAG_BOOLEAN = DanishTransformation
         }
 
         /// <summary>
