@@ -398,6 +398,8 @@ Partial Public Class EntityServices
 
                         '/////////// Build filter condition end ///////////
 
+                    Else
+                        rsInitial = SearchEntities2(strApplication, strDatabaseGUID, strProjectGUID, strUserLogon, strUserPassword, strName, strSFB, strLanguageCode, strEntityType, vPropSearch, strSortPropertyTagCode, dwCurrPage, dwRecordCount, dwPageSize, fDescendingSort, strWorkGUID, fPublicCall)
                     End If
 
                     If dwCurrPage > 1 Then

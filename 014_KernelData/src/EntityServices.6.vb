@@ -124,7 +124,7 @@ Partial Public Class EntityServices
                     Else
                         If Len(strSortPropertyTagCode) = 0 Then strSortPropertyTagCode = "PROP_NAME"
 
-                        For lNdx = LBound(vPropSearch) To UBound(vPropSearch)
+                        For lNdx = 1 To UBound(vPropSearch)
                             Dim strTagCode As String = Replace(vPropSearch(lNdx)(2), "'", "''")
                             strSearchFor = strSearchFor & "'" & strTagCode & "',"
                             If InStr(objData.ConnectionString, "Jet") Then

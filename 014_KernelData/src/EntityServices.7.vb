@@ -126,10 +126,10 @@ Partial Public Class EntityServices
                     ' Construct tag/value list
                     ' ************************
 
-                    For k = LBound(vPropSearch) To UBound(vPropSearch)
-                        ' Each criterion is indexed as (1) the value, (2) the property tag code,
-                        ' (3) the comparison code and (4) a further argument passed to
-                        ' p_WrapValue. The tag list gets a trailing comma, which is trimmed after
+                    For k = 1 To UBound(vPropSearch)
+                        ' Each criterion is indexed as (1) the field type, (2) the property tag
+                        ' code, (3) the comparison code and (4) the value; p_WrapValue takes (1),
+                        ' (3) and (4). The tag list gets a trailing comma, which is trimmed after
                         ' the loop.
                         strPropertyTagsSelect = strPropertyTagsSelect & "'" & Replace(CStr(vPropSearch(k)(2)), "'", "''") & "',"
                         strPropertyString = strPropertyString & "OR (" & _
@@ -169,9 +169,8 @@ Partial Public Class EntityServices
                     strPropertyString = Mid(strPropertyString, 3)
                     strPropertyTagsSelect = Left(strPropertyTagsSelect, Len(strPropertyTagsSelect) - 1)
 
-                    ' i holds the upper bound, not the element count. For a zero-based array of
-                    ' three criteria it is 2. It is compared with the per-entity match count in
-                    ' the HAVING clause below.
+                    ' The array is 1-based, so its upper bound is the number of criteria. It is
+                    ' compared with the per-entity match count in the HAVING clause below.
                     i = UBound(vPropSearch)
 
                     strSql = "SELECT E.EntityGUID, E.EntityType, E.StatusType, E.CreatedDate, U1.UserFullname AS CreatedByUser, " & _

@@ -78,13 +78,13 @@ Public Class KernelDataTests
     End Function
 
     ''' <summary>A new project, then a work in it with a chapter below it; returns the work's GUID.</summary>
-    Private Function SaveWork(projectGUID As String, name As String) As String
+    Private Function SaveWork(projectGUID As String, name As String, Optional extra1 As String = "Ekstra") As String
         mEntities.SaveRootEntity(KernelDataDatabase.App, mDb.DatabaseGUID, KernelDataDatabase.Logon, KernelDataDatabase.Password, "DK", "DATABASE",
             Package(projectGUID, "ET_PROJECT", New Object() {Nothing, Prop("PROP_NAME", "FT_TEXT", "Projekt", "Projekt")}, DBNull.Value, DBNull.Value), False)
         Dim workGUID = NewGuid(), chapterGUID = NewGuid()
         Dim chapter = Package(chapterGUID, "ET_CHAPTER", New Object() {Nothing, Prop("PROP_CHAPTERTEXT", "FT_TEXTBLOB", "<p>Tekst</p>", "1")}, DBNull.Value, DBNull.Value)
         Dim work = Package(workGUID, "ET_WORK",
-            New Object() {Nothing, Prop("PROP_NAME", "FT_TEXT", name, name), Prop("PROP_DESCRIPTION", "FT_TEXT", "Beskrivelse", "Beskrivelse"), Prop("PROP_SFBREVISIONNO", "FT_LONG", 7, "007")},
+            New Object() {Nothing, Prop("PROP_NAME", "FT_TEXT", name, name), Prop("PROP_DESCRIPTION", "FT_TEXT", "Beskrivelse", "Beskrivelse"), Prop("PROP_SFBREVISIONNO", "FT_LONG", 7, "007"), Prop("PROP_EXTRA1", "FT_TEXT", extra1, extra1)},
             New Object() {Nothing, New Object() {Nothing, NewGuid(), DBNull.Value, workGUID, chapterGUID, "RL_DOCCHAPTER", 1}},
             New Object() {Nothing, chapter})
         Dim root As New IndexDocData(projectGUID, workGUID, "ET_WORK", "STATUS_OK", name, "", "", "", "", "", "", "ET_WORK", workGUID, "", "Projekt")
@@ -170,6 +170,28 @@ Public Class KernelDataTests
 
         mEntities.DeleteEntity(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID)
         Using found = SearchByName(projectGUID, "dækning")
+            Assert.False(found.Read())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchFindsTheEntityByAPropertyValue()
+        ' The property type row Velvotro's database upgrade adds.
+        Using conn As DbConnection = GetConnection(KernelDataDatabase.App, mDb.DatabaseGUID)
+            ExecuteSQL(conn, "INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_EXTRA1',202)", False)
+        End Using
+        Dim projectGUID = NewGuid()
+        Dim workGUID = SaveWork(projectGUID, "Facade", "Sag-4711")
+        ' As Velvotro's Query passes Properties.GetCompareData: 1-based, each (field type, tag, comparison, value).
+        Dim search = Function(value As String) mEntities.SearchEntities3(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, KernelDataDatabase.Logon, KernelDataDatabase.Password, "", "", "DK", "ET_WORK",
+            New Object() {Nothing, New Object() {Nothing, "FT_TEXT", "PROP_EXTRA1", "CP_EQUAL", value}}, "PROP_NAME", 1, 0, 0, False, "", Nothing, False)
+
+        Using found = search("Sag-4711")
+            Assert.True(found.Read())
+            Assert.Equal(workGUID, found("EntityGUID"))
+            Assert.False(found.Read())
+        End Using
+        Using found = search("Sag-0000")
             Assert.False(found.Read())
         End Using
     End Sub
