@@ -154,6 +154,10 @@ Public Class DatabaseServices
         usDeleted = -1
         usNew = 0
         usUpdated = 1
+        ' The names Velvotro's Users uses.
+        unknown = usDeleted
+        add = usNew
+        update = usUpdated
     End Enum
 
     <Serializable()> _
@@ -619,6 +623,12 @@ Public Class DatabaseServices
         sstEntityPropertyTypes
         sstLanguages
         sstInfoList
+        ' The names Velvotro's Database uses.
+        structRegistryNodes = sstRegistry
+        structPropertyTypes = sstPropertyTypes
+        structEntityTypes = sstEntityPropertyTypes
+        structLanguages = sstLanguages
+        structRegTreeInfo = sstInfoList
     End Enum
 
     Public Function ReadStaticData(ByVal strApplication As String, ByVal strDatabaseGUID As String, ByVal strUserName As String, ByVal strLogon As String, ByVal dwStaticStructType As enmStaticStructType, Optional ByVal fPublicCall As Boolean = False) As System.Data.Common.DbDataReader
@@ -669,6 +679,9 @@ Public Class DatabaseServices
     Public Enum enmStaticStructLanguageType
         sslPropertyTypes
         sslRegistry
+        ' The names Velvotro's Language uses.
+        Properties = sslPropertyTypes
+        Nodes = sslRegistry
     End Enum
 
     Public Function ReadStaticDataLanguage(ByVal strApplication As String, ByVal strDatabaseGUID As String, ByVal strUserName As String, ByVal strLogon As String, ByVal dwStaticStructLanguageType As enmStaticStructLanguageType, Optional ByVal strLanguageCode As String = "", Optional ByVal fPublicCall As Boolean = False) As System.Data.Common.DbDataReader

@@ -173,7 +173,7 @@ Public Class BuildingPart
     ''' created and named after the building part, so callers always get at least one. Other
     ''' roles are returned as they are, possibly empty.
     ''' </summary>
-    Private Default Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Item
+    Private Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Dim Temp As Links
             Dim mychild As Link

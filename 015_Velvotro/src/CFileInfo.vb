@@ -214,7 +214,7 @@ Imports Microsoft.VisualBasic.Compatibility
     End Property
     Private ReadOnly Property INode_DefaultAction() As Integer Implements INode.DefaultAction
         Get
-            INode_DefaultAction = modHandler.CommandCodes.cDefaultActionOpen
+            INode_DefaultAction = Enums.enmVelvotroFunctions.lfOpen
         End Get
     End Property
     ''' <summary>
@@ -239,7 +239,7 @@ Imports Microsoft.VisualBasic.Compatibility
     ''' <summary>
     ''' The getter has no body, so it returns Nothing for every role.
     ''' </summary>
-    Private ReadOnly Property INode_RelatedNodes(Optional ByVal strRole As String = "") As INodes Implements INode.RelatedNodes
+    Private ReadOnly Property INode_RelatedNodes(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
         End Get
     End Property

@@ -134,7 +134,7 @@ Public Class Chapter
         End Get
     End Property
 
-    Private Default Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Item
+    Private Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return mEntity.Children(strRoleKey)
         End Get

@@ -121,7 +121,7 @@ Imports System.Runtime.InteropServices
             objHoldParentLink = Nothing
             ' The blob-data flag is on only while the links are loaded.
             refParent.BaseEntity.x_InitWithBlobData = True
-            objLinks = refParent.Links("ALL")
+            objLinks = refParent.Children("ALL")
             refParent.BaseEntity.x_InitWithBlobData = False
             ' At the top level, new links have no parent link: the GUID is empty and objClonedLink
             ' is Nothing.

@@ -12,7 +12,6 @@ Public Class Company
     ' IEntity.Entity  15-04-1999 23:45
     ' Description : Reference to entire entity
     '******************************************************************
-    Private WithEvents mEntity As Entity
 
 
     ''' <summary>
@@ -179,7 +178,7 @@ Public Class Company
     '******************************************************************
     ' IEntity.Item  22-04-1999 10:00
     '******************************************************************
-    Private Default Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Item
+    Private Overloads ReadOnly Property SubEntity(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return mEntity.Children(strRoleKey)
         End Get

@@ -1,7 +1,6 @@
 Option Strict Off
 Imports Velvotro.Enums
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
   Inherits IEntityBase
   Implements NodeLib.INode, IEntity

@@ -1,4 +1,3 @@
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode, IEntity

@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
 	Inherits IEntityBase
 	Implements NodeLib.INode, IEntity

@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 
-<ProgId("Database_NET.Database")> Partial Public Class Database
+Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode
     Implements IEntity
@@ -151,22 +151,11 @@ Imports System.Runtime.InteropServices
     End Sub
 
     ''' <summary>
-    ''' Returns the Windows temp folder, always ending in a backslash, or just "\" when the call
-    ''' returns nothing.
+    ''' Returns the temp folder, always ending in a backslash, or just "\" when there is none.
     ''' </summary>
     Public Function GetTempPath() As String
-        Dim lpBuffer As String
         Dim rVal As String
-        Dim nSize As Short
-        lpBuffer = ""
-        ' The first call passes a zero-length buffer to get the needed size, which includes the
-        ' terminating null. The second call fills a buffer of that size.
-        nSize = CShort(GetTempPathA(0, lpBuffer))
-        rVal = Space(nSize)
-        Call GetTempPathA(nSize, rVal)
-        ' Drops the null terminator. For C:\Temp\ the first call gives 9, and this keeps 8
-        ' characters.
-        rVal = Left(rVal, nSize - 1)
+        rVal = IO.Path.GetTempPath()
         If (Len(rVal)) Then
             ' Callers append a file name directly, so a missing trailing backslash is added.
             If Right(rVal, 1) <> "\" Then

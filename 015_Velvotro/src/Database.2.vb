@@ -6,7 +6,6 @@ Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports NodeLib
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements INode

@@ -14,7 +14,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.IO.File
 Imports System.Xml
 
-<ProgId("Database_NET.Database")> _
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode
@@ -33,7 +32,7 @@ Partial Public Class Database
         With Entity_Location
             ' The message is reported before any SQL runs, so it names the step that is in
             ' progress.
-            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.840", NodeLib.Enums.enmMessageType.Information, Nothing)
+            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.840", Enums.enmMessageType.Information, Nothing)
 
             ' alter RegistryLanguage table - add NodeDescription column to table 
             .RunSQL(Me, "alter table RegistryLanguage add NodeDescription varchar(250) null")
@@ -116,7 +115,7 @@ Partial Public Class Database
     Private Sub UpgradeTo10100850()
 
         With Entity_Location
-            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.850", NodeLib.Enums.enmMessageType.Information, Nothing)
+            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.850", Enums.enmMessageType.Information, Nothing)
 
             '' External properties
             '' Insert new PropertyTypes (9 pcs)
@@ -209,7 +208,7 @@ Partial Public Class Database
     Private Sub UpgradeTo10100860()
 
         With Entity_Location
-            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.860", NodeLib.Enums.enmMessageType.Information, Nothing)
+            Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.860", Enums.enmMessageType.Information, Nothing)
 
             ' Update default value for PropertTypes
             .RunSQL(Me, "Update PropertyTypeLanguage Set PropertyDefaultValue = Null WHERE (PropertyTagCode = 'PROP_PROJECTDATE') AND (LanguageCode = 'DK')")

@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Imports VB = Microsoft.VisualBasic
 Imports System.Runtime.InteropServices
 
-<ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements IEntity

@@ -3,7 +3,6 @@ Option Explicit On
 Imports System.Data.SqlClient
 Imports ADOX
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits Velvotro.IEntityBase
     Implements NodeLib.INode

@@ -6,7 +6,6 @@ Imports KernelData
 Imports System.Data.Odbc
 Imports System.Data.Common
 
-<ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements INode

@@ -4,11 +4,9 @@ Option Explicit On
 Imports System
 Imports NodeLib
 Imports System.Security.Cryptography
-Imports Interop.Scripting
 Imports System.Data.OleDb
 
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode

@@ -4,7 +4,6 @@ Imports System.Transactions
 Imports System.Runtime.InteropServices
 Imports Constants = Velvotro.Constants
 Imports NodeLib
-<ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode, IEntity

@@ -4,7 +4,7 @@ Option Explicit On
 Imports NodeLib
 Imports KernelData
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")> Partial Public Class Database
+Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode, IEntity
 
@@ -19,7 +19,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
             ' Registry rows come before their RegistryLanguage texts, because the texts are keyed
             ' by NodeKey. NodeSortOrder 38 and 39 place the two new entity types under
@@ -109,7 +109,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
             ' Each part of this step is checked on its own: the property type, the ET_PROJECT link
             ' and the ET_FOLDER link. A database that already has some of them gets only the rest.
@@ -151,7 +151,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
             ' Only the DK text is checked here. This covers databases where PROP_BUILDINGCASE
             ' already existed, so step 306006 skipped its text.
@@ -181,7 +181,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
             ' Delete indextable
             If (Not Entity_Location.IsEmpty(Me, "indextable")) Then
@@ -212,7 +212,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
             ' Unlike PROP_BUILDINGCASE in step 306006, these inserts have no existence check.
             ' PropertyHidden 0 leaves the property visible, under PCAT_REFERENCES, with data type
@@ -245,7 +245,7 @@ Imports KernelData
         Dim bProgressBar As Boolean = True
 
         'Begin transaction
-        Using sqlTrans As New KernelData.TransactionScope(Me, Entity_Location)
+        Using sqlTrans As New TransactionScope(Me, Entity_Location)
 
 
             ' The new status sits under REG_STATUS with NodeSortOrder 16. Its DK text follows and

@@ -16,7 +16,7 @@ Partial Public Class Database
     ' Database class handles security etc.
     '
     ' Internal entities
-    Private mProjects As Projects
+    Private mProjects As Entities
     Private WithEvents refConnEvent As System.Data.Common.DbConnection
 
     ' Project management
@@ -30,7 +30,7 @@ Partial Public Class Database
     Public Event OnConnection(ByVal fConnected As Boolean)
 
 
-    Protected Overrides Property mEntity() As Entity
+    Protected Shadows Property mEntity() As Entity
         Get
             Return MyBase.mEntity
         End Get
@@ -102,17 +102,17 @@ Partial Public Class Database
             ' not raise change notifications.
             .BaseEntity().x_DisableEvents()
             Select Case ProjectType
-                Case enmProjectType.ptyProductBank
-                    .Properties("PROP_PROJECTYPE").Value = RegistryNodes("PT_PRODUCTBANK")
+                Case enmProjectType.Production
+                    .Properties.Item("PROP_PROJECTYPE").Value = RegistryNodes("PT_PRODUCTBANK")
                 Case Else
-                    .Properties("PROP_PROJECTYPE").Value = RegistryNodes("PT_PROJECT")
-                    .Properties("PROP_PNGORG").Value = refProjectEntity.DataBase.Entity_Properties("PROP_PNGORG").Value
-                    .Properties("PROP_PNGORGTHUMB").Value = refProjectEntity.DataBase.Entity_Properties("PROP_PNGORGTHUMB").Value
-                    .Properties("PROP_NAME").Value = refProjectEntity.DataBase.RegistryNodes("PT_PROJECT").NodeName
+                    .Properties.Item("PROP_PROJECTYPE").Value = RegistryNodes("PT_PROJECT")
+                    .Properties.Item("PROP_PNGORG").Value = refProjectEntity.DataBase.Entity_Properties.Item("PROP_PNGORG").Value
+                    .Properties.Item("PROP_PNGORGTHUMB").Value = refProjectEntity.DataBase.Entity_Properties.Item("PROP_PNGORGTHUMB").Value
+                    .Properties.Item("PROP_NAME").Value = refProjectEntity.DataBase.RegistryNodes("PT_PROJECT").NodeName
             End Select
             ' This runs for both project types. In the Case Else branch it replaces the name set
             ' just above with the project type's text.
-            .Properties("PROP_NAME").Value = .Properties("PROP_PROJECTYPE").ValueText
+            .Properties.Item("PROP_NAME").Value = .Properties.Item("PROP_PROJECTYPE").ValueText
             .BaseEntity().x_EnableEvents()
         End With
         '
@@ -218,7 +218,7 @@ Partial Public Class Database
             If Connected Then
                 ' Appending "" turns a null property value into an empty string. While
                 ' disconnected, the last cached or initial name is returned.
-                m.Name = mEntity.Properties("PROP_NAME").Value & ""
+                m.Name = mEntity.Properties.Item("PROP_NAME").Value & ""
             End If
             Return m.Name
         End Get
@@ -332,17 +332,17 @@ Partial Public Class Database
     Public ReadOnly Property Projects() As Entities
         Get
             ' read collection of projects
-            If m.mProjects Is Nothing Then
+            If mProjects Is Nothing Then
                 ' Each project is loaded in preview mode. If p_ReadProjects leaves the list
                 ' Nothing, the next call tries again.
                 p_ReadProjects(False)
-                If Not m.mProjects Is Nothing Then
-                    For Each refProjectEntity As IEntity In m.mProjects
+                If Not mProjects Is Nothing Then
+                    For Each refProjectEntity As IEntity In mProjects
                         refProjectEntity.PreviewMode = True
                     Next
                 End If
             End If
-            Projects = CType(m.mProjects, Entities)
+            Projects = CType(mProjects, Entities)
         End Get
     End Property
     '
@@ -597,7 +597,7 @@ Partial Public Class Database
     End Property
     ' INode - Model management to be used for a tree view control representation of the database.
     ' Property (NODENAME) serialization, type of node
-    Private ReadOnly Property INode_NodeName(Optional ByVal UseLongName As Boolean = False) As String Implements INode.NodeName
+    Private ReadOnly Property INode_NodeName(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Name
         '-------------------------------------------------------------------------------------------------------------
         ' Procedure that returns the name of the database
         '-------------------------------------------------------------------------------------------------------------
@@ -686,16 +686,16 @@ Partial Public Class Database
     End Sub
     Private Function DatabaseVersion() As String
         ' The result is "major.minor.revision" while connected, and Nothing otherwise.
-        If Connected Then Return mEntity.Properties("PROP_VER_MAJOR").Value & "." & mEntity.Properties("PROP_VER_MINOR").Value & "." & mEntity.Properties("PROP_VER_REVISION").Value
+        If Connected Then Return mEntity.Properties.Item("PROP_VER_MAJOR").Value & "." & mEntity.Properties.Item("PROP_VER_MINOR").Value & "." & mEntity.Properties.Item("PROP_VER_REVISION").Value
     End Function
     Private Function DatabaseVersionNumber() As Integer
         ' The same format is used in CurrentVersionNumber, so the two numbers can be compared.
         ' "00" and "000" pad minor and revision, so minor 2 and revision 7 become "02" and "007".
         ' The function returns -1 when not connected.
         If Connected Then Return CInt( _
-                    VB6.Format(mEntity.Properties("PROP_VER_MAJOR").Value, "100") & _
-                    VB6.Format(mEntity.Properties("PROP_VER_MINOR").Value, "00") & _
-                    VB6.Format(mEntity.Properties("PROP_VER_REVISION").Value, "000") _
+                    VB6.Format(mEntity.Properties.Item("PROP_VER_MAJOR").Value, "100") & _
+                    VB6.Format(mEntity.Properties.Item("PROP_VER_MINOR").Value, "00") & _
+                    VB6.Format(mEntity.Properties.Item("PROP_VER_REVISION").Value, "000") _
                     )
         Return -1
     End Function

@@ -7,7 +7,6 @@ Imports System.Threading.Thread
 Imports NodeLib
 Imports System.Runtime.InteropServices
 
-<ProgId("Database_NET.Database")> _
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode, IEntity
@@ -28,10 +27,10 @@ Partial Public Class Database
             ' Concatenating with "" turns a null field into an empty string, so these properties
             ' never end up Nothing. CInt below has no such guard, and a null security level raises
             ' into the Catch.
-            UserGUID = reader.Item("UserGUID") & ""
+            m.UserGUID = reader.Item("UserGUID") & ""
             UserStamp = reader.Item("UserGuarantyStamp") & ""
             UserFullname = reader.Item("UserFullname") & ""
-            UserSecurityLevel = CInt(reader.Item("UserSecurityLevel"))
+            m.UserSecurityLevel = CInt(reader.Item("UserSecurityLevel"))
             reader.Close()
 
             WriteLog("Logging into database " & UserFullname)
@@ -49,7 +48,7 @@ Partial Public Class Database
             Dim refTempEntity As IEntity = Me
 
             ' Set before the database row is read and the location reference is taken below.
-            Connected = True
+            m.Connected = True
 
             mEntity.PreviewMode = True
 
@@ -64,7 +63,7 @@ Partial Public Class Database
             Connect = Connected
 
 
-            RaiseEvent OnConnection()
+            RaiseEvent OnConnection(True)
 
             Desktop.x_ProcessEnd(True)
 
@@ -78,7 +77,7 @@ Partial Public Class Database
             ' exception still reaches the caller, so Connect never returns False.
             Call ERR_ENDPROCESS(e, "Database::Connect")
 
-            Connected = False
+            m.Connected = False
             Desktop.RedrawItem_Renamed(Me, True, True, True, True, True, "")
 
             Desktop.x_ProcessEnd(False)
@@ -102,7 +101,7 @@ Partial Public Class Database
 
             If Not Cancel Then
 
-                MACRO_CLEARQUERIES(QueryObjects)
+                MACRO_CLEARQUERIES(m.QueryObjects)
 
                 Dim refEntity As IEntity
 
@@ -128,11 +127,11 @@ Partial Public Class Database
                 Entity_Location.x_Release()
 
                 'Databasen ikke connected, derfor listes de øvrige databaser:
-                Connected = False
+                m.Connected = False
 
                 ' A database without a location is shown by redrawing My Computer instead of this
                 ' node.
-                If mLocation Is Nothing Then
+                If m.mLocation Is Nothing Then
                     Desktop.RedrawItem_Renamed(Desktop.MyComputer(), False, False, False, False, True, "")
                 Else
                     Desktop.RedrawItem_Renamed(Me, True, True, True, True, True, "")
@@ -168,12 +167,12 @@ Partial Public Class Database
     End Function
 
     Public Function AddLanguage(ByVal refLanguage As Velvotro.Language) As Boolean
-        If mLanguages Is Nothing Then p_ReadStaticData()
+        If m.mLanguages Is Nothing Then p_ReadStaticData()
     End Function
 
 
     Public Function DeleteLanguage(ByVal refLanguage As Velvotro.Language) As Boolean
-        If mLanguages Is Nothing Then p_ReadStaticData()
+        If m.mLanguages Is Nothing Then p_ReadStaticData()
     End Function
 
 
@@ -193,12 +192,12 @@ Partial Public Class Database
 
 
     Friend Function x_AddRef(ByVal refProject As Project) As Boolean
-        RefCount = RefCount + 1
+        m.RefCount = m.RefCount + 1
     End Function
 
 
     Friend Function x_Release() As Boolean
-        RefCount = RefCount - 1
+        m.RefCount = m.RefCount - 1
     End Function
 
 
@@ -216,36 +215,36 @@ Partial Public Class Database
             Desktop.x_ProcessMessage(My.Resources.RES_READING_STATIC, Enums.enmMessageType.msgStatus, Nothing)
             Desktop.x_ProcessPercent(10)
             reader = Entity_Location.ReadStaticData(Me, KernelData.DatabaseServices.enmStaticStructType.structLanguages)
-            mLanguages = New Languages
-            Call mLanguages.x_PopulateFromRecordset(reader, Me)
+            m.mLanguages = New Languages
+            Call m.mLanguages.x_PopulateFromRecordset(reader, Me)
             ' Default and current language are reset because they refer to the language collection
             ' that was just replaced.
-            Me.DefaultLanguage = Nothing
+            m.DefaultLanguage = Nothing
             Me.CurrentLanguage = Nothing
 
             Desktop.x_ProcessMessage(My.Resources.RES_READING_REGISTER, Enums.enmMessageType.msgStatus, Nothing)
             Desktop.x_ProcessPercent(20)
             reader = Entity_Location.ReadStaticData(Me, KernelData.DatabaseServices.enmStaticStructType.structRegistryNodes)
-            RegistryNodes_Renamed = New RegistryNodes
-            Call RegistryNodes_Renamed.x_PopulateFromRecordset(reader, Me)
+            m.RegistryNodes_Renamed = New RegistryNodes
+            Call m.RegistryNodes_Renamed.x_PopulateFromRecordset(reader, Me)
 
             Desktop.x_ProcessMessage(My.Resources.RES_READING_PROPERTYTYPES, Enums.enmMessageType.msgStatus, Nothing)
             Desktop.x_ProcessPercent(50)
             reader = Entity_Location.ReadStaticData(Me, KernelData.DatabaseServices.enmStaticStructType.structPropertyTypes)
-            mPropertyTypes = New PropertyTypes
-            Call mPropertyTypes.x_PopulateFromRecordset(reader, Me)
+            m.mPropertyTypes = New PropertyTypes
+            Call m.mPropertyTypes.x_PopulateFromRecordset(reader, Me)
 
             Desktop.x_ProcessMessage(My.Resources.RES_READING_PROPERTIES, Enums.enmMessageType.msgStatus, Nothing)
             Desktop.x_ProcessPercent(70)
             reader = Entity_Location.ReadStaticData(Me, KernelData.DatabaseServices.enmStaticStructType.structEntityTypes)
-            mEntityTypes = New EntityTypes
-            Call mEntityTypes.x_PopulateFromRecordset(reader, Me)
+            m.mEntityTypes = New EntityTypes
+            Call m.mEntityTypes.x_PopulateFromRecordset(reader, Me)
 
             Desktop.x_ProcessMessage(My.Resources.RES_READING_REGISTERINFO, Enums.enmMessageType.msgStatus, Nothing)
             Desktop.x_ProcessPercent(90)
             reader = Entity_Location.ReadStaticData(Me, KernelData.DatabaseServices.enmStaticStructType.structRegTreeInfo)
             While reader.Read
-                Call RegistryNodes_Renamed(reader.Item("NodeKey")).x_AddInfo(RegistryNodes_Renamed(reader.Item("TypeKey")), RegistryNodes_Renamed(reader.Item("ValueKey")), reader.Item("InfoExtraData"))
+                Call m.RegistryNodes_Renamed(reader.Item("NodeKey")).x_AddInfo(m.RegistryNodes_Renamed(reader.Item("TypeKey")), m.RegistryNodes_Renamed(reader.Item("ValueKey")), reader.Item("InfoExtraData"))
             End While
             reader.Close()
 
@@ -343,19 +342,19 @@ Partial Public Class Database
 #Region "(Private) Methods"
 
     Private Sub p_ResetDatabase()
-        Connected = False
+        m.Connected = False
         p_ClearRegisters()
 
     End Sub
 
     Private Sub p_ClearRegisters()
-        Users_Renamed = Nothing
+        m.Users_Renamed = Nothing
         mProjects = Nothing
-        DefaultLanguage = Nothing
-        RegistryNodes_Renamed = Nothing
-        mPropertyTypes = Nothing
-        mLanguages = Nothing
-        mEntityTypes = Nothing
+        m.DefaultLanguage = Nothing
+        m.RegistryNodes_Renamed = Nothing
+        m.mPropertyTypes = Nothing
+        m.mLanguages = Nothing
+        m.mEntityTypes = Nothing
         CurrentLanguage = Nothing
     End Sub
 
@@ -390,7 +389,7 @@ Partial Public Class Database
         mEntity.Save()
         ' The name is taken from PROP_NAME only after the save. The registry description under
         ' Databases\<DatabaseGUID> is then kept equal to the saved name.
-        Me.Name = CStr(Entity_Properties.Item("PROP_NAME").Value)
+        m.Name = CStr(Entity_Properties.Item("PROP_NAME").Value)
 
         Dim reg As New KernelData.RegistryServices
         reg.SaveOption(Desktop.Settings.ApplicationName, "Description", Me.Name, True, "Databases\" & Me.DatabaseGUID, False)
@@ -398,16 +397,16 @@ Partial Public Class Database
     End Function
 
     Private Sub IQueryObject_DeleteQuery(ByVal strKey As String)
-        Dim refQuery As Query = QueryObjects.Item(strKey)
+        Dim refQuery As Query = m.QueryObjects.Item(strKey)
         ' An unknown key is ignored.
         If Not refQuery Is Nothing Then
-            Call QueryObjects.Remove(strKey)
+            Call m.QueryObjects.Remove(strKey)
         End If
     End Sub
 
     Private Sub IQueryObject_EntityDeleted(ByVal refEntity As Velvotro.IEntity)
-        If QueryObjects IsNot Nothing Then
-            For Each refQuery As Velvotro.Query In QueryObjects
+        If m.QueryObjects IsNot Nothing Then
+            For Each refQuery As Velvotro.Query In m.QueryObjects
                 ' A deleted entity is removed from every query result that holds it.
                 If refQuery.ResultEntities.Item(refEntity.Key) IsNot Nothing Then
                     refQuery.ResultEntities.x_Remove(refEntity.Key)

@@ -1,7 +1,6 @@
 Imports NodeLib
 Imports KernelData
 
-<System.Runtime.InteropServices.ProgId("Database_NET.Database")>
 Partial Public Class Database
     Inherits IEntityBase
     Implements NodeLib.INode, IEntity

@@ -27,7 +27,7 @@ Imports Velvotro.modVelvotroMACROS
         End Get
     End Property
 
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Contains = mCol.Contains(vKey)
         End Get
@@ -38,7 +38,7 @@ Imports Velvotro.modVelvotroMACROS
         End Get
     End Property
 
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim x As Integer
             For x = 1 To mCol.Count
@@ -155,7 +155,7 @@ Imports Velvotro.modVelvotroMACROS
 
 #Region "INode"
 
-    Private ReadOnly Property IDefaultAction() As NodeLib.Constants.enmDefaultAction Implements NodeLib.INode.DefaultAction
+    Private ReadOnly Property IDefaultAction() As Integer Implements NodeLib.INode.DefaultAction
         Get
 
         End Get
@@ -176,14 +176,14 @@ Imports Velvotro.modVelvotroMACROS
     End Property
 
 
-    Private ReadOnly Property Nodes(Optional ByVal strRole As String = "") As INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property Nodes(Optional ByVal strRole As String = "") As INodes Implements NodeLib.INode.SubNodes
         Get
             ' Whatever the role, the child nodes are this same collection.
             Return Me
         End Get
     End Property
 
-    Private ReadOnly Property SelectionName(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.SelectionName
+    Private ReadOnly Property SelectionName(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.Name
         Get
 
             SelectionName = My.Resources.ResourceManager.GetString("str" & CStr(123))

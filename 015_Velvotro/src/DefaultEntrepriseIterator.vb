@@ -10,7 +10,7 @@ Public Class DefaultEntrepriseIterator : Implements EntrepriseIterator
         Dim strSagsNr As String = ""
 
         Dim subEntity As IEntity
-        For Each subEntity In entrepriseNode.SubNodes
+        For Each subEntity In CType(entrepriseNode, NodeLib.INode).SubNodes
             If TypeOf (subEntity) Is Work Then
                 strKunde = CType(subEntity, Work).Project.Properties.Item("PROP_CUSTOMERNAME").ValueText
                 strSagsNr = CType(subEntity, Work).Project.Properties.Item("PROP_BUILDINGCASE").ValueText
@@ -20,7 +20,7 @@ Public Class DefaultEntrepriseIterator : Implements EntrepriseIterator
         ' The customer and case values are gathered before VisitEntreprise, so the visitor has
         ' them before any child is visited.
         visitor.VisitEntreprise(entrepriseNode.Name, strKunde, strSagsNr)
-        For Each subEntity In entrepriseNode.SubNodes
+        For Each subEntity In CType(entrepriseNode, NodeLib.INode).SubNodes
             IterateSubNode(visitor, subEntity)
         Next
         visitor.LeaveEntreprise()

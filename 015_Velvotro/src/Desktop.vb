@@ -18,7 +18,8 @@ Public Class Desktop
     Public Shared Property DefaultInstance() As Desktop
         Get
             ' Created lazily on first access with the global application version and the default
-            ' event manager.
+            ' event manager, which Main sets up with the data services.
+            Main()
             If mInstance Is Nothing Then mInstance = New Desktop(gApplicationVersion, New RegistryServices, EventManager.DefaultInstance, New PublicServiceProvider(EventManager.DefaultInstance))
             Return mInstance
         End Get
@@ -63,9 +64,9 @@ Public Class Desktop
 
         ' Returns False for any other entity type or when no revision number is set.
         If (TypeOf refEntity Is BuildingPart) Or (TypeOf refEntity Is Detail) Then
-            If Not (IsDBNull(refEntity.Properties("PROP_SFBREVISIONNO").Value)) Then
-                refRegistry = refEntity.Properties("PROP_SFBCLASS").Value
-                Return refEntity.Location.ExistsSfbRevision(refEntity, refRegistry.Key, refEntity.Properties("PROP_SFBREVISIONNO").ValueText)
+            If Not (IsDBNull(refEntity.Properties.Item("PROP_SFBREVISIONNO").Value)) Then
+                refRegistry = refEntity.Properties.Item("PROP_SFBCLASS").Value
+                Return refEntity.Location.ExistsSfbRevision(refEntity, refRegistry.Key, refEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText)
             End If
         End If
     End Function
@@ -161,7 +162,7 @@ Public Class Desktop
         End Set
     End Property
 
-    ReadOnly Property Settings() As Settings
+    ReadOnly Property Settings() As Settings Implements IDesktop.Settings
         Get
             If m.Settings_Renamed Is Nothing Then m.Settings_Renamed = New Settings
             Return m.Settings_Renamed
@@ -180,7 +181,7 @@ Public Class Desktop
         End Get
     End Property
 
-    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.Text
+    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.Name
         Get
             ' The display name comes from the resource string keyed "str126".
             Text = My.Resources.ResourceManager.GetString("str" & 126)
@@ -194,7 +195,7 @@ Public Class Desktop
         End Get
     End Property
 
-    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Children
+    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             Return Locations
         End Get
@@ -350,7 +351,7 @@ Public Class Desktop
         m.ProcessEnabled = NewVal
     End Function
 
-    Sub RedrawItem_Renamed(ByRef refItem As NodeLib.INode, ByVal fRedrawView As Boolean, ByVal fRedrawName As Boolean, ByVal fRedrawIcon As Boolean, ByVal fRedrawToolbar As Boolean, ByVal fRedrawSubTree As Boolean, ByVal strRedrawRoleKey As String)
+    Sub RedrawItem_Renamed(ByRef refItem As NodeLib.INode, Optional ByVal fRedrawView As Boolean = False, Optional ByVal fRedrawName As Boolean = False, Optional ByVal fRedrawIcon As Boolean = False, Optional ByVal fRedrawToolbar As Boolean = False, Optional ByVal fRedrawSubTree As Boolean = False, Optional ByVal strRedrawRoleKey As String = "")
         If m.RedrawEnabled Then
             Using New NodeTimer
                 RaiseEvent RedrawItem(refItem, fRedrawView, fRedrawName, fRedrawIcon, fRedrawToolbar, fRedrawSubTree, strRedrawRoleKey)
@@ -614,7 +615,7 @@ Hell:
         Select Case dwActionCode
             Case 44
                 ' Any other action code returns the enum's zero value.
-                QueryFunctionality = BS_ENABLED
+                QueryFunctionality = NodeLib.Enums.enmButtonStatus.bsEnabled
         End Select
     End Function
 

@@ -1,7 +1,9 @@
 ''' <summary>
-''' Only the leave callbacks for chapters and static chapters belong to this contract.
+''' The visit and leave callbacks for chapters and static chapters.
 ''' </summary>
 Public Interface DocumentVisitor
+    Sub VisitChapter(ByVal chapter As Chapter, ByVal rootEntity As IEntity)
+    Sub VisitStaticChapter(ByVal chapter As StaticChapter, ByVal rootEntity As IEntity)
     Sub LeaveChapter()
     Sub LeaveStaticChapter()
 

@@ -206,7 +206,7 @@ Public Class Entities
 
     Protected Overrides Function Entity_PrintEntity(ByVal refEntityDocument As EntityDocument, Optional ByVal dwPrintOptions As Integer = 0, Optional ByVal revisionId As String = Nothing) As Object
     End Function
-    Private Sub IEntity_Reset() Implements IEntity.Reset_Renamed
+    Public Sub Reset_Renamed() Implements IEntity.Reset_Renamed
         Dim oEntity As IEntity
 
         ' Members are skipped once the collection has been released.
@@ -409,7 +409,7 @@ Public Class Entities
         End Get
     End Property
 
-    Private ReadOnly Property INode_Children(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Children
+    Private ReadOnly Property INode_Children(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             ' The group is its own child list.
             INode_Children = Me
@@ -444,7 +444,7 @@ Public Class Entities
     ''' An Integer is a 1-based position and a known string is a key; anything else is compared with
     ''' each member's EntityGUID, which is a linear scan.
     ''' </summary>
-    Default Public ReadOnly Property item(ByVal vKey As Object) As IEntity
+    Default Public ReadOnly Property item(ByVal vKey As Object) As IEntity Implements _Entities.item
         Get
             ' Try key - otherwise GUID
             Dim oEnt As IEntity
@@ -469,7 +469,7 @@ Public Class Entities
     ''' <summary>
     ''' Returns the first member whose BaseEntity key equals vKey, or Nothing.
     ''' </summary>
-    Public ReadOnly Property BaseItem(ByVal vKey As Object) As IEntity
+    Public ReadOnly Property BaseItem(ByVal vKey As Object) As IEntity Implements _Entities.BaseItem
         Get
             ' Tests if BaseEntity matches the submitted key
             Dim oEnt As IEntity
@@ -503,7 +503,7 @@ Public Class Entities
     ''' <summary>
     ''' Checks keys only; GUIDs are not searched here.
     ''' </summary>
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Contains = mCol.Contains(vKey)
         End Get
@@ -519,7 +519,7 @@ Public Class Entities
     ''' Returns the first member whose Key contains vKey as a substring, not an exact match, or
     ''' Nothing.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim i As Integer
             For i = 1 To mCol.Count

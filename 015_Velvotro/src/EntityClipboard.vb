@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 
 <ProgId("EntityClipboard_NET.EntityClipboard")> _
-Public Class EntityClipboard
+Partial Public Class EntityClipboard
   Private mEventManager As EventManager
 
   Public Property DontAsk() As Boolean

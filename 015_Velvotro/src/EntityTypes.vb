@@ -155,7 +155,7 @@ Public Class EntityTypes
 
     'PURPOSE: Returns true if object being searched for is contained in the collection (search by key)
     'RETURNS: boolean
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             'assign function
             Contains = mCol.Contains(vKey)
@@ -169,7 +169,7 @@ Public Class EntityTypes
     ''' Returns the first element, in insertion order, whose key contains vKey. Returns Nothing when
     ''' nothing matches or the collection is empty.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             'search for key in strict mode (Key must contain vKey)
             For lCounter As Integer = 1 To mCol.Count

@@ -29,7 +29,7 @@ Public Class FileObject
             Dim key As String = "PROP_REVISION_STATUS"
             ' The status is written only when the lookup on Properties for this key is True.
             If mEntity.Properties(key) Then
-                mEntity.Properties.Item(key).SetValue(value)
+                mEntity.Properties.Item(key).Value = value
             End If
         End Set
     End Property
@@ -188,7 +188,7 @@ Public Class FileObject
     ''' </summary>
     Public Sub InitFromFileName(ByVal strFilename As String)
         mFI = New CFileInfo(Desktop)
-        mFI.Initialize(strFilename)
+        mFI.x_Initialize(strFilename)
         With mEntity.Properties
             .Item("PROP_FILENAME").Value() = mFI.FileName()
             .Item("PROP_FILESIZE").Value() = mFI.FileSize()
@@ -252,7 +252,7 @@ ERR_SaveAs:
         FilePath = Path & Global.System.IO.Path.GetFileName(mEntity.Properties.Item("PROP_FILENAME").ValueText())
         Call SaveAs(FilePath, True)
         fi = New CFileInfo(Desktop)
-        Call fi.Initialize(FilePath)
+        Call fi.x_Initialize(FilePath)
         fi.Execute()
     End Function
 
@@ -263,9 +263,9 @@ ERR_SaveAs:
             If Not mEntity.PropertiesRead Then
                 ' Before the properties are read, only a wildcard pattern is used. A description
                 ' of "pdf" gives "*.pdf".
-                mFI.Initialize("*." & mEntity.EntityDescription)
+                mFI.x_Initialize("*." & mEntity.EntityDescription)
             Else
-                mFI.Initialize(mEntity.Properties.Item("PROP_FILENAME").ValueText())
+                mFI.x_Initialize(mEntity.Properties.Item("PROP_FILENAME").ValueText())
             End If
         End If
         GetFileInfo = mFI

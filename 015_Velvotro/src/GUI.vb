@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 ''' is left unassigned returns False.
 ''' </summary>
 <ProgId("GUI_NET.GUI")> _
-Public Class GUI
+Partial Public Class GUI
 
 #Region "PROPERTIES"
     ''' <summary>

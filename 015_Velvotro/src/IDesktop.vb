@@ -11,4 +11,5 @@ Public Interface IDesktop
     Sub x_Release(ByVal refLocation As Location)
 
     Function MyComputer() As Location
+    ReadOnly Property Settings As Settings
 End Interface

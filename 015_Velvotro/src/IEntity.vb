@@ -41,14 +41,33 @@ Public Interface IEntity
     Property EditMode As Boolean
     Property PreviewMode As Boolean
     ReadOnly Property IsRoot As Boolean
+    ReadOnly Property Children(Optional ByVal strRoleKey As String = "") As Links
     ''' <summary>
-    ''' Children is the default property, so refEntity("RL_WORKDESCR") reads the child links for
-    ''' that role.
+    ''' The default property, so refEntity("RL_WORKDESCR") reads the child links for that role.
     ''' </summary>
-    Default ReadOnly Property Children(Optional ByVal strRoleKey As String = "") As Links
+    Default ReadOnly Property Item(ByVal strRoleKey As String) As Links
     ReadOnly Property DataBase As Database
     Property EntityName As String
     ReadOnly Property EntityType As EntityType
     ReadOnly Property IsDirty As Boolean
+    ReadOnly Property EntityDescription As String
+    ReadOnly Property Project As Project
+    ReadOnly Property Folder As Project
+    ReadOnly Property Desktop As Desktop
+    ReadOnly Property Location As Location
+    ReadOnly Property Properties As Properties
+    ReadOnly Property Key As String
+    ReadOnly Property EntityGUID As String
+    Property StatusType As RegistryNode
+    WriteOnly Property SetStatusTypeRaw As RegistryNode
+    WriteOnly Property SetRevisionStatus As String
+    Property AutoNumbered As Boolean
+    Property MarkedForRevision As Boolean
+    ReadOnly Property IsNew As Boolean
+    ReadOnly Property HasRevisions As Boolean
+    ReadOnly Property HasExternalReference As Boolean
+    Property AttachedToWorkDescription As Boolean
+    Property AttachedWorkDescriptionName As String
+    Function Clone(ByRef DestProject As Project) As Clone
 
 End Interface

@@ -32,7 +32,7 @@ Partial Public MustInherit Class IEntityBase
         Entity_Node = mEntity.Node()
     End Function
 
-    Public ReadOnly Property DataBase() As Database
+    Public ReadOnly Property DataBase() As Database Implements IEntity.DataBase
         Get
             DataBase = mEntity.DataBase
         End Get
@@ -110,7 +110,7 @@ Partial Public MustInherit Class IEntityBase
         End Set
     End Property
 
-    Public Property PreviewMode() As Boolean
+    Public Property PreviewMode() As Boolean Implements IEntity.PreviewMode
         Get
             PreviewMode = mEntity.PreviewMode
         End Get
@@ -154,7 +154,7 @@ Partial Public MustInherit Class IEntityBase
         Entity_Duplicate = mEntity.Duplicate()
     End Function
 
-    Private Property Entity_StatusType() As RegistryNode Implements IEntity.StatusType
+    Protected Overridable Property Entity_StatusType() As RegistryNode Implements IEntity.StatusType
         Get
             Entity_StatusType = mEntity.StatusType
         End Get
@@ -173,19 +173,19 @@ Partial Public MustInherit Class IEntityBase
         End Set
     End Property
 
-    Public ReadOnly Property Entity_Key() As String Implements IEntity.Key
+    Protected Overridable ReadOnly Property Entity_Key() As String Implements IEntity.Key
         Get
             Entity_Key = mEntity.Key
         End Get
     End Property
 
-    Private ReadOnly Property Entity_Location() As Location Implements IEntity.Location
+    Protected Overridable ReadOnly Property Entity_Location() As Location Implements IEntity.Location
         Get
             Entity_Location = mEntity.Location()
         End Get
     End Property
 
-    Private ReadOnly Property Entity_Project() As Project Implements IEntity.Project
+    Protected Overridable ReadOnly Property Entity_Project() As Project Implements IEntity.Project
         Get
             Entity_Project = mEntity.Project
         End Get
@@ -205,13 +205,13 @@ Partial Public MustInherit Class IEntityBase
         Entity_BaseEntity = mEntity
     End Function
 
-    Private ReadOnly Property Entity_EntityGUID() As String Implements IEntity.EntityGUID
+    Protected Overridable ReadOnly Property Entity_EntityGUID() As String Implements IEntity.EntityGUID
         Get
             Entity_EntityGUID = mEntity.EntityGUID
         End Get
     End Property
 
-    Private ReadOnly Property Entity_Properties() As Properties Implements IEntity.Properties
+    Protected Overridable ReadOnly Property Entity_Properties() As Properties Implements IEntity.Properties
         Get
             Entity_Properties = mEntity.Properties
         End Get
@@ -221,7 +221,7 @@ Partial Public MustInherit Class IEntityBase
         Entity_GetPropertyText = mEntity.GetPropertyText(PropertyTagCode, ErrorText)
     End Function
 
-    Private Property Entity_AutoNumbered() As Boolean Implements IEntity.AutoNumbered
+    Protected Overridable Property Entity_AutoNumbered() As Boolean Implements IEntity.AutoNumbered
         Get
             Entity_AutoNumbered = mEntity.AutoNumbered
         End Get

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' QueryObject here is a public member of its own and is not bound to the _IQueryObject interface.
+''' Holds the query objects of an entity for iterative searches.
 ''' </summary>
 <ProgId("IQueryObject_NET.IQueryObject")> _
 Public Class IQueryObject
@@ -15,7 +15,7 @@ Public Class IQueryObject
 #Region "Implementation of Interfaces"
 
     'Return the queryobject with the given key
-    Public ReadOnly Property QueryObject(ByVal strKey As String) As Query
+    Public ReadOnly Property QueryObject(ByVal strKey As String) As Query Implements Velvotro._IQueryObject.QueryObject
         Get
 
         End Get

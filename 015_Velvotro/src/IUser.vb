@@ -20,4 +20,11 @@ Public Interface IUser
     Property Selected As Boolean
 
     Property UserStamp As String
+    ReadOnly Property DataBase As Database
+    ReadOnly Property IsNew As Boolean
+    ReadOnly Property Key As String
+    ReadOnly Property SecurityLevel As Integer
+    ReadOnly Property SecurityLevelName As String
+    ReadOnly Property UserGUID As String
+    Property UserLogon As String
 End Interface

@@ -27,7 +27,7 @@ Public Class InfoList
     'PURPOSE: Returns true if object being searched for is contained in the collection (search by key)
     'PARAMETERS: vKey as object
     'RETURNS: boolean
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             'assign function
             Contains = mCol.Contains(vKey)
@@ -167,7 +167,7 @@ Public Class InfoList
     ''' case-sensitive substring test. Non-IEntity elements are skipped, and the result is Nothing
     ''' when nothing matches.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             'search for key in strict mode (Key must contain vKey)
             For lCounter As Integer = 1 To mCol.Count

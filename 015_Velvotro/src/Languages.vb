@@ -71,7 +71,7 @@ Public Class Languages : Implements INode, INodes, System.Collections.IEnumerabl
     ''' Matches by substring, not equality. The first entry whose Key contains vKey wins, so "DA"
     ''' would match a key "xDAy". Entries that are not IEntity are skipped.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim LoopCount As Integer
 
@@ -93,7 +93,7 @@ Public Class Languages : Implements INode, INodes, System.Collections.IEnumerabl
         End Get
     End Property
 
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Return mCol.Contains(CStr(vKey))
         End Get

@@ -165,7 +165,7 @@ Public Class Links
             Key = mKey
         End Get
     End Property
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Contains = mCol.Contains(vKey)
         End Get
@@ -184,7 +184,7 @@ Public Class Links
     ''' Returns the first entity whose Key contains vKey as a substring, not only an exact match, or
     ''' Nothing if none does.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim lngCounter As Integer
             For lngCounter = 1 To mCol.Count
@@ -265,7 +265,7 @@ Public Class Links
     ''' <summary>
     ''' Type comparison ignores case. Each child entity key is added once.
     ''' </summary>
-    Private ReadOnly Property _Entities_Entities(ByVal strEntityType As String) As _Entities Implements _Entities.Entities
+    Private ReadOnly Property _Entities_Entities(ByVal strEntityType As String) As _Entities Implements _Entities.FilterEntities
         Get
             Dim objRet As _Entities = New Entities(Desktop.DefaultInstance, mEventManager), objLink As Link
             For Each objLink In mCol
@@ -310,12 +310,12 @@ Public Class Links
             Return Key
         End Get
     End Property
-    Private ReadOnly Property NodeLib_INode_this(Optional ByVal UseLongName As Boolean = False) As String Implements INode.this
+    Private ReadOnly Property NodeLib_INode_this(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Name
         Get
             Return My.Resources.ResourceManager.GetString("str" & CStr(164))
         End Get
     End Property
-    Private ReadOnly Property NodeLib_INode_this(Optional ByVal strRole As String = "") As INodes Implements INode.this
+    Private ReadOnly Property NodeLib_INode_this(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
             Return Me
         End Get

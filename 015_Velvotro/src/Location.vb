@@ -191,13 +191,13 @@ Imports KernelData
         End Get
     End Property
 
-    Private ReadOnly Property INode_LongName(Optional ByVal UseLongName As Boolean = False) As String Implements INode.LongName
+    Private ReadOnly Property INode_LongName(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Name
         Get
             INode_LongName = Me.LocationName
         End Get
     End Property
 
-    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As INodes Implements INode.Nodes
+    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
 
             INode_Nodes = Me.Databases
@@ -332,14 +332,31 @@ Imports KernelData
     End Function
 
     ''' <summary>
-    ''' Local only, run over the shared mConnection. For a remote location the result is Nothing.
+    ''' Local only, run over the shared mConnection inside a TransactionScope, otherwise over a
+    ''' connection of its own. For a remote location the result is Nothing.
     ''' </summary>
     Friend Function RunSQL(refDatabase As Database, strSql As String) As DbDataReader
         If Not m.IsRemote Then
             With refDatabase
-                RunSQL = gDatabaseServices.RunSQL(My.Application.Info.AssemblyName, .DatabaseGUID, .UserLogon, .UserPassword, strSql, False, mConnection)
+                If mConnection Is Nothing Then
+                    Using refConn As DbConnection = KernelData.modDataLayerFunctions.GetConnection(My.Application.Info.AssemblyName, .DatabaseGUID)
+                        RunSQL = gDatabaseServices.RunSQL(My.Application.Info.AssemblyName, .DatabaseGUID, .UserLogon, .UserPassword, strSql, False, refConn)
+                    End Using
+                Else
+                    RunSQL = gDatabaseServices.RunSQL(My.Application.Info.AssemblyName, .DatabaseGUID, .UserLogon, .UserPassword, strSql, False, mConnection)
+                End If
             End With
         End If
+    End Function
+
+    ''' <summary>
+    ''' Whether the table holds no rows, read through RunSQL.
+    ''' </summary>
+    Friend Function IsEmpty(refDatabase As Database, strTable As String) As Boolean
+        Using rdr As DbDataReader = RunSQL(refDatabase, "SELECT COUNT(*) FROM " & strTable)
+            rdr.Read()
+            Return CLng(rdr(0)) = 0
+        End Using
     End Function
 
     Friend Sub UpdateDatabase(refDatabase As Database, strFromVersion As String)

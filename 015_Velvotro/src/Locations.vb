@@ -5,7 +5,7 @@ Public Class Locations
     Implements INodes, System.Collections.IEnumerable
     Private mCol As Collection
 
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Contains = mCol.Contains(vKey)
         End Get
@@ -39,7 +39,7 @@ Public Class Locations
         End Get
     End Property
 
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim t As Integer
             For t = 1 To mCol.Count

@@ -26,7 +26,7 @@ Public Class Mail
             Dim key As String = "PROP_REVISION_STATUS"
             ' The status is written only when the lookup on Properties for this key is True.
             If mEntity.Properties(key) Then
-                mEntity.Properties.Item(key).SetValue(value)
+                mEntity.Properties.Item(key).Value = value
             End If
         End Set
     End Property

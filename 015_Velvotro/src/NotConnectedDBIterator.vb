@@ -26,7 +26,7 @@ Public Class NotConnectedDBIterator
             Query = CType(node, Folder).QueryObject("MAIN")
             ' The search is forced on each visit, so each folder is queried again rather than
             ' served from earlier results.
-            Query.Initialize(blnComplete:=False, blnForce:=True)
+            Query.Initialize(False, True)
             Query.Search()
             For Each subEntity In New MinimizedMemoryCollection(Query.ResultEntities)
                 IterateSubNode(visitor, subEntity)
@@ -37,7 +37,7 @@ Public Class NotConnectedDBIterator
             Dim Query As Query
             Dim subEntity As IEntity
             Query = CType(node, Project).QueryObject("MAIN")
-            Query.Initialize(blnComplete:=False, blnForce:=True)
+            Query.Initialize(False, True)
             Query.Search()
             For Each subEntity In New MinimizedMemoryCollection(Query.ResultEntities)
                 IterateSubNode(visitor, subEntity)

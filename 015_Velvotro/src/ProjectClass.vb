@@ -122,7 +122,7 @@ Partial Public Class Project
     ''' This is the class's default property. It returns a snapshot of the "SFB" registry branch in
     ''' which each value node's Dummy holds this project's count.
     ''' </summary>
-    Default Public ReadOnly Property SFBCount(Optional ByVal fRefresh As Boolean = False) As RegistryNode
+    Public ReadOnly Property SFBCount(Optional ByVal fRefresh As Boolean = False) As RegistryNode
         Get
             Dim dbr As DbDataReader
             Dim objRegistryNodes As RegistryNodes = DataBase.RegistryNodes
@@ -345,7 +345,7 @@ Partial Public Class Project
         End Get
     End Property
 
-    Private ReadOnly Property NodeLib_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property NodeLib_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             ' Only "MAIN" and "DETAILSEARCH" return query results. Any other role, including "",
             ' reads the subfolders from the database on every call.
@@ -801,7 +801,7 @@ SKIP:
         Next
     End Function
 
-    Public Sub InitFromIndexData(ByVal indexData As Indexing.IndexDocData)
+    Public Sub InitFromIndexData(ByVal indexData As IndexDocData)
         mEntity.InitFromIndexDocData(indexData, True)
 
         ' After the database connects, ProjectUser is copied from the listed project with the same
@@ -860,9 +860,9 @@ SKIP:
                 If ProjectUser.SecurityLevel = KernelData.Enums.enmAccessCredentials.acAdministrator AndAlso Not Me.Location().IsRemote Then
                     Dim lResult As Integer
                     If InternetShared Then
-                        lResult = enmButtonStatusFlags.actHidden Or enmButtonStatusFlags.actChecked
+                        lResult = NodeLib.Enums.enmButtonStatus.actHidden Or NodeLib.Enums.enmButtonStatus.actChecked
                     Else
-                        lResult = enmButtonStatusFlags.actChecked
+                        lResult = NodeLib.Enums.enmButtonStatus.actChecked
                     End If
                     Return lResult
                 End If
@@ -870,9 +870,9 @@ SKIP:
                 If ProjectUser.SecurityLevel = KernelData.Enums.enmAccessCredentials.acAdministrator AndAlso Not Me.Location().IsRemote Then
                     Dim lResult As Integer
                     If Not InternetShared Then
-                        lResult = enmButtonStatusFlags.actHidden Or enmButtonStatusFlags.actChecked
+                        lResult = NodeLib.Enums.enmButtonStatus.actHidden Or NodeLib.Enums.enmButtonStatus.actChecked
                     Else
-                        lResult = enmButtonStatusFlags.actChecked
+                        lResult = NodeLib.Enums.enmButtonStatus.actChecked
                     End If
                     Return lResult
                 End If

@@ -125,7 +125,7 @@ Imports System.Runtime.InteropServices
         End Get
     End Property
 
-    Private ReadOnly Property DataBase() As KernelData.Database Implements IUser.DataBase
+    Private ReadOnly Property DataBase() As Database Implements IUser.DataBase
         Get
             Return Me.m.DatabaseUser.DataBase
         End Get

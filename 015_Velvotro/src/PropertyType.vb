@@ -77,7 +77,7 @@ Partial Public Class PropertyType
         If refLanguage Is Nothing Then refLanguage = DataBase.CurrentLanguage
     End Function
 
-    Public ReadOnly Property DefaultUnitType(Optional ByVal refLanguage As Language = Nothing) As Kerneldata.RegistryNode
+    Public ReadOnly Property DefaultUnitType(Optional ByVal refLanguage As Language = Nothing) As RegistryNode
         Get
             ' With the argument left out, the lookup runs against the database's current language.
             x_FixLanguage(refLanguage)
@@ -195,7 +195,7 @@ Partial Public Class PropertyType
     ''' <summary>
     ''' A property type is a leaf in the tree.
     ''' </summary>
-    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As INodes Implements INode.Children
+    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
             Return Nothing
         End Get

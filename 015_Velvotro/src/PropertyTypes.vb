@@ -15,7 +15,7 @@ Public Class PropertyTypes
     ''' </summary>
     Private mCol As Collection
 
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Return mCol.Contains(vKey)
         End Get
@@ -58,7 +58,7 @@ Public Class PropertyTypes
         End Get
     End Property
 
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode ''vKey skal være et Entity's GUID
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch ''vKey skal være et Entity's GUID
         Get
             ' Linear scan in collection order, 1-based. Only items that implement IEntity are
             ' tested, and the first whose key contains vKey wins.
@@ -73,7 +73,7 @@ Public Class PropertyTypes
         End Get
     End Property
 
-    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As INodes Implements INode.Children
+    Private ReadOnly Property Children(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
             ' The collection serves as its own child list, so expanding it in the tree lists the
             ' property types.

@@ -2,7 +2,6 @@ Imports System.Runtime.InteropServices
 Imports NodeLib.Enums
 Imports Utility.Strings
 
-<ProgId("Query_NET.Query")> _
 Partial Public Class Query
     Implements NodeLib.INode
 
@@ -18,24 +17,24 @@ Partial Public Class Query
         Public Project_Renamed As Velvotro.Project
 
         Public AdvancedSearchMode As Boolean          'Er avanceret søgning slået til?
-        Public RevisionSearchMode As enmRevisionSearchMode 'Søg kun i initialiserede
+        Public RevisionSearchMode As Boolean 'Søg kun i initialiserede
         Public PolymorphSearch As Boolean
         Public DisableDetailSearch As Boolean         'Nødvendig for søgning i XML-felter. 
-        Public SelectableEntityTypes As String        'Liste af valgbare fagbovejtstyper
+        Public SelectableEntityTypes As RegistryNodes        'Liste af valgbare fagbovejtstyper
         'fordi søgevinduet pt. bruger fagobjekt-lister
         Public SearchName As Boolean                  'Foretag søgning i fagobjektet navn eller titel
         Public SearchWork As Boolean                  'Foretag fuldtekstsøgning i værk-dokumentet
-        Public SearchProperties As Boolean            'Foretag søgning i de udvalgte felter
+        Public SearchProperties As Properties            'Foretag søgning i de udvalgte felter
 
         Public SelectedEntity As IEntity             'Véd stamoplysninger for det refererende fagobjekt
-        Public EntityType_Renamed As String                   '"PSEUDOENTITY"
-        Public StatusType As String
+        Public EntityType_Renamed As RegistryNode                   '"PSEUDOENTITY"
+        Public StatusType As System.Collections.ArrayList
 
         Public RecordCount As Integer                    'Viser hvor mange forekomster, der findes
         Public CurrentPage As Integer                    'Viser hvilken side, der er aktuel
         Public PageCount As Integer                      'Viser hvor mange sider, der findes
 
-        Public ResultEntities As Collection              'Indeholder fundne objekter
+        Public ResultEntities As Entities              'Indeholder fundne objekter
 
         Public Initialized As Boolean                 'Er der etableret defaults
 

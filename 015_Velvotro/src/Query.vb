@@ -213,7 +213,7 @@ Implements NodeLib.INode
             Name = "QUERY"
         End Get
     End Property
-    Private ReadOnly Property Relatives(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Relatives
+    Private ReadOnly Property Relatives(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             Return ResultEntities
         End Get

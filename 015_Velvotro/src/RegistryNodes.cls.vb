@@ -12,7 +12,7 @@ Public Class RegistryNodes
     Private mCol As Microsoft.VisualBasic.Collection
     Private mRoot As RegistryNode
 
-    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean
+    Public ReadOnly Property Contains(ByVal vKey As Object) As Boolean Implements NodeLib.INodes.Contains
         Get
             Return mCol.Contains(vKey)
         End Get
@@ -88,7 +88,7 @@ Public Class RegistryNodes
     End Property
 
 
-    Private ReadOnly Property INode_SubItems(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubItems
+    Private ReadOnly Property INode_SubItems(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             Return Me
         End Get
@@ -98,7 +98,7 @@ Public Class RegistryNodes
     ''' Returns the first item that implements IEntity and whose Key contains vKey anywhere, not
     ''' only as a whole key. Returns Nothing if there is none.
     ''' </summary>
-    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode
+    Public ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Dim c As Integer
             Dim oEntity As IEntity

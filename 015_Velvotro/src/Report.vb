@@ -15,7 +15,6 @@ Public Class Report
     Implements NodeLib.INode, IEntity
 
 #Region " Member variables "
-    Private WithEvents mEntity As Entity
 #End Region 'Member variables
 
 #Region " Events "
@@ -39,7 +38,7 @@ Public Class Report
     Protected Overrides WriteOnly Property SetRevisionStatus() As String
         Set(ByVal value As String)
             'HACK: Sletter revision-status for fagobjekt...
-            If mEntity.Properties.Schema("PROP_REVISION_STATUS") Then
+            If mEntity.Properties.Contains("PROP_REVISION_STATUS") Then
                 mEntity.Properties.Item("PROP_REVISION_STATUS").Value = value
             End If
         End Set
@@ -138,7 +137,7 @@ Public Class Report
         End Get
     End Property
 
-    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Links
+    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return mEntity.Children(strRoleKey)
         End Get
@@ -177,7 +176,7 @@ Public Class Report
         End Get
     End Property
 
-    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             ' Child nodes are those of the wrapped entity for the given role.
             Return MACRO_INODE(mEntity).SubNodes(strRole)
@@ -246,7 +245,7 @@ Public Class Report
         mEntity.x_Init(True, "ET_REPORT", "", False)
     End Sub
 
-    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As Utility.EventManager)
+    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As EventManager)
         MyBase.New(desktop, eventManager)
         Class_Initialize_Renamed()
     End Sub

@@ -1,7 +1,7 @@
 Partial Public Class Revision
 
 #Region "Members..."
-  Private mEventManager As Velvotro.EventManager
+  Private mEventManager As EventManager
 #End Region
 
 #Region "Private code..."

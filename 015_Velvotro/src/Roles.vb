@@ -17,7 +17,7 @@
   ''' </summary>
   Private mRoles() As udtRoleInfo
   Private mRoleCount As Integer
-  Private mEventManager As Velvotro.EventManager
+  Private mEventManager As EventManager
 #End Region
 
 #Region "Public code..."

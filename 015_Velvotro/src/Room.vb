@@ -37,7 +37,7 @@ Public Class Room
     Protected Overrides WriteOnly Property SetRevisionStatus() As String
         Set(ByVal value As String)
             'HACK: Sletter revision-status for fagobjekt...
-            If mEntity.Properties.Schema("PROP_REVISION_STATUS") Then
+            If mEntity.Properties.Contains("PROP_REVISION_STATUS") Then
                 mEntity.Properties.Item("PROP_REVISION_STATUS").Value = value
             End If
         End Set
@@ -101,7 +101,7 @@ Public Class Room
         End Get
     End Property
 
-    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Links
+    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return mEntity.Children(strRoleKey)
         End Get
@@ -140,7 +140,7 @@ Public Class Room
         End Get
     End Property
 
-    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             Return MACRO_INODE(mEntity).SubNodes(strRole)
         End Get
@@ -214,7 +214,7 @@ Public Class Room
         mEntity.x_Init(True, "ET_ROOM", "", False)
     End Sub
 
-    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As Utility.EventManager)
+    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As EventManager)
         MyBase.New(desktop, eventManager)
         Class_Initialize_Renamed()
     End Sub

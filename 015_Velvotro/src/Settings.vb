@@ -398,7 +398,7 @@ Public Class Settings
             Dim strSkabsk As String = m.DefaultWeb
 
             If Not Value.Contains("://") Then Value = "http://" & Value
-            m.DefaultWeb = New URL(Value).ToString
+            m.DefaultWeb = New Uri(Value).ToString
             ' The old and new values are compared after normalization. Re-entering an equivalent
             ' address therefore shows no restart message.
             If strSkabsk <> m.DefaultWeb Then MessageBox.Show(My.Resources.RES_APPLICATION_MUST_BE_RESTARTED)

@@ -17,6 +17,7 @@ Public Class StaticChapter
     Implements NodeLib.INode, IEntity
 
 #Region " Member variables "
+    Private mMyKey As String
 #End Region '   Member variables
 
 #Region " Events "
@@ -33,7 +34,7 @@ Public Class StaticChapter
     Protected Overrides WriteOnly Property SetRevisionStatus() As String
         Set(ByVal value As String)
             'HACK: Sletter revision-status for fagobjekt...
-            If mEntity.Properties.Schema("PROP_REVISION_STATUS") Then
+            If mEntity.Properties.Contains("PROP_REVISION_STATUS") Then
                 mEntity.Properties.Item("PROP_REVISION_STATUS").Value = value
             End If
         End Set
@@ -198,7 +199,7 @@ Public Class StaticChapter
         End Get
     End Property
 
-    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Links
+    Private ReadOnly Property IEntity_Children(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return mEntity.Children(strRoleKey)
         End Get
@@ -232,7 +233,7 @@ Public Class StaticChapter
         End Get
     End Property
 
-    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         '-------------------------------------------------------------------------------
         'PURPOSE: Knudepunktets undernodeækvivalent
         '-------------------------------------------------------------------------------
@@ -295,7 +296,7 @@ Public Class StaticChapter
         mEntity.x_Init(False, "ET_STATICCHAPTER", "", False)
     End Sub
 
-    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As Utility.EventManager)
+    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As EventManager)
         MyBase.New(desktop, eventManager)
         ' Set before the entity is created, so the fallback key in Entity_Key always has a value.
         mMyKey = Utility.Key.GetKey()

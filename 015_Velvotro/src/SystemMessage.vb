@@ -59,7 +59,7 @@ Imports EntityType = Velvotro.Enums.enmEntityType ' Velvotro EntityTypes
         End Get
     End Property
 
-    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Text
+    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Name
         Get
             Text = mMessage
         End Get

@@ -38,7 +38,7 @@ Public Class TestNode
 		End Get
 	End Property
 
-	Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.Text
+	Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements NodeLib.INode.Name
 		Get
 			Text = "TESTNODE"
 		End Get

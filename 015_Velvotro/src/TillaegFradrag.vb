@@ -64,7 +64,7 @@ Public Class TillaegFradrag
             'HACK: Nødvendig fordi fagobjektet ændrer status og derfor udskrives med status 
             '      set som en ændring, men med status "UDSKREVET" på pågældende plan....
             'HACK: Sletter revision-status for fagobjekt...
-            If mEntity.Properties.Schema("PROP_REVISION_STATUS") Then
+            If mEntity.Properties.Contains("PROP_REVISION_STATUS") Then
                 ' Saved at once, so the status persists without a later Save, unlike the other
                 ' entity types.
                 mEntity.Properties.Item("PROP_REVISION_STATUS").Value = value
@@ -126,7 +126,7 @@ Public Class TillaegFradrag
         End Get
     End Property
 
-    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.Nodes
+    Private ReadOnly Property INode_Nodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         '-------------------------------------------------------------------------------
         'PURPOSE: Knudepunktets undernodeækvivalent
         '-------------------------------------------------------------------------------
@@ -146,7 +146,7 @@ Public Class TillaegFradrag
         mEntity.x_Init(True, "ET_TILLAEGFRADRAG", "", False)
     End Sub
 
-    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As Utility.EventManager)
+    Public Sub New(ByVal desktop As Desktop, ByVal eventManager As EventManager)
         MyBase.New(desktop, eventManager)
         Class_Initialize_Renamed()
     End Sub

@@ -26,7 +26,7 @@ Partial Public MustInherit Class TortalinDescription
     Protected Overrides WriteOnly Property SetRevisionStatus() As String
         Set(value As String)
             If mEntity.Properties("PROP_REVISION_STATUS") Then
-                mEntity.Properties("PROP_REVISION_STATUS").Value = value
+                mEntity.Properties.Item("PROP_REVISION_STATUS").Value = value
                 mEntity.Save()
             End If
         End Set
@@ -156,8 +156,8 @@ Partial Public MustInherit Class TortalinDescription
     Private Property EntityName As String Implements IEntity.EntityName
         Get
             UpdatePropName()
-            If Not mEntity.Properties("PROP_NAME").Value Is Nothing Then
-                EntityName = mEntity.Properties("PROP_NAME").ValueText
+            If Not mEntity.Properties.Item("PROP_NAME").Value Is Nothing Then
+                EntityName = mEntity.Properties.Item("PROP_NAME").ValueText
             Else
                 EntityName = mEntity.EntityType.Key
             End If
@@ -257,7 +257,7 @@ Partial Public MustInherit Class TortalinDescription
         Dim refWorkDescriptions = MACRO_FINDATTACHED_BUILDINGPARTS(Me)
         For Each refentity As IEntity In refWorkDescriptions
             Dim refTempEtittyentity = refentity.MakeRevision(revisionName, Nothing)
-            refTempEtittyentity("RL_WORKDESCR")(1).ChildEntity.Properties("PROP_WORKTYPE").Value = refTempRevision
+            refTempEtittyentity("RL_WORKDESCR")(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value = refTempRevision
             refTempEtittyentity.Save()
         Next
         Return refTempRevision
@@ -277,6 +277,8 @@ Partial Public MustInherit Class TortalinDescription
         Class_Initialize_Renamed()
         AddHandler mEntity.PropertyChanged, AddressOf PropertyChanged
     End Sub
+
+    Protected MustOverride Sub Class_Initialize_Renamed()
 
     Private Sub Class_Terminate_Renamed()
         mEntity = Nothing
@@ -305,8 +307,8 @@ Partial Public MustInherit Class TortalinDescription
     ''' The name is the display text of the work type.
     ''' </summary>
     Sub UpdatePropName()
-        mEntity.Properties("PROP_NAME").Value = _
-            mEntity.Properties("PROP_WORKTYPE").ValueText
+        mEntity.Properties.Item("PROP_NAME").Value = _
+            mEntity.Properties.Item("PROP_WORKTYPE").ValueText
     End Sub
 
 
@@ -319,7 +321,7 @@ Partial Public MustInherit Class TortalinDescription
 
         Dim refWorkDescriptions = MACRO_FINDATTACHED_BUILDINGPARTS(Me)
         For Each refentity As IEntity In refWorkDescriptions
-            refentity("RL_WORKDESCR")(1).ChildEntity.Properties("PROP_WORKTYPE").Value = Nothing
+            refentity("RL_WORKDESCR")(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value = Nothing
             refentity.Save()
         Next
 
@@ -369,7 +371,7 @@ Partial Public MustInherit Class TortalinDescription
     ReadOnly Property AttachedWork As Node
         Get
             If mEntity.Properties("PROP_WORKTYPE") Then
-                Return DirectCast(mEntity.Properties("PROP_WORKTYPE").Value, Node)
+                Return DirectCast(mEntity.Properties.Item("PROP_WORKTYPE").Value, Node)
             Else
                 Return Nothing
             End If

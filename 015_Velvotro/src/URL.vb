@@ -79,7 +79,7 @@ Imports NodeLib
         End Get
     End Property
 
-    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Text
+    Private ReadOnly Property Text(Optional ByVal UseLongName As Boolean = False) As String Implements INode.Name
         Get
             Text = FullAddress
         End Get

@@ -17,20 +17,20 @@ Imports VB = Microsoft.VisualBasic
     End Property
 
     '--------------------------------------------------------------------------------------------------
-    Public ReadOnly Property DataBase() As Database
+    Public ReadOnly Property DataBase() As Database Implements IUser.DataBase
         Get
             DataBase = m.DataBase_Renamed
         End Get
     End Property
 
-    Public ReadOnly Property IsNew() As Boolean
+    Public ReadOnly Property IsNew() As Boolean Implements IUser.IsNew
         Get
             IsNew = m.IsNew
         End Get
     End Property
 
     '--------------------------------------------------------------------------------------------------
-    Public Property UserLogon() As String
+    Public Property UserLogon() As String Implements IUser.UserLogon
         Get
             UserLogon = m.UserLogon
         End Get
@@ -43,7 +43,7 @@ Imports VB = Microsoft.VisualBasic
     '--------------------------------------------------------------------------------------------------
     '
     '---------------------------------------------------
-    Public ReadOnly Property Key() As String
+    Public ReadOnly Property Key() As String Implements IUser.Key
         Get
             ' Users are looked up in DataBase.Users by this logon (see Save and Remove).
             Key = UserLogon
@@ -52,7 +52,7 @@ Imports VB = Microsoft.VisualBasic
     '--------------------------------------------------------------------------------------------------
     '
     '---------------------------------------------------
-    Public ReadOnly Property UserGUID() As String
+    Public ReadOnly Property UserGUID() As String Implements IUser.UserGUID
         Get
             UserGUID = m.UserGUID
         End Get
@@ -81,7 +81,7 @@ Imports VB = Microsoft.VisualBasic
     '--------------------------------------------------------------------------------------------------
     '
     '---------------------------------------------------
-    Public ReadOnly Property SecurityLevel() As Integer
+    Public ReadOnly Property SecurityLevel() As Integer Implements IUser.SecurityLevel
         Get
             SecurityLevel = m.SecurityLevel
         End Get
@@ -89,7 +89,7 @@ Imports VB = Microsoft.VisualBasic
     '--------------------------------------------------------------------------------------------------
     '
     '---------------------------------------------------
-    Public ReadOnly Property SecurityLevelName() As String
+    Public ReadOnly Property SecurityLevelName() As String Implements IUser.SecurityLevelName
         Get
             ' Any level other than 1 or 2, including the default 0, shows as the last name.
             Select Case m.SecurityLevel
@@ -156,7 +156,7 @@ Imports VB = Microsoft.VisualBasic
         m.UserLogon = strUserName
     End Sub
     '--------------------------------------------------------------------------------------------------
-    Friend Sub x_Init(ByVal refDatabase As Database, ByVal initUserGUID As String, ByVal initUserLogon As String, ByVal initUserPassword As String, ByVal initUserFullname As String, ByVal initUserDeleted As Boolean, ByVal initUserGuarantyStamp As String, ByVal initSecurityLevel As Integer)
+    Friend Sub x_Init(ByVal refDatabase As Database, ByVal initUserGUID As String, ByVal initUserLogon As String, ByVal initUserPassword As String, ByVal initUserFullname As String, Optional ByVal initUserDeleted As Boolean = False, Optional ByVal initUserGuarantyStamp As String = "", Optional ByVal initSecurityLevel As Integer = 0)
         'Initializes the object for usage.
         'Method type: PRIVATE
 

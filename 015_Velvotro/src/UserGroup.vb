@@ -12,7 +12,6 @@ Imports NodeLib
 	Implements INode
 	Implements IEntity
 
-	Private WithEvents mEntity As Entity
 
 	Public Overrides ReadOnly Property HasRevisions() As Boolean
 		Get

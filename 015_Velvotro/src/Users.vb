@@ -12,6 +12,7 @@ Imports KernelData.Enums
     ''' </summary>
     Private mCol As Collection
     Private mIsDirty As Boolean
+    Private mProject As Project
     ''' <summary>
     ''' Holds users removed since the last save. Only x_SetProject creates it, so it stays Nothing
     ''' until a project is set.

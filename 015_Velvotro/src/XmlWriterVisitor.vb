@@ -85,12 +85,12 @@ Public Class XmlWriterVisitor
         xe.Add(New XAttribute("italic", italic.ToString.Trim.ToLower))
         ' Only Underline and DoubleUnderline are mapped. Any other UnderlineType leaves both
         ' attributes false.
-        If underline = UnderlineType.Underline Then
+        If underline = UnderlineType.CONTINUOUS Then
             xe.Add(New XAttribute("underline", True.ToString.Trim.ToLower))
         Else
             xe.Add(New XAttribute("underline", False.ToString.Trim.ToLower))
         End If
-        If underline = UnderlineType.DoubleUnderline Then
+        If underline = UnderlineType.DOUBLE Then
             xe.Add(New XAttribute("doubleunderline", True.ToString.Trim.ToLower))
         Else
             xe.Add(New XAttribute("doubleunderline", False.ToString.Trim.ToLower))
@@ -125,12 +125,12 @@ Public Class XmlWriterVisitor
         xe.Add(New XAttribute("fontforeground", fontForeground.Trim))
         xe.Add(New XAttribute("bold", bold.ToString.Trim.ToLower))
         xe.Add(New XAttribute("italic", italic.ToString.Trim.ToLower))
-        If underline = UnderlineType.Underline Then
+        If underline = UnderlineType.CONTINUOUS Then
             xe.Add(New XAttribute("underline", True.ToString.Trim.ToLower))
         Else
             xe.Add(New XAttribute("underline", False.ToString.Trim.ToLower))
         End If
-        If underline = UnderlineType.DoubleUnderline Then
+        If underline = UnderlineType.DOUBLE Then
             xe.Add(New XAttribute("doubleunderline", True.ToString.Trim.ToLower))
         Else
             xe.Add(New XAttribute("doubleunderline", False.ToString.Trim.ToLower))
@@ -194,7 +194,7 @@ Public Class XmlWriterVisitor
         ' Bullet maps to "b" and Alpha to "a". Every other ListType maps to "1".
         If type = ListType.Bullet Then
             strListType = "b"
-        ElseIf type = ListType.Alpha Then
+        ElseIf type = ListType.LETTER Then
             strListType = "a"
         Else
             strListType = "1"
@@ -216,11 +216,11 @@ Public Class XmlWriterVisitor
     Public Sub VisitParagraph(ByVal textIndent As Integer, ByVal marginLeft As Integer, ByVal alignment As Privelia.Rtf.Alignment) Implements Visitors.DocumentVisitor.VisitParagraph
         Dim strAlign As String
         ' Any alignment other than left, center or right is written as justify.
-        If (alignment = Privelia.Rtf.Alignment.AlignLeft) Then
+        If (alignment = Privelia.Rtf.Alignment.LEFT) Then
             strAlign = "left"
-        ElseIf (alignment = Privelia.Rtf.Alignment.AlignCenter) Then
+        ElseIf (alignment = Privelia.Rtf.Alignment.CENTER) Then
             strAlign = "center"
-        ElseIf (alignment = Privelia.Rtf.Alignment.AlignRight) Then
+        ElseIf (alignment = Privelia.Rtf.Alignment.RIGHT) Then
             strAlign = "right"
         Else
             strAlign = "justify"
@@ -401,7 +401,7 @@ Public Class XmlWriterVisitor
 
     End Sub
 
-    Public ReadOnly Property Document() As XDocument Implements Visitors.DocumentVisitor.Document
+    Public ReadOnly Property Document() As XDocument
         Get
             ' Returns the owning document from wherever the cursor is in the tree.
             Return currentXElt.Document()

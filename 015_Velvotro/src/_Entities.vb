@@ -18,4 +18,6 @@ Public Interface _Entities
     ReadOnly Property Count() As Integer
     Sub AddEntities(ByVal refEntities As _Entities)
     Function Delete()
+    ReadOnly Property item(ByVal vKey As Object) As IEntity
+    ReadOnly Property BaseItem(ByVal vKey As Object) As IEntity
 End Interface

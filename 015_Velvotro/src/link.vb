@@ -333,7 +333,7 @@ Partial Public Class Link
     ''' <summary>
     ''' The role argument is not used; all child links are returned.
     ''' </summary>
-    Private ReadOnly Property INode_Item(Optional ByVal strRole As String = "") As INodes Implements INode.Item
+    Private ReadOnly Property INode_Item(Optional ByVal strRole As String = "") As INodes Implements INode.SubNodes
         Get
             Return m.ChildLinks
         End Get
@@ -366,7 +366,7 @@ Partial Public Class Link
     End Property
 
     '=== ROLES
-    Private ReadOnly Property IEntity_Roles(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Roles
+    Private ReadOnly Property IEntity_Roles(Optional ByVal strRoleKey As String = "") As Links Implements IEntity.Children
         Get
             Return m.Child(strRoleKey)
         End Get
@@ -536,10 +536,13 @@ Partial Public Class Link
         End Get
     End Property
 
-    Private ReadOnly Property IEntity_StatusType() As RegistryNode Implements IEntity.StatusType
+    Private Property IEntity_StatusType() As RegistryNode Implements IEntity.StatusType
         Get
             Return m.Child.StatusType
         End Get
+        Set(ByVal value As RegistryNode)
+            m.Child.StatusType = value
+        End Set
     End Property
 
     Private WriteOnly Property IEntity_SetStatusTypeRaw() As RegistryNode Implements IEntity.SetStatusTypeRaw

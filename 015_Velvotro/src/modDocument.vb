@@ -1,4 +1,6 @@
 Module modDocument
+    Public Const DOCUMENT_PRINTENTITY_ALL_INFORMATION As Integer = 0
+    Public Const DOCUMENT_PRINTENTITY_CONTACT_INFORMATION As Integer = 1
     ' Had to move this function from clsDocument because of a VBx bug.
     ' Calling the function moved to the doc entity directly resulted in VBx crashing.
     Function ENTITY_PRINT(ByVal refEntity As IEntity, ByVal refDocEntity As EntityDocument, Optional ByVal dwPrintOptions As Integer = 0)
@@ -139,7 +141,7 @@ Module modDocument
                 xmlElemChild = xmlDoc.CreateElement("entreprise")
                 xmlElemChild.InnerText = "Bygningsdel"
                 xmlElemParent.AppendChild(xmlElemChild)
-            ElseIf refEntity.Properties.Exists("PROP_ENTERPRISE") Then
+            ElseIf refEntity.Properties.Contains("PROP_ENTERPRISE") Then
                 xmlElemChild = xmlDoc.CreateElement("entreprise")
                 If refEntity.Properties.Item("PROP_ENTERPRISE").ValueText IsNot Nothing Then
                     xmlElemChild.InnerText = refEntity.Properties.Item("PROP_ENTERPRISE").ValueText
@@ -147,14 +149,14 @@ Module modDocument
                 xmlElemParent.AppendChild(xmlElemChild)
             End If
 
-            If refEntity.Project.Properties.Exists("PROP_BUILDINGCASE") Then
+            If refEntity.Project.Properties.Contains("PROP_BUILDINGCASE") Then
                 ' add child element <byggesag>
                 xmlElemChild = xmlDoc.CreateElement("byggesag")
                 xmlElemChild.InnerText = refEntity.Project.Properties.Item("PROP_BUILDINGCASE").ValueText
                 xmlElemParent.AppendChild(xmlElemChild)
             End If
 
-            If refEntity.Project.Properties.Exists("PROP_CUSTOMERNAME") Then
+            If refEntity.Project.Properties.Contains("PROP_CUSTOMERNAME") Then
                 ' add child element <bygherre>
                 xmlElemChild = xmlDoc.CreateElement("bygherre")
                 xmlElemChild.InnerText = refEntity.Project.Properties.Item("PROP_CUSTOMERNAME").ValueText
@@ -167,7 +169,7 @@ Module modDocument
             xmlElemChild.InnerText = "" '(firma-navn)
             xmlElemParent.AppendChild(xmlElemChild)
 
-            If refEntity.Properties.Exists("PROP_REVISIONNO") Then
+            If refEntity.Properties.Contains("PROP_REVISIONNO") Then
                 ' add child element <revisionsid>
                 xmlElemChild = xmlDoc.CreateElement("revisionsid")
                 xmlElemChild.InnerText = refEntity.Properties.Item("PROP_REVISIONNO").ValueText
@@ -177,7 +179,7 @@ Module modDocument
             ' add child element <udgivelsesdato>
             xmlElemChild = xmlDoc.CreateElement("udgivelsesdato")
             Dim propertyValue As Object = DBNull.Value
-            If refEntity.Project.Properties.Exists("PROP_PROJECTDATE") Then
+            If refEntity.Project.Properties.Contains("PROP_PROJECTDATE") Then
                 propertyValue = refEntity.Project.Properties.Item("PROP_PROJECTDATE").Value
             End If
             If (IsDBNull(propertyValue)) Then
@@ -191,7 +193,7 @@ Module modDocument
                 ' add child element <revisionsdato>
                 xmlElemChild = xmlDoc.CreateElement("revisionsdato")
                 propertyValue = DBNull.Value
-                If refEntity.Properties.Exists("PROP_REVISIONDATE") Then
+                If refEntity.Properties.Contains("PROP_REVISIONDATE") Then
                     propertyValue = refEntity.Properties.Item("PROP_REVISIONDATE").Value
                 End If
                 If (IsDBNull(propertyValue)) Then
@@ -204,21 +206,21 @@ Module modDocument
                 End If
 
                 ' add child element <udarbejdet>
-                If refEntity.Properties.Exists("PROP_UDARBEJDET") Then
+                If refEntity.Properties.Contains("PROP_UDARBEJDET") Then
                     xmlElemChild = xmlDoc.CreateElement("udarbejdet")
                     xmlElemChild.InnerText = refEntity.Properties.Item("PROP_UDARBEJDET").ValueText '(initialer: bruger login med store bogstaver)
                     xmlElemParent.AppendChild(xmlElemChild)
                 End If
 
                 ' add child element <godkendt/>
-                If refEntity.Properties.Exists("PROP_GODKENDT") Then
+                If refEntity.Properties.Contains("PROP_GODKENDT") Then
                     xmlElemChild = xmlDoc.CreateElement("godkendt")
                     xmlElemChild.InnerText = refEntity.Properties.Item("PROP_GODKENDT").ValueText '(initialer: bruger login med store bogstaver)
                     xmlElemParent.AppendChild(xmlElemChild)
                 End If
 
                 ' add child element <kontrol/>
-                If refEntity.Properties.Exists("PROP_KONTROLERET") Then
+                If refEntity.Properties.Contains("PROP_KONTROLERET") Then
                     xmlElemChild = xmlDoc.CreateElement("kontrol")
                     xmlElemChild.InnerText = refEntity.Properties.Item("PROP_KONTROLERET").ValueText '(initialer: bruger login med store bogstaver)
                     xmlElemParent.AppendChild(xmlElemChild)
@@ -242,7 +244,7 @@ Module modDocument
 
         'VELVOTRO-437
         Dim alreadyProcEvents = refEntity.Desktop.x_EnableProcessEvents(False)
-        For Each chapterLink As NodeLib.Link In allChaptersLinks
+        For Each chapterLink As Link In allChaptersLinks
             'L ooping through each child entity under the selected TortalinDescription entity.
             'Previously it was looping through each probably available child status
             'and childtypes, which can't be Correct in future.
@@ -273,7 +275,7 @@ Module modDocument
             tortalinText = Nothing
         Next
         ''Print MO Texts and E Materials.
-        If refEntity.Properties.Exists("PROP_WORKTYPE") Then
+        If refEntity.Properties.Contains("PROP_WORKTYPE") Then
             If refEntity.Properties.Item("PROP_WORKTYPE").Value IsNot Nothing Then
                 Dim v_ID As String = DirectCast(refEntity.Properties.Item("PROP_WORKTYPE").Value, NodeLib.INode).Key
                 Dim ets As Entities = refEntity.Project.WorkAndDocumentEntities
@@ -281,7 +283,7 @@ Module modDocument
                 ' Reset include texts array
                 refDocEntity.IncludeTexts.Clear()
                 ' Add relevant texts to includetexts.
-                For Each text In ZennoLio.ExportConstants.GetTortalinColumns(refEntity.EntityType.Key)
+                For Each text As String In ZennoLio.ExportConstants.GetTortalinColumns(refEntity.EntityType.Key)
                     refDocEntity.IncludeTexts.Add(text)
                 Next
                 DOCUMENT_PRINT(loWorkAndc4Doc, refDocEntity, , refEntity)
@@ -303,7 +305,7 @@ Module modDocument
         allChaptersLinks = allChaptersLinks.FlattenLinks(True)
 
         Dim alreadyProcEvents = artDocEntity.Desktop.x_EnableProcessEvents(False)  'VELVOTRO-437
-        For Each chapterLink As NodeLib.Link In allChaptersLinks
+        For Each chapterLink As Link In allChaptersLinks
             'L ooping through each child entity under the selected TortalinDescription entity.
             'Previously it was looping through each probably available child status
             'and childtypes, which can't be Correct in future.
@@ -328,14 +330,14 @@ Module modDocument
 
                 ' Insert revision date and revision id
                 Dim annotationDate As Date = DateTime.MinValue
-                If context.Properties.Exists("PROP_REVISIONDATE") Then
+                If context.Properties.Contains("PROP_REVISIONDATE") Then
                     If Not IsDBNull(context.Properties.Item("PROP_REVISIONDATE").Value) Then
                         annotationDate = context.Properties.Item("PROP_REVISIONDATE").Value
                     End If
                 End If
 
                 Dim annotation As String = ""
-                If context.Properties.Exists("PROP_REVISIONNO") Then
+                If context.Properties.Contains("PROP_REVISIONNO") Then
                     If Not IsDBNull(context.Properties.Item("PROP_REVISIONNO").Value) Then
                         annotation = context.Properties.Item("PROP_REVISIONNO").Value
                     End If
@@ -368,20 +370,20 @@ Module modDocument
                 Application.DoEvents()
                 refDocEntity.StartNewDescriptions()
                 For Each fieldName In refDocEntity.IncludeTexts
-                    Dim propkey As String = Velvotro.ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)
+                    Dim propkey As String = ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)
                     Dim blobText As String = ""
                     ' A missing property or missing blob still produces a call with empty text, so
                     ' every included column gets an entry.
-                    If context.Properties.Exists(propkey) AndAlso context.Properties.Item(propkey).BlobExists Then
+                    If context.Properties.Contains(propkey) AndAlso context.Properties.Item(propkey).BlobExists Then
                         blobText = context.Properties.Item(propkey).ValueText
                     End If
-                    refDocEntity.PrintDescriptionText(Velvotro.ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName), blobText, entityName)
+                    refDocEntity.PrintDescriptionText(ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName), blobText, entityName)
                 Next
                 refDocEntity.EndNewDescriptions()
 
                 Dim autoTextRoot As New System.Xml.Linq.XDocument
                 Dim maybeDescriptionType As RegistryNode = Nothing
-                If context.Properties.Exists("PROP_USERDESCRIPTIONTYPE") Then
+                If context.Properties.Contains("PROP_USERDESCRIPTIONTYPE") Then
                     maybeDescriptionType = context.Properties.Item("PROP_USERDESCRIPTIONTYPE").Value
                 End If
 
@@ -419,7 +421,7 @@ Module modDocument
         Dim eof As Boolean
         Dim loEntity As IEntity
         Dim loProject As _IQueryObject
-        Dim loQuery As NodeLib.Query
+        Dim loQuery As Query
 
         Dim childEntityTypes As Object
         Dim limitFilterOnSelfEntityType As Boolean = False
@@ -558,7 +560,7 @@ DoNotGoDeeper:
     Function PrintBuildingpart(ByVal refEntity As IEntity, ByVal refDocEntity As EntityDocument, Optional ByVal dwPrintOptions As Integer = 0, Optional ByVal onlyWorkDesc As Boolean = False, Optional ByVal revisionIdToPrint As String = Nothing)
         Dim workDescrLinks As Links = refEntity("RL_WORKDESCR")
 
-        For Each workDescrLink As NodeLib.Link In workDescrLinks
+        For Each workDescrLink As Link In workDescrLinks
 
             Dim eEntity As IEntity
             ' Revision number and date are read from the parent of the work description's base
@@ -567,7 +569,7 @@ DoNotGoDeeper:
 
             Dim annotationDate As Date = DateTime.MinValue
             Dim annotation As String = ""
-            If eEntity.Properties.Exists("PROP_REVISIONNO") Then
+            If eEntity.Properties.Contains("PROP_REVISIONNO") Then
                 If Not IsDBNull(eEntity.Properties.Item("PROP_REVISIONNO").Value) Then
                     annotation = eEntity.Properties.Item("PROP_REVISIONNO").Value
                     ' The date is read only when a revision number is present; otherwise both keep
@@ -595,18 +597,18 @@ DoNotGoDeeper:
     End Function
 
     Private Sub PrintBuildingpartChapters(ByVal links As Links, ByVal refDocEntity As EntityDocument)
-        For Each chapterLink As NodeLib.Link In links
+        For Each chapterLink As Link In links
             If refDocEntity.FinishedChaptersOnly = False Or chapterLink.ChildEntity.StatusType.Key = "STATUS_OK" Then
 
                 Dim annotationDate As Date = DateTime.MinValue
-                If chapterLink.ChildEntity.Properties.Exists("PROP_REVISIONDATE") Then
+                If chapterLink.ChildEntity.Properties.Contains("PROP_REVISIONDATE") Then
                     If Not IsDBNull(chapterLink.ChildEntity.Properties.Item("PROP_REVISIONDATE").Value) Then
                         annotationDate = chapterLink.ChildEntity.Properties.Item("PROP_REVISIONDATE").Value
                     End If
                 End If
 
                 Dim annotation As String = ""
-                If chapterLink.ChildEntity.Properties.Exists("PROP_REVISIONNO") Then
+                If chapterLink.ChildEntity.Properties.Contains("PROP_REVISIONNO") Then
                     If Not IsDBNull(chapterLink.ChildEntity.Properties.Item("PROP_REVISIONNO").Value) Then
                         annotation = chapterLink.ChildEntity.Properties.Item("PROP_REVISIONNO").Value
                     End If
@@ -635,14 +637,14 @@ DoNotGoDeeper:
         refDocEntity.StartNewDescriptions()
 
         For Each fieldName In refDocEntity.IncludeTexts
-            If entity.Properties.Exists(Velvotro.ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)) AndAlso
-                    entity.Properties.Item(Velvotro.ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)).BlobExists Then
-                refDocEntity.PrintDescriptionText(Velvotro.ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName),
-                            entity.Properties.Item(Velvotro.ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)).ValueText, entity.EntityName)
+            If entity.Properties.Contains(ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)) AndAlso
+                    entity.Properties.Item(ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)).BlobExists Then
+                refDocEntity.PrintDescriptionText(ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName),
+                            entity.Properties.Item(ZennoLio.ExportConstants.PropKeyFromReadDescr(fieldName)).ValueText, entity.EntityName)
             Else
                 ' An empty text is printed for missing blobs, so each included column appears for
                 ' every chapter.
-                refDocEntity.PrintDescriptionText(Velvotro.ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName), "", entity.EntityName)
+                refDocEntity.PrintDescriptionText(ZennoLio.ExportConstants.ColTagFromReadDescr(fieldName), "", entity.EntityName)
             End If
         Next
 
@@ -654,7 +656,7 @@ DoNotGoDeeper:
             ' Control-only mode prints just the text of the DT_CP_CONTROL static chapter, not the
             ' chapter tree.
             Dim x_SfBCategory As RegistryNode = refRootEntity.Properties.Item("PROP_SFBCLASS").Value
-            refDocEntity.PrintDescriptionText(Velvotro.ZennoLio.ExportConstants.ColTagFromPropKey("PROP_CHAPTERTEXT"),
+            refDocEntity.PrintDescriptionText(ZennoLio.ExportConstants.ColTagFromPropKey("PROP_CHAPTERTEXT"),
                 MACRO_STATICCHAPTER(refWorkDescrEntity.StaticChapters, "DT_CP_CONTROL").ChildEntity.Properties.Item("PROP_CHAPTERTEXT").ValueText,
                                 MACRO_STATICCHAPTER(refWorkDescrEntity.StaticChapters, "DT_CP_CONTROL").ChildEntity.EntityName)
         Else

@@ -43,9 +43,12 @@ Public Module modVelvotro
 
     ''' <summary>
     ''' Creates only the services that are still Nothing, so repeated calls keep the existing
-    ''' instances. EntityServices is bound to EventManager.DefaultInstance.
+    ''' instances. EntityServices is bound to EventManager.DefaultInstance, which is made here
+    ''' first, as is the registry reader that the data layer finds its databases through.
     ''' </summary>
     Public Sub Main()
+        If (EventManager.DefaultInstance Is Nothing) Then EventManager.DefaultInstance = New EventManager
+        If (KernelData.modRegistryServices.DatabaseInfoInstance Is Nothing) Then KernelData.modRegistryServices.DatabaseInfoInstance = New KernelData.modRegistryServices.DatabaseInfoImpl
         If (mRegistryServices Is Nothing) Then mRegistryServices = New KernelData.RegistryServices
         If (mDatabaseServices Is Nothing) Then mDatabaseServices = New KernelData.DatabaseServices
         If (mEntityServices Is Nothing) Then mEntityServices = New KernelData.EntityServices(EventManager.DefaultInstance)

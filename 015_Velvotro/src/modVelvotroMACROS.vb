@@ -62,12 +62,12 @@ Public Module modVelvotroMACROS
     ''' files and untouched entity references.
     ''' </summary>
     Public Function MACRO_COPYPROPERTIES(ByVal refDest As Properties, ByVal refSource As Properties, ByVal bIncludeAutoCad As Boolean) As Properties
-        Dim refProp As NodeLib.IProperty
-        Dim refPropertyDest As NodeLib.IProperty
+        Dim refProp As Property_Renamed
+        Dim refPropertyDest As Property_Renamed
 
         For Each refProp In refSource
             refPropertyDest = Nothing
-            If refDest.Exists(refProp.Key) Then
+            If refDest.Contains(refProp.Key) Then
                 refPropertyDest = refDest.Item(refProp.Key)
             End If
             If Not refPropertyDest Is Nothing Then
@@ -75,21 +75,21 @@ Public Module modVelvotroMACROS
                     Dim refEnt As NodeLib.INode
                     refEnt = CType(refProp.Value, NodeLib.INode)
                     If Not refEnt Is Nothing Then
-                        Desktop.DefaultInstance.ProcessMessage("Sletter reference til '" & refEnt.Name() & "'", Enums.enmMessageType.msgInformation)
-                        refPropertyDest.SetValue(Nothing)
+                        Desktop.DefaultInstance.x_ProcessMessage("Sletter reference til '" & refEnt.Name() & "'", Enums.enmMessageType.msgInformation)
+                        refPropertyDest.x_SetValue(Nothing)
                     End If
                 ElseIf refProp.IsObject Then
                     Dim refItem As NodeLib.INode
                     refItem = CType(refProp.Value, NodeLib.INode)
-                    refPropertyDest.SetValue(refItem)
+                    refPropertyDest.x_SetValue(refItem)
                 Else
                     ' The AutoCAD exclusion only applies to plain values; object-valued properties
                     ' are always copied.
                     If Not bIncludeAutoCad And refPropertyDest.PropertyType.Key = "PROP_AUTOCADFILE" Then GoTo SkipProp
-                    refPropertyDest.SetValue(refProp.Value)
+                    refPropertyDest.x_SetValue(refProp.Value)
                 End If
 SkipProp:
-                refPropertyDest.IsDirty = True
+                refPropertyDest.x_SetDirty(True)
             End If
         Next
     End Function
@@ -142,7 +142,7 @@ SkipProp:
         With refDatabase.RegistryNodes
             For Each refNodeEntity In .Item("REG_CHILDENTITIES").ChildNodes
                 For Each refRole In .Item(refNodeEntity.Key). _
-                                Item("NROL_ROLEENTITIES")
+                                Values("NROL_ROLEENTITIES")
                     If refRole.Key = strRoleType Then
                         MACRO_CREATEROLEENTITY = MACRO_CREATEENTITY(refDatabase, refProject, refNodeEntity.Key, eventManager, , , Desktop.DefaultInstance, Nothing)
                         GoTo Exit_Function
@@ -168,7 +168,7 @@ Exit_Function:
         With refEntity.DataBase.RegistryNodes
             If Not .Item(refChildEntity.EntityType.Key) Is Nothing Then
                 For Each refRole In .Item(refChildEntity.EntityType.Key). _
-                                Item("NROL_ROLEENTITIES")
+                                Values("NROL_ROLEENTITIES")
                     If MACRO_ACCEPTROLE(refEntity, refRole.Key) Then
                         MACRO_ACCEPTCHILDENTITY = True
                         GoTo Exit_Function
@@ -192,7 +192,7 @@ Exit_Function:
 
         With refEntity.DataBase.RegistryNodes
             For Each refNode In .Item(refEntity.EntityType.Key). _
-                                 Item("NROL_ROLEENTITIES")
+                                 Values("NROL_ROLEENTITIES")
                 strList = strList & refNode.Key & ","
             Next
         End With
@@ -207,7 +207,7 @@ Exit_Function:
         Dim refRole As RegistryNode
 
         For Each refRole In refRoot.DataBase.RegistryNodes.Item(refRoot.EntityType.Key). _
-                        Item("NROL_CHILDROLES")
+                        Values("NROL_CHILDROLES")
             If refRole.Key = strRoleKey Then
                 MACRO_ACCEPTROLE = True
                 GoTo Exit_Function
@@ -421,8 +421,8 @@ Exit_Function:
     End Function
 
     ''' <summary>
-    ''' Only "JET4" yields an OLE DB connection; every other type, including "MYSQL" and "", yields
-    ''' a SqlConnection. The connection is returned unopened.
+    ''' "JET4" yields an OLE DB connection, "MYSQL" a MySQL connection; every other type, including
+    ''' "", yields a SqlConnection. The connection is returned unopened.
     ''' </summary>
     Public Function MACRO_GETCONNECTION(Optional ByVal strFilename As String = "", Optional ByVal strServerName As String = "", Optional ByVal strDatabaseName As String = "", Optional ByVal fUseShapeProvider As Boolean = False, Optional ByVal strUID As String = "", Optional ByVal strPWD As String = "", Optional ByVal strDatabaseType As String = "") As System.Data.Common.DbConnection
         Dim strConnectstring As String
@@ -432,6 +432,8 @@ Exit_Function:
             Return New System.Data.OleDb.OleDbConnection(strConnectstring)
         ElseIf strDatabaseType = "SQL7" Then
             Return New System.Data.SqlClient.SqlConnection(strConnectstring)
+        ElseIf strDatabaseType = "MYSQL" Then
+            Return New CoreLab.MySql.MySqlConnection(strConnectstring)
         Else
             Return New System.Data.SqlClient.SqlConnection(strConnectstring)
         End If

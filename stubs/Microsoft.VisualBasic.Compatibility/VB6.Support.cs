@@ -54,6 +54,11 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
 						result.Append(new string('m', run));
 						afterHour = false;
 						break;
+					case 'y':
+					case 'd':
+						result.Append(token.ToLowerInvariant());
+						afterHour = false;
+						break;
 					case 'h':
 						result.Append(twelveHour ? token.ToLowerInvariant() : token.ToUpperInvariant());
 						afterHour = true;
