@@ -18,8 +18,10 @@ Partial Public Class Database
 		' The column is added as nullable, so existing rows stay valid and every key not updated
 		' below keeps a null description. It must run before any statement that names
 		' NodeDescription, including the language-row inserts for the new enterprise types further
-		' down.
+		' down. A database whose base schema already holds the column keeps it.
+		On Error Resume Next
 		objCalc.RunSQL(Me, "alter table RegistryLanguage add NodeDescription varchar(250) null")
+		On Error GoTo 0
 		' These updates match on NodeKey only, with no LanguageCode filter. Every language row of
 		' a key therefore receives the same Danish text. An UPDATE that matches no row changes
 		' nothing and is not an SQL error, so a missing key passes silently.
@@ -104,7 +106,7 @@ Partial Public Class Database
 		objCalc.RunSQL(Me, "update RegistryLanguage set NodeDescription = 'Hvor der ikke findes data' where NodeKey = 'CP_EMPTY'")
 		objCalc.RunSQL(Me, "update RegistryLanguage set NodeDescription = 'Et projekt definerer alle faser i byggeriet, inkl. byggesagen. Et projekt bør ikke have mere end én byggesagsbeskrivelse' where NodeKey = 'PT_PROJECT'")
 		objCalc.RunSQL(Me, "update RegistryLanguage set NodeDescription = 'En produktbank er et internt projekt hvori man kan gemme informationer for genbrug til andre projekter. En såkaldt vidensdatabase' where NodeKey ='PT_PRODUCTBANK'")
-		' Expects a database where neither the NodeDescription column nor this index exists yet.
+		' Expects a database where this index does not exist yet.
 		' The index is not unique, so equal NodeSortOrder values remain allowed across Registry
 		' rows.
 		objCalc.RunSQL(Me, "Create INDEX NodeSortOrder ON Registry (NodeSortOrder)")

@@ -414,7 +414,9 @@ Partial Public Class Database
 
         With Me.Entity_Location
             .Desktop.x_ProcessMessage("Opgraderer til db v.828", Enums.enmMessageType.RemoteServerCall)
+            On Error Resume Next
             .RunSQL(Me, "alter table RegistryLanguage add NodeDescription varchar(250) null")
+            On Error GoTo 0
             .RunSQL(Me, "INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType,  PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden) VALUES ('PROP_EXTRAA','DT_TEXT','NULL','PCAT_SYSTEMGENERAL', 0,0,110, 1)")
             .RunSQL(Me, "INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType,  PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden) VALUES ('PROP_EXTRAB','DT_TEXT','NULL','PCAT_SYSTEMGENERAL', 0,0,111, 1)")
             .RunSQL(Me, "INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType,  PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden) VALUES ('PROP_EXTRAC','DT_TEXT','NULL','PCAT_SYSTEMGENERAL', 0,0,112, 1)")

@@ -24,8 +24,8 @@ Partial Public Class Database
 #Region "Database Update To Version 840"
     ''' <summary>
     ''' Upgrade step for db v.840. It adds the NodeDescription column and eleven price property
-    ''' types. Each type gets a DK label and is linked to both ET_BUILDINGPART and ET_DETAIL. The
-    ''' ALTER fails if NodeDescription already exists, so this step must run only once per database.
+    ''' types. Each type gets a DK label and is linked to both ET_BUILDINGPART and ET_DETAIL. A
+    ''' NodeDescription column that already exists (from step 723 or the base schema) stays.
     ''' </summary>
     Private Sub UpgradeTo10100840()
 
@@ -35,7 +35,9 @@ Partial Public Class Database
             Entity_Location.Desktop.x_ProcessMessage("Opgraderer til db v.840", Enums.enmMessageType.Information, Nothing)
 
             ' alter RegistryLanguage table - add NodeDescription column to table 
+            On Error Resume Next
             .RunSQL(Me, "alter table RegistryLanguage add NodeDescription varchar(250) null")
+            On Error GoTo 0
 
             '' Price
             '' Insert new PropertyTypes (11 pcs)

@@ -138,6 +138,10 @@ Partial Public Class Database
                 ' Jet's autoincrement id is declared as the PRIMARY KEY.
                 Entity_Location.RunSQL(Me, "create table IndexTable ( id autoincrement PRIMARY KEY, filename string , filedata OLEObject , version int )")
                 Entity_Location.RunSQL(Me, "create table BufferTable ( id autoincrement PRIMARY KEY , docdata longtext , doccontent longtext , state string)")
+            ElseIf DatabaseType = "MYSQL" Then
+                ' MySQL's dialect; the base schema may already hold both tables.
+                Entity_Location.RunSQL(Me, "create table if not exists IndexTable ( id int NOT NULL AUTO_INCREMENT PRIMARY KEY, filename longtext, filedata longblob, version int )")
+                Entity_Location.RunSQL(Me, "create table if not exists BufferTable ( id int NOT NULL AUTO_INCREMENT PRIMARY KEY, docdata varchar(1024), doccontent longtext, state varchar(1024))")
             Else
                 ' The non-Jet branch creates the tables only when this call returns False.
                 ' Otherwise only the version is written.

@@ -28,7 +28,7 @@ Public Class Desktop
         End Set
     End Property
 
-    Public Event RequestConnect()
+    Public Event RequestConnect(ByVal refDatabase As Database, ByRef fCanceled As Boolean)
     Public Event RequestDisconnect(ByVal refDatabase As Database, ByRef fCanceled As Boolean)
 
     Public Event RedrawItem(ByRef refItem As NodeLib.INode, ByVal fRedrawView As Boolean, ByVal fRedrawName As Boolean, ByVal fRedrawIcon As Boolean, ByVal fRedrawToolbar As Boolean, ByVal fRedrawSubTree As Boolean, ByVal strRedrawRoleKey As String)

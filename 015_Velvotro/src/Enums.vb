@@ -52,6 +52,23 @@ Public Class Enums
     Public Enum enmLogGroup
         lgProfile = 0
         lgSql = 1
+        ' The client's log groups.
+        LG_ANY_MESSAGE = 2
+        LG_DEBUG = 3
+        LG_VELVOTRO = 4
+        LG_EXPORT = 5
+        LG_IMPORT = 6
+        LG_INDEX_MESSAGE = 7
+        LG_TIMING = 8
+        LG_DATABASE = 9
+        [ERROR] = 10
+        Licens = 11
+        Errors = [ERROR]
+        LogErrors = [ERROR]
+        grpError = [ERROR]
+        INFO = LG_ANY_MESSAGE
+        ENTRY_HANDLER = LG_DEBUG
+        DataAccess = LG_DATABASE
     End Enum
     Public Enum enmVelvotroFunctions
         lfShowProjectTree
@@ -236,6 +253,35 @@ Public Class Enums
         ACTION_CONNECTIONS = 106
         VELVOTRO_INFO_FINALGROUP = 107
         VELVOTRO_RENDER_CALCULATEEXCLUSION = 108
+    End Enum
+    ''' <summary>
+    ''' Property keys that the client names by enum; ToString gives the key.
+    ''' </summary>
+    Public Enum enmPropertyKey
+        PROP_QTYMIN
+        PROP_QTYMAX
+        PROP_PRICE
+        PROP_DG
+        PROP_MFACTOR
+        PROP_KFACTOR
+        PROP_WORKTYPE
+        PROP_PRISBAERENDE
+        PROP_KVALITET
+    End Enum
+    ''' <summary>
+    ''' Registry node keys that the client names by enum; ToString gives the key.
+    ''' </summary>
+    Public Enum enmRegistryNodeKey
+        PT_PROJECT
+        PT_PRODUCTBANK
+        BOOL_YES
+    End Enum
+    ''' <summary>
+    ''' Role keys that the client names by enum; ToString gives the key.
+    ''' </summary>
+    Public Enum enmRoleKey
+        RL_PRICE
+        RL_WORKDESCR
     End Enum
     Public Enum enmMessageType
         mtNormal = 0

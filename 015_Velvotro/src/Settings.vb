@@ -56,6 +56,11 @@ Public Class Settings
         pvSchoolVersion
         pvFullVersion
         pvNeedsActivation
+        ' The client's names.
+        edDemo = pvDemoVersion
+        PROGRAM_VERSION_DEMO = pvDemoVersion
+        edSkole = pvSchoolVersion
+        edImage = pvFullVersion
     End Enum
     Private m As udtSettings
 

@@ -250,11 +250,11 @@ Public Class SearchEntityToListViewTransformer
                                 End If
                                 ' The work type is read from the first RL_WORKDESCR child; when
                                 ' its value is Nothing, column 2 is left blank.
-                                If Not refEnt.get_Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value Is Nothing Then
+                                If Not refEnt.Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value Is Nothing Then
                                     If newitem.SubItems.Count > 2 Then
-                                        newitem.SubItems(2).Text = refEnt.get_Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value.Name
+                                        newitem.SubItems(2).Text = refEnt.Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value.Name
                                     Else
-                                        newitem.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, refEnt.get_Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value.Name))
+                                        newitem.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, refEnt.Children(Velvotro.Enums.enmRoleKey.RL_WORKDESCR.ToString).Item(1).ChildEntity.Properties.Item(Velvotro.Enums.enmPropertyKey.PROP_WORKTYPE.ToString).Value.Name))
                                     End If
                                 Else
                                     If newitem.SubItems.Count > 2 Then

@@ -74,7 +74,7 @@ Public Class Childs
             Next
         End Get
     End Property
-    Public Overloads ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GuidMatch
+    Public Overloads ReadOnly Property GetGuidMatch(ByVal vKey As Object) As NodeLib.INode Implements NodeLib.INodes.GetGuidMatch
         Get
             Return Nothing
         End Get

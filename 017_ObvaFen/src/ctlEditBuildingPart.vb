@@ -61,7 +61,7 @@ Public Class ctlEditBuildingPart
 
     Private Sub btnAutoCad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnAutoCad.Click
         ' The drawing is loaded from the entity into the picture control before it is opened.
-        CtlPicture1.PictureDWG = mEntity.Properties("PROP_AUTOCADFILE").Value
+        CtlPicture1.PictureDWG = mEntity.Properties.Item("PROP_AUTOCADFILE").Value
         CtlPicture1.RunAcad()
     End Sub
 
@@ -70,10 +70,10 @@ Public Class ctlEditBuildingPart
     ''' clears the display.
     ''' </summary>
     Private Sub btnDelPic_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnDelPic.Click
-        mEntity.Properties("PROP_AUTOCADFILE").Value = System.DBNull.Value
-        mEntity.Properties("PROP_PNGLARGE").Value = System.DBNull.Value
-        mEntity.Properties("PROP_PNGSMALL").Value = System.DBNull.Value
-        mEntity.Properties("PROP_PNGTHUMB").Value = System.DBNull.Value
+        mEntity.Properties.Item("PROP_AUTOCADFILE").Value = System.DBNull.Value
+        mEntity.Properties.Item("PROP_PNGLARGE").Value = System.DBNull.Value
+        mEntity.Properties.Item("PROP_PNGSMALL").Value = System.DBNull.Value
+        mEntity.Properties.Item("PROP_PNGTHUMB").Value = System.DBNull.Value
         CtlPicture1.DeletePicture()
     End Sub
     Private Function p_fixhttp(ByVal strURL As String) As String
@@ -87,7 +87,7 @@ Public Class ctlEditBuildingPart
         Dim refNode As Velvotro.RegistryNode
         Dim refOldNode As Velvotro.RegistryNode
         Dim strOldSfbCode As String
-        refOldNode = mEntity.Properties("PROP_SFBCLASS").Value
+        refOldNode = mEntity.Properties.Item("PROP_SFBCLASS").Value
         If refOldNode Is Nothing Then
             strOldSfbCode = ""
         Else
@@ -97,7 +97,7 @@ Public Class ctlEditBuildingPart
         ' Keys are compared so an unchanged selection is not written back. A missing old class
         ' compares as "".
         If refNode.Key <> strOldSfbCode Then
-            mEntity.Properties("PROP_SFBCLASS").Value = refNode
+            mEntity.Properties.Item("PROP_SFBCLASS").Value = refNode
         End If
         Call p_SetSFBText2()
     End Sub
@@ -116,8 +116,8 @@ Public Class ctlEditBuildingPart
     ''' </summary>
     Private Sub ctlEditExternalCADReference_ExternalReferencesPriceDisplayChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ctlEditExternalCADReference.ExternalReferencesPriceDisplayChanged
         If Not mDummy Then
-            If mEntity.Properties.Contains("PROP_EXTERNALSTRINGKEY") Then mEntity.Properties("PROP_EXTERNALSTRINGKEY").Value = Me.ctlEditExternalCADReference.ExternalStringKey
-            If mEntity.Properties.Contains("PROP_EXTERNALDESCRIPTION") Then mEntity.Properties("PROP_EXTERNALDESCRIPTION").Value = Me.ctlEditExternalCADReference.ExternalDescription
+            If mEntity.Properties.Contains("PROP_EXTERNALSTRINGKEY") Then mEntity.Properties.Item("PROP_EXTERNALSTRINGKEY").Value = Me.ctlEditExternalCADReference.ExternalStringKey
+            If mEntity.Properties.Contains("PROP_EXTERNALDESCRIPTION") Then mEntity.Properties.Item("PROP_EXTERNALDESCRIPTION").Value = Me.ctlEditExternalCADReference.ExternalDescription
         End If
     End Sub
 
@@ -127,26 +127,26 @@ Public Class ctlEditBuildingPart
     ''' </summary>
     Private Sub ctlEditPrice_PriceDisplayChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ctlEditPrice.PriceDisplayChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_QTYUNIT").Value = Me.ctlEditPrice.Unit
-            mEntity.Properties("PROP_UNITQUANTITY").Value = Me.ctlEditPrice.Quantity
-            mEntity.Properties("PROP_UNITPRICE").Value = Me.ctlEditPrice.UnitPrice
+            mEntity.Properties.Item("PROP_QTYUNIT").Value = Me.ctlEditPrice.Unit
+            mEntity.Properties.Item("PROP_UNITQUANTITY").Value = Me.ctlEditPrice.Quantity
+            mEntity.Properties.Item("PROP_UNITPRICE").Value = Me.ctlEditPrice.UnitPrice
 
-            mEntity.Properties("PROP_EXPPRICEA").Value = Me.ctlEditPrice.ExpPrice1
-            mEntity.Properties("PROP_EXPPRICEB").Value = Me.ctlEditPrice.ExpPrice2
-            mEntity.Properties("PROP_EXPPRICEADESC").Value = Me.ctlEditPrice.ExpPrice1Desc
-            mEntity.Properties("PROP_EXPPRICEBDESC").Value = Me.ctlEditPrice.ExpPrice2Desc
+            mEntity.Properties.Item("PROP_EXPPRICEA").Value = Me.ctlEditPrice.ExpPrice1
+            mEntity.Properties.Item("PROP_EXPPRICEB").Value = Me.ctlEditPrice.ExpPrice2
+            mEntity.Properties.Item("PROP_EXPPRICEADESC").Value = Me.ctlEditPrice.ExpPrice1Desc
+            mEntity.Properties.Item("PROP_EXPPRICEBDESC").Value = Me.ctlEditPrice.ExpPrice2Desc
 
-            mEntity.Properties("PROP_EXPPRICEAPERCENTAGE").Value = Me.ctlEditPrice.ExpPricePercentage1
-            mEntity.Properties("PROP_EXPPRICEBPERCENTAGE").Value = Me.ctlEditPrice.ExpPricePercentage2
+            mEntity.Properties.Item("PROP_EXPPRICEAPERCENTAGE").Value = Me.ctlEditPrice.ExpPricePercentage1
+            mEntity.Properties.Item("PROP_EXPPRICEBPERCENTAGE").Value = Me.ctlEditPrice.ExpPricePercentage2
 
-            mEntity.Properties("PROP_VSPRICE").Value = Me.ctlEditPrice.VSPrice
-            mEntity.Properties("PROP_VSPRICEID").Value = Me.ctlEditPrice.VSPriceID
-            mEntity.Properties("PROP_VSPRICEDESC").Value = Me.ctlEditPrice.VSPriceDesc
+            mEntity.Properties.Item("PROP_VSPRICE").Value = Me.ctlEditPrice.VSPrice
+            mEntity.Properties.Item("PROP_VSPRICEID").Value = Me.ctlEditPrice.VSPriceID
+            mEntity.Properties.Item("PROP_VSPRICEDESC").Value = Me.ctlEditPrice.VSPriceDesc
         End If
     End Sub
 
     Private Sub ctlPicture1_DblClick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CtlPicture1.DblClick
-        CtlPicture1.PictureDWG = mEntity.Properties("PROP_AUTOCADFILE").Value
+        CtlPicture1.PictureDWG = mEntity.Properties.Item("PROP_AUTOCADFILE").Value
         CtlPicture1.RunAcad()
     End Sub
 
@@ -196,10 +196,10 @@ Public Class ctlEditBuildingPart
             If CMDLG_OpenFile(Handle.ToInt32, CurDir, PIC_FILE_FORMATS, strfn) Then
                 CtlPicture1.Browse(strfn)
                 frmPreview.Close()
-                mEntity.Properties("PROP_AUTOCADFILE").Value = CtlPicture1.PictureDWG
-                mEntity.Properties("PROP_PNGLARGE").Value = CtlPicture1.PicturePNGhRes
-                mEntity.Properties("PROP_PNGSMALL").Value = CtlPicture1.PicturePNGlRes
-                mEntity.Properties("PROP_PNGTHUMB").Value = CtlPicture1.PicturePNGthumb
+                mEntity.Properties.Item("PROP_AUTOCADFILE").Value = CtlPicture1.PictureDWG
+                mEntity.Properties.Item("PROP_PNGLARGE").Value = CtlPicture1.PicturePNGhRes
+                mEntity.Properties.Item("PROP_PNGSMALL").Value = CtlPicture1.PicturePNGlRes
+                mEntity.Properties.Item("PROP_PNGTHUMB").Value = CtlPicture1.PicturePNGthumb
                 ' Refills the tab so btnAutoCad follows whether the new drawing exists.
                 SetTabProperties()
             End If
@@ -213,7 +213,7 @@ Public Class ctlEditBuildingPart
         Dim refNode As Velvotro.RegistryNode
         Dim refOldNode As Velvotro.RegistryNode
         Dim strOldSfbCode As String
-        refOldNode = mEntity.Properties("PROP_SFBCLASS").Value
+        refOldNode = mEntity.Properties.Item("PROP_SFBCLASS").Value
         If refOldNode Is Nothing Then
             strOldSfbCode = ""
         Else
@@ -221,7 +221,7 @@ Public Class ctlEditBuildingPart
         End If
         refNode = CType(SelectTreeNode(mEntity.DataBase.RegistryNodes("SFB").NodeName, refOldNode.NodeName), Velvotro.RegistryNode)
         If refNode.Key <> strOldSfbCode Then
-            mEntity.Properties("PROP_SFBCLASS").Value = refNode
+            mEntity.Properties.Item("PROP_SFBCLASS").Value = refNode
         End If
         Call p_SetSFBText2()
     End Sub
@@ -235,7 +235,7 @@ Public Class ctlEditBuildingPart
 
         Dim refSfB As Velvotro.RegistryNode
         Dim strSfbNumber As String
-        refSfB = CType(mEntity.Properties("PROP_SFBCLASS").Value, Velvotro.RegistryNode)
+        refSfB = CType(mEntity.Properties.Item("PROP_SFBCLASS").Value, Velvotro.RegistryNode)
         ' The class is only changed through btnSfb2, so the text box is never editable.
         txtSfb2.Enabled = False
         If Not refSfB Is Nothing Then
@@ -243,10 +243,10 @@ Public Class ctlEditBuildingPart
         Else
             txtSfb2.Text = "(ingen SfB reference)"
         End If
-        If Not mEntity.Properties("PROP_SFBREVISIONNO") Is Nothing Then
+        If Not mEntity.Properties.Item("PROP_SFBREVISIONNO") Is Nothing Then
 
             mDummy = True
-            txtID.Text = mEntity.Properties("PROP_SFBREVISIONNO").ValueText
+            txtID.Text = mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText
             txtID.Enabled = ControlEnabled
             mDummy = False
 
@@ -259,22 +259,22 @@ Public Class ctlEditBuildingPart
 
             txtIDogNavn.Enabled = False
             ' A DBNull revision shows the name only and clears the ID box.
-            If IsDBNull(mEntity.Properties("PROP_SFBREVISIONNO").Value) Then
+            If IsDBNull(mEntity.Properties.Item("PROP_SFBREVISIONNO").Value) Then
                 txtIDogNavn.Text = mEntity.EntityName
                 mDummy = True
                 txtID.Text = ""
                 mDummy = False
             Else
                 ' Revision "000" with no usable class shows the name alone.
-                If (mEntity.Properties("PROP_SFBREVISIONNO").ValueText = "000") And (strSfbNumber = "x") Then
+                If (mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText = "000") And (strSfbNumber = "x") Then
                     txtIDogNavn.Text = mEntity.EntityName
                     txtID.Text = ""
                 Else
                     ' Example: SfBNumber "21", revision "003", name "Wall" gives "21.003 Wall".
                     ' With no class or the NULLREF class the number part is "x".
-                    txtIDogNavn.Text = strSfbNumber & "." & mEntity.Properties("PROP_SFBREVISIONNO").ValueText & " " & mEntity.EntityName
+                    txtIDogNavn.Text = strSfbNumber & "." & mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText & " " & mEntity.EntityName
                     mDummy = True
-                    txtID.Text = mEntity.Properties("PROP_SFBREVISIONNO").ValueText
+                    txtID.Text = mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText
                     mDummy = False
                 End If
             End If
@@ -292,20 +292,20 @@ Public Class ctlEditBuildingPart
 
     Private Sub txtID_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtID.Change
         If Not mDummy Then
-            mEntity.Properties("PROP_SFBREVISIONNO").Value = (txtID.Text)
+            mEntity.Properties.Item("PROP_SFBREVISIONNO").Value = (txtID.Text)
         End If
     End Sub
 
 
     Private Sub txtProducentURL_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtProducentURL.Change
-        If Not mDummy Then mEntity.Properties("PROP_CONTACTURL").Value = txtProducentURL.Text
+        If Not mDummy Then mEntity.Properties.Item("PROP_CONTACTURL").Value = txtProducentURL.Text
         ' The button state is updated even while mDummy suppresses the write to the entity.
         Command2.Enabled = Len(txtProducentURL.Text) > 0
     End Sub
 
 
     Private Sub txtProductURL_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtProductURL.Change
-        If Not mDummy Then mEntity.Properties("PROP_PRODUCTURL").Value = txtProductURL.Text
+        If Not mDummy Then mEntity.Properties.Item("PROP_PRODUCTURL").Value = txtProductURL.Text
         Command1.Enabled = Len(txtProductURL.Text) > 0
     End Sub
 
@@ -398,7 +398,7 @@ Public Class ctlEditBuildingPart
     Private Sub x_SetPictureData()
         CtlPicture1.Loading(False)
         ' Reads mEntity when the tick fires, so it loads the entity current at that moment.
-        CtlPicture1.PicturePNGthumb = mEntity.Properties("PROP_PNGTHUMB").Value
+        CtlPicture1.PicturePNGthumb = mEntity.Properties.Item("PROP_PNGTHUMB").Value
         CtlPicture1.Invalidate()
     End Sub
     ''' <summary>
@@ -430,29 +430,29 @@ Public Class ctlEditBuildingPart
 
                 Case 4
                     If mEntity.Properties.Contains("PROP_AUTOCADFILE") Then
-                        btnAutoCad.Enabled = mEntity.Properties("PROP_AUTOCADFILE").BlobExists
+                        btnAutoCad.Enabled = mEntity.Properties.Item("PROP_AUTOCADFILE").BlobExists
                     Else
                         btnAutoCad.Enabled = False
                     End If
-                    txtProducentURL.Text = mEntity.Properties("PROP_CONTACTURL").ValueText
-                    txtProductURL.Text = mEntity.Properties("PROP_PRODUCTURL").ValueText
+                    txtProducentURL.Text = mEntity.Properties.Item("PROP_CONTACTURL").ValueText
+                    txtProductURL.Text = mEntity.Properties.Item("PROP_PRODUCTURL").ValueText
                     Command1.Enabled = Len(txtProductURL.Text) > 0
                     Command2.Enabled = Len(txtProducentURL.Text) > 0
                     lblStamp.Text = mEntity.GuarantyStamp
-                    lblProducentName.Text = mEntity.Properties("PROP_PRODUCENT").ValueText
-                    lblProductNo.Text = mEntity.Properties("PROP_PRODUCTNO").ValueText
+                    lblProducentName.Text = mEntity.Properties.Item("PROP_PRODUCENT").ValueText
+                    lblProductNo.Text = mEntity.Properties.Item("PROP_PRODUCTNO").ValueText
                     ' The thumbnail is loaded on the timer tick (20 ms interval) instead of here,
                     ' so the tab can be drawn first.
                     tmrPicture.Enabled = True
 
                     ' Empty properties are skipped, so for those fields the price control keeps
                     ' the value it held before.
-                    If Not mEntity.Properties("PROP_UNITQUANTITY").IsEmpty Then
-                        ctlEditPrice.Quantity = mEntity.Properties("PROP_UNITQUANTITY").ValueText
+                    If Not mEntity.Properties.Item("PROP_UNITQUANTITY").IsEmpty Then
+                        ctlEditPrice.Quantity = mEntity.Properties.Item("PROP_UNITQUANTITY").ValueText
                     End If
                     Dim QtyUnit As Velvotro.RegistryNode
 
-                    QtyUnit = mEntity.Properties("PROP_QTYUNIT").Value
+                    QtyUnit = mEntity.Properties.Item("PROP_QTYUNIT").Value
 
                     If Not mEntity.DataBase.RegistryNodes("REG_UNITTYPES") Is Nothing Then
                         Me.ctlEditPrice.SetUnit(mEntity.DataBase.RegistryNodes("REG_UNITTYPES").SortedNode, QtyUnit)
@@ -462,49 +462,49 @@ Public Class ctlEditBuildingPart
                     ' tab can give an entity a unit. The value is whatever unit ctlEditPrice holds
                     ' after SetUnit.
                     If QtyUnit Is Nothing Then 'Writes default unit to this item.
-                        mEntity.Properties("PROP_QTYUNIT").Value = Me.ctlEditPrice.Unit
+                        mEntity.Properties.Item("PROP_QTYUNIT").Value = Me.ctlEditPrice.Unit
                     End If
 
-                    QtyUnit = mEntity.Properties("PROP_QTYUNIT").Value
+                    QtyUnit = mEntity.Properties.Item("PROP_QTYUNIT").Value
 
-                    If Not mEntity.Properties("PROP_UNITPRICE").IsEmpty Then
-                        ctlEditPrice.UnitPrice = mEntity.Properties("PROP_UNITPRICE").ValueText
-                    End If
-
-                    If Not mEntity.Properties("PROP_EXPPRICEA").IsEmpty Then
-                        ctlEditPrice.ExpPrice1 = mEntity.Properties("PROP_EXPPRICEA").ValueText
-                    End If
-                    If Not mEntity.Properties("PROP_EXPPRICEB").IsEmpty Then
-                        ctlEditPrice.ExpPrice2 = mEntity.Properties("PROP_EXPPRICEB").ValueText
-                    End If
-                    If Not mEntity.Properties("PROP_EXPPRICEADESC").IsEmpty Then
-                        ctlEditPrice.ExpPrice1Desc = mEntity.Properties("PROP_EXPPRICEADESC").ValueText
-                    End If
-                    If Not mEntity.Properties("PROP_EXPPRICEBDESC").IsEmpty Then
-                        ctlEditPrice.ExpPrice2Desc = mEntity.Properties("PROP_EXPPRICEBDESC").ValueText
+                    If Not mEntity.Properties.Item("PROP_UNITPRICE").IsEmpty Then
+                        ctlEditPrice.UnitPrice = mEntity.Properties.Item("PROP_UNITPRICE").ValueText
                     End If
 
-
-                    If Not mEntity.Properties("PROP_EXPPRICEAPERCENTAGE").IsEmpty Then
-                        ctlEditPrice.ExpPricePercentage1 = mEntity.Properties("PROP_EXPPRICEAPERCENTAGE").ValueText
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEA").IsEmpty Then
+                        ctlEditPrice.ExpPrice1 = mEntity.Properties.Item("PROP_EXPPRICEA").ValueText
                     End If
-                    If Not mEntity.Properties("PROP_EXPPRICEBPERCENTAGE").IsEmpty Then
-                        ctlEditPrice.ExpPricePercentage2 = mEntity.Properties("PROP_EXPPRICEBPERCENTAGE").ValueText
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEB").IsEmpty Then
+                        ctlEditPrice.ExpPrice2 = mEntity.Properties.Item("PROP_EXPPRICEB").ValueText
+                    End If
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEADESC").IsEmpty Then
+                        ctlEditPrice.ExpPrice1Desc = mEntity.Properties.Item("PROP_EXPPRICEADESC").ValueText
+                    End If
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEBDESC").IsEmpty Then
+                        ctlEditPrice.ExpPrice2Desc = mEntity.Properties.Item("PROP_EXPPRICEBDESC").ValueText
                     End If
 
 
-                    If Not mEntity.Properties("PROP_VSPRICE").IsEmpty Then
-                        ctlEditPrice.VSPrice = mEntity.Properties("PROP_VSPRICE").ValueText
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEAPERCENTAGE").IsEmpty Then
+                        ctlEditPrice.ExpPricePercentage1 = mEntity.Properties.Item("PROP_EXPPRICEAPERCENTAGE").ValueText
                     End If
-                    If Not mEntity.Properties("PROP_VSPRICEID").IsEmpty Then
-                        ctlEditPrice.VSPriceID = mEntity.Properties("PROP_VSPRICEID").ValueText
-                    End If
-                    If Not mEntity.Properties("PROP_VSPRICEDESC").IsEmpty Then
-                        ctlEditPrice.VSPriceDesc = mEntity.Properties("PROP_VSPRICEDESC").ValueText
+                    If Not mEntity.Properties.Item("PROP_EXPPRICEBPERCENTAGE").IsEmpty Then
+                        ctlEditPrice.ExpPricePercentage2 = mEntity.Properties.Item("PROP_EXPPRICEBPERCENTAGE").ValueText
                     End If
 
-                    If Not mEntity.Properties("PROP_SFBCLASS").IsEmpty Then
-                        ctlEditPrice.SfB = CType(mEntity.Properties("PROP_SFBCLASS").Value, Velvotro.RegistryNode)
+
+                    If Not mEntity.Properties.Item("PROP_VSPRICE").IsEmpty Then
+                        ctlEditPrice.VSPrice = mEntity.Properties.Item("PROP_VSPRICE").ValueText
+                    End If
+                    If Not mEntity.Properties.Item("PROP_VSPRICEID").IsEmpty Then
+                        ctlEditPrice.VSPriceID = mEntity.Properties.Item("PROP_VSPRICEID").ValueText
+                    End If
+                    If Not mEntity.Properties.Item("PROP_VSPRICEDESC").IsEmpty Then
+                        ctlEditPrice.VSPriceDesc = mEntity.Properties.Item("PROP_VSPRICEDESC").ValueText
+                    End If
+
+                    If Not mEntity.Properties.Item("PROP_SFBCLASS").IsEmpty Then
+                        ctlEditPrice.SfB = CType(mEntity.Properties.Item("PROP_SFBCLASS").Value, Velvotro.RegistryNode)
                     End If
                 Case 1 'TabPage2                   
                     Me.ctlProps.SetEntity(mEntity)
@@ -513,10 +513,10 @@ Public Class ctlEditBuildingPart
                     Me.ctlEditDocument.SetEntity(mEntity, "RL_CHAPTER", True)
                 Case 5
                     ' Each property is read only if the entity type has it.
-                    If mEntity.Properties.Contains("PROP_EXTERNALSTRINGKEY") AndAlso Not mEntity.Properties("PROP_EXTERNALSTRINGKEY").IsEmpty Then ctlEditExternalCADReference.ExternalStringKey = CStr(mEntity.Properties("PROP_EXTERNALSTRINGKEY").ValueText)
-                    If mEntity.Properties.Contains("PROP_EXTERNALLOCATION") Then ctlEditExternalCADReference.ExternalLocation = CStr(mEntity.Properties("PROP_EXTERNALLOCATION").ValueText)
-                    If mEntity.Properties.Contains("PROP_EXTERNALREFERENCE") Then ctlEditExternalCADReference.ExternalReference = CStr(mEntity.Properties("PROP_EXTERNALREFERENCE").ValueText)
-                    If mEntity.Properties.Contains("PROP_EXTERNALDESCRIPTION") Then ctlEditExternalCADReference.ExternalDescription = CStr(mEntity.Properties("PROP_EXTERNALDESCRIPTION").ValueText)
+                    If mEntity.Properties.Contains("PROP_EXTERNALSTRINGKEY") AndAlso Not mEntity.Properties.Item("PROP_EXTERNALSTRINGKEY").IsEmpty Then ctlEditExternalCADReference.ExternalStringKey = CStr(mEntity.Properties.Item("PROP_EXTERNALSTRINGKEY").ValueText)
+                    If mEntity.Properties.Contains("PROP_EXTERNALLOCATION") Then ctlEditExternalCADReference.ExternalLocation = CStr(mEntity.Properties.Item("PROP_EXTERNALLOCATION").ValueText)
+                    If mEntity.Properties.Contains("PROP_EXTERNALREFERENCE") Then ctlEditExternalCADReference.ExternalReference = CStr(mEntity.Properties.Item("PROP_EXTERNALREFERENCE").ValueText)
+                    If mEntity.Properties.Contains("PROP_EXTERNALDESCRIPTION") Then ctlEditExternalCADReference.ExternalDescription = CStr(mEntity.Properties.Item("PROP_EXTERNALDESCRIPTION").ValueText)
                 Case Else
 
             End Select

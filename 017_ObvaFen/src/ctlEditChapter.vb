@@ -167,13 +167,13 @@ Friend Partial Class ctlEditChapter
 					chkStatus.Visible = boolChapType
 					' VB converts True to -1 and False to 0, so Math.Abs gives 1 (Checked) for a
 					' done chapter and 0 (Unchecked) otherwise.
-					chkStatus.CheckState = Math.Abs(refLink.ChildEntity.StatusType.Key = "STATUS_OK")
+					chkStatus.CheckState = Math.Abs(CInt(refLink.ChildEntity.StatusType.Key = "STATUS_OK"))
 					chkStatus.Enabled = ControlEnabled
 					
 					chkAutoNum.Visible = boolChapType
 					' Same conversion as the status box: AutoNumbered True gives 1, which is
 					' Checked.
-					chkAutoNum.CheckState = Math.Abs(refLink.ChildEntity.AutoNumbered)
+					chkAutoNum.CheckState = Math.Abs(CInt(refLink.ChildEntity.AutoNumbered))
 					chkAutoNum.Enabled = ControlEnabled
 					
 					txtChapter.ViewOnly = Not ControlEnabled
@@ -212,9 +212,9 @@ Friend Partial Class ctlEditChapter
 	Private Function GetTextFromTextType(ByVal textType As String, ByRef text As String) As Boolean
 		If Not (mLink Is Nothing) Then
 			WriteLog(" Reading text from link " & mLink.LinkGUID & " name " & mLink.ChildEntity.EntityName & " parent " & mLink.RootEntity.Key & "pname " & mLink.RootEntity.EntityName, Enums.enmLogGroup.ENTRY_HANDLER)
-			If Not (mLink.ChildEntity.Properties(mTextTypeDescriptions(textType)) Is Nothing) Then
+			If Not (mLink.ChildEntity.Properties.Item(mTextTypeDescriptions(textType)) Is Nothing) Then
 				WriteLog(" Reading text from link " & mLink.LinkGUID & " name " & mLink.ChildEntity.EntityName, Enums.enmLogGroup.ENTRY_HANDLER)
-				text = mLink.ChildEntity.Properties(mTextTypeDescriptions(textType)).ValueText
+				text = mLink.ChildEntity.Properties.Item(mTextTypeDescriptions(textType)).ValueText
 			End If
 		End If
 		' Always returns True; if the entity has no such property, text is left as passed in.
@@ -547,7 +547,7 @@ Friend Partial Class ctlEditChapter
         ' txtChapter is disabled for work descriptions and for empty selections, so their names
         ' are never written here.
         If txtChapter.Enabled And Not mInit Then
-            MACRO_ENTITY(mLink).Properties("PROP_NAME").Value = txtChapter.Text
+            MACRO_ENTITY(mLink).Properties.Item("PROP_NAME").Value = txtChapter.Text
             RaiseEvent ChapterTextChanged(Me, New ChapterTextChangedEventArgs(txtChapter.Text))
         End If
 	End Sub

@@ -103,7 +103,7 @@ Friend Class ctlEditHeader
             imgEntity.Image = LoadLargeIcon(NodeIcon(mEntity))
             ' Abs of a VB Boolean maps True (-1) to 1 (CheckState.Checked) and False (0) to 0
             ' (Unchecked).
-            chkStatus.CheckState = Math.Abs(mEntity.StatusType.Key = "STATUS_OK")
+            chkStatus.CheckState = Math.Abs(CInt(mEntity.StatusType.Key = "STATUS_OK"))
             mInitMode = False
         End If
     End Sub
@@ -166,7 +166,7 @@ Friend Class ctlEditHeader
                 If MACRO_ISCONNECTED(mEntity) Then
                     Me.ToolTip1.SetToolTip(Me.imgEntity, MACRO_ENTITY(refItem).EntityType.RegistryNode.NodeName)
                     Me.ctlEntityName.Enabled = mEnabled
-                    Me.chkStatus.CheckState = Math.Abs(mEntity.StatusType.Key = "STATUS_OK")
+                    Me.chkStatus.CheckState = Math.Abs(CInt(mEntity.StatusType.Key = "STATUS_OK"))
                     Call ShowControls(True)
                 Else
                     Call ShowControls(False)

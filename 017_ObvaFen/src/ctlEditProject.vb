@@ -64,11 +64,11 @@ Friend Class ctlEditProject
         ' Index 0 is the project illustration and any other index the organisation diagram. The
         ' full image and thumbnail are cleared together as DBNull, which SetPictureData tests for.
         If cmbPicturesTypes.SelectedIndex = 0 Then
-            mEntity.Properties("PROP_PNGPROJECT").value = System.DBNull.Value
-            mEntity.Properties("PROP_PNGPROJECTTHUMB").value = System.DBNull.Value
+            mEntity.Properties.Item("PROP_PNGPROJECT").value = System.DBNull.Value
+            mEntity.Properties.Item("PROP_PNGPROJECTTHUMB").value = System.DBNull.Value
         Else
-            mEntity.Properties("PROP_PNGORG").value = System.DBNull.Value
-            mEntity.Properties("PROP_PNGORGTHUMB").value = System.DBNull.Value
+            mEntity.Properties.Item("PROP_PNGORG").value = System.DBNull.Value
+            mEntity.Properties.Item("PROP_PNGORGTHUMB").value = System.DBNull.Value
         End If
         SetPictureData()
 
@@ -82,11 +82,11 @@ Friend Class ctlEditProject
             ctlPicture1.Browse(strFilename)
             frmPreview.Close()
             If cmbPicturesTypes.SelectedIndex = 0 Then
-                mEntity.Properties("PROP_PNGPROJECT").value = ctlPicture1.PicturePNGhRes
-                mEntity.Properties("PROP_PNGPROJECTTHUMB").value = ctlPicture1.PicturePNGthumb
+                mEntity.Properties.Item("PROP_PNGPROJECT").value = ctlPicture1.PicturePNGhRes
+                mEntity.Properties.Item("PROP_PNGPROJECTTHUMB").value = ctlPicture1.PicturePNGthumb
             Else
-                mEntity.Properties("PROP_PNGORG").value = ctlPicture1.PicturePNGhRes
-                mEntity.Properties("PROP_PNGORGTHUMB").value = ctlPicture1.PicturePNGthumb
+                mEntity.Properties.Item("PROP_PNGORG").value = ctlPicture1.PicturePNGhRes
+                mEntity.Properties.Item("PROP_PNGORGTHUMB").value = ctlPicture1.PicturePNGthumb
             End If
             ' Reloads the current tab. On the general tab this also redraws the picture from the
             ' stored thumbnail.
@@ -139,16 +139,16 @@ Friend Class ctlEditProject
         ' The event can fire before SetEntity, so the entity is checked as well. All five settings
         ' are written on every change.
         If Not (mDummy Or IsNothing(mEntity)) Then
-            mEntity.Properties("PROP_EXTERNALXMLLOCATION").value = Me.ctlEditExternalReferences.ExternalXMLLocation
-            mEntity.Properties("PROP_REPDATABASENAME").value = Me.ctlEditExternalReferences.RepDatabaseName
-            mEntity.Properties("PROP_REPSERVERNAME").value = Me.ctlEditExternalReferences.RepServerName
-            mEntity.Properties("PROP_REPPROJECTGUID").value = Me.ctlEditExternalReferences.RepProjectGUID
-            mEntity.Properties("PROP_REPPROJECTNAME").value = Me.ctlEditExternalReferences.RepProjectName
+            mEntity.Properties.Item("PROP_EXTERNALXMLLOCATION").value = Me.ctlEditExternalReferences.ExternalXMLLocation
+            mEntity.Properties.Item("PROP_REPDATABASENAME").value = Me.ctlEditExternalReferences.RepDatabaseName
+            mEntity.Properties.Item("PROP_REPSERVERNAME").value = Me.ctlEditExternalReferences.RepServerName
+            mEntity.Properties.Item("PROP_REPPROJECTGUID").value = Me.ctlEditExternalReferences.RepProjectGUID
+            mEntity.Properties.Item("PROP_REPPROJECTNAME").value = Me.ctlEditExternalReferences.RepProjectName
         End If
     End Sub
     Private Sub dtProject_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles dtProject.ValueChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_PROJECTDATE").value = dtProject.Value
+            mEntity.Properties.Item("PROP_PROJECTDATE").value = dtProject.Value
         End If
     End Sub
 
@@ -171,98 +171,98 @@ Friend Class ctlEditProject
     ''' </summary>
     Private Sub txtAddress_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAddress.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADDRESS").value = txtAddress.Text
+            mEntity.Properties.Item("PROP_ADDRESS").value = txtAddress.Text
         End If
 
     End Sub
 
     Private Sub txtAdviserAddress_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserAddress.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADVISERADDRESS").value = txtAdviserAddress.Text
+            mEntity.Properties.Item("PROP_ADVISERADDRESS").value = txtAdviserAddress.Text
         End If
     End Sub
 
     Private Sub txtAdviserCity_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserCity.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADVISERCITY").value = txtAdviserCity.Text
+            mEntity.Properties.Item("PROP_ADVISERCITY").value = txtAdviserCity.Text
         End If
     End Sub
 
     Private Sub txtAdviserCountry_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserCountry.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADVISERCOUNTRY").value = txtAdviserCountry.Text
+            mEntity.Properties.Item("PROP_ADVISERCOUNTRY").value = txtAdviserCountry.Text
         End If
     End Sub
 
     Private Sub txtAdviserName_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserName.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADVISERNAME").value = txtAdviserName.Text
+            mEntity.Properties.Item("PROP_ADVISERNAME").value = txtAdviserName.Text
         End If
     End Sub
 
     Private Sub txtAdviserZip_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserZip.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ADVISERZIP").value = txtAdviserZip.Text
+            mEntity.Properties.Item("PROP_ADVISERZIP").value = txtAdviserZip.Text
         End If
     End Sub
 
     Private Sub txtCaseNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCaseNo.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_CASENO").value = txtCaseNo.Text
+            mEntity.Properties.Item("PROP_CASENO").value = txtCaseNo.Text
         End If
     End Sub
 
     Private Sub txtCity_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCity.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_CITYNAME").value = txtCity.Text
+            mEntity.Properties.Item("PROP_CITYNAME").value = txtCity.Text
         End If
     End Sub
 
     Private Sub txtComments_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtComments.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_COMMENT").value = txtComments.Text
+            mEntity.Properties.Item("PROP_COMMENT").value = txtComments.Text
         End If
     End Sub
     Private Sub txtCountry_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCountry.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_COUNTRY").value = txtCountry.Text
+            mEntity.Properties.Item("PROP_COUNTRY").value = txtCountry.Text
         End If
     End Sub
 
     Private Sub txtCustomerNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCustomerNo.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_CUSTOMERNO").value = txtCustomerNo.Text
+            mEntity.Properties.Item("PROP_CUSTOMERNO").value = txtCustomerNo.Text
         End If
     End Sub
     Private Sub txtCustomerName_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCustomerName.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_CUSTOMERNAME").value = txtCustomerName.Text
+            mEntity.Properties.Item("PROP_CUSTOMERNAME").value = txtCustomerName.Text
         End If
     End Sub
 
     Private Sub txtMatricleNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtMatricleNo.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_MATRICLENO").value = txtMatricleNo.Text
+            mEntity.Properties.Item("PROP_MATRICLENO").value = txtMatricleNo.Text
         End If
     End Sub
 
     Private Sub txtReviewer_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtReviewer.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_REVIEWER").value = txtReviewer.Text
+            mEntity.Properties.Item("PROP_REVIEWER").value = txtReviewer.Text
         End If
     End Sub
 
     Private Sub txtBuildingCase_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtBuildingCase.TextChanged
         ' And does not short-circuit, so the property lookup runs even while mDummy is set. Unlike
         ' the other handlers, this one writes only when the entity has the property.
-        If Not mDummy And Not mEntity.Properties("PROP_BUILDINGCASE") Is Nothing Then
-            mEntity.Properties("PROP_BUILDINGCASE").value = txtBuildingCase.Text
+        If Not mDummy And Not mEntity.Properties.Item("PROP_BUILDINGCASE") Is Nothing Then
+            mEntity.Properties.Item("PROP_BUILDINGCASE").value = txtBuildingCase.Text
         End If
     End Sub
 
     Private Sub txtZip_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtZip.TextChanged
         If Not mDummy Then
-            mEntity.Properties("PROP_ZIPCODE").value = txtZip.Text
+            mEntity.Properties.Item("PROP_ZIPCODE").value = txtZip.Text
         End If
     End Sub
     Private Sub SetLanguage()
@@ -308,7 +308,7 @@ Friend Class ctlEditProject
             tabMain.Visible = False
 
             Dim refProjectype As Velvotro.RegistryNode
-            refProjectype = mEntity.Properties("PROP_PROJECTYPE").value
+            refProjectype = mEntity.Properties.Item("PROP_PROJECTYPE").value
             ' Projects and folders get the general tab with the project illustration chosen. Any
             ' other type starts on position 1.
             If refProjectype.Key = "PT_PROJECT" Or refProjectype.Key = "ET_FOLDER" Then
@@ -344,9 +344,9 @@ Friend Class ctlEditProject
         ' picture is cleared.
         On Error Resume Next
         If cmbPicturesTypes.SelectedIndex = 0 Then
-            vTemp = mEntity.Properties("PROP_PNGPROJECTTHUMB").value
+            vTemp = mEntity.Properties.Item("PROP_PNGPROJECTTHUMB").value
         Else
-            vTemp = mEntity.Properties("PROP_PNGORGTHUMB").value
+            vTemp = mEntity.Properties.Item("PROP_PNGORGTHUMB").value
         End If
 
         If IsDBNull(vTemp) Then
@@ -368,75 +368,75 @@ Friend Class ctlEditProject
         prpProperties = mEntity.Properties
         'Case No
         If prpProperties.Contains("PROP_CASENO") Then
-            txtCaseNo.Text = prpProperties("PROP_CASENO").value.ToString()
+            txtCaseNo.Text = prpProperties.Item("PROP_CASENO").value.ToString()
         End If
         'Matricle No
         If prpProperties.Contains("PROP_MATRICLENO") Then
-            txtMatricleNo.Text = prpProperties("PROP_MATRICLENO").value.ToString()
+            txtMatricleNo.Text = prpProperties.Item("PROP_MATRICLENO").value.ToString()
         End If
 
         'Customer No
         If prpProperties.Contains("PROP_CUSTOMERNO") Then
-            txtCustomerNo.Text = prpProperties("PROP_CUSTOMERNO").value.ToString()
+            txtCustomerNo.Text = prpProperties.Item("PROP_CUSTOMERNO").value.ToString()
         End If
         'Customer Name
         If prpProperties.Contains("PROP_CUSTOMERNAME") Then
-            txtCustomerName.Text = prpProperties("PROP_CUSTOMERNAME").value.ToString()
+            txtCustomerName.Text = prpProperties.Item("PROP_CUSTOMERNAME").value.ToString()
         End If
 
         'Customer Address
         If prpProperties.Contains("PROP_ADDRESS") Then
-            txtAddress.Text = prpProperties("PROP_ADDRESS").value.ToString()
+            txtAddress.Text = prpProperties.Item("PROP_ADDRESS").value.ToString()
         End If
         'Zip Code
         If prpProperties.Contains("PROP_ZIPCODE") Then
-            txtZip.Text = prpProperties("PROP_ZIPCODE").value.ToString()
+            txtZip.Text = prpProperties.Item("PROP_ZIPCODE").value.ToString()
         End If
         'City
         If prpProperties.Contains("PROP_CITYNAME") Then
-            txtCity.Text = prpProperties("PROP_CITYNAME").value.ToString()
+            txtCity.Text = prpProperties.Item("PROP_CITYNAME").value.ToString()
         End If
         'Country
         If prpProperties.Contains("PROP_COUNTRY") Then
-            txtCountry.Text = prpProperties("PROP_COUNTRY").value.ToString()
+            txtCountry.Text = prpProperties.Item("PROP_COUNTRY").value.ToString()
         End If
         'Adviser name
         If prpProperties.Contains("PROP_ADVISERNAME") Then
-            txtAdviserName.Text = prpProperties("PROP_ADVISERNAME").value.ToString()
+            txtAdviserName.Text = prpProperties.Item("PROP_ADVISERNAME").value.ToString()
         End If
         'Adviser address
         If prpProperties.Contains("PROP_ADVISERADDRESS") Then
-            txtAdviserAddress.Text = prpProperties("PROP_ADVISERADDRESS").value.ToString()
+            txtAdviserAddress.Text = prpProperties.Item("PROP_ADVISERADDRESS").value.ToString()
         End If
         'Adviser zip
         If prpProperties.Contains("PROP_ADVISERZIP") Then
-            txtAdviserZip.Text = prpProperties("PROP_ADVISERZIP").value.ToString()
+            txtAdviserZip.Text = prpProperties.Item("PROP_ADVISERZIP").value.ToString()
         End If
         'Adviser city
         If prpProperties.Contains("PROP_ADVISERCITY") Then
-            txtAdviserCity.Text = prpProperties("PROP_ADVISERCITY").value.ToString()
+            txtAdviserCity.Text = prpProperties.Item("PROP_ADVISERCITY").value.ToString()
         End If
         'Adviser country
         If prpProperties.Contains("PROP_ADVISERCOUNTRY") Then
-            txtAdviserCountry.Text = prpProperties("PROP_ADVISERCOUNTRY").value.ToString()
+            txtAdviserCountry.Text = prpProperties.Item("PROP_ADVISERCOUNTRY").value.ToString()
         End If
         'Reviewer
         If prpProperties.Contains("PROP_REVIEWER") Then
-            txtReviewer.Text = prpProperties("PROP_REVIEWER").value.ToString()
+            txtReviewer.Text = prpProperties.Item("PROP_REVIEWER").value.ToString()
         End If
         'Building case
         If prpProperties.Contains("PROP_BUILDINGCASE") Then
-            txtBuildingCase.Text = prpProperties("PROP_BUILDINGCASE").value.ToString()
+            txtBuildingCase.Text = prpProperties.Item("PROP_BUILDINGCASE").value.ToString()
         End If
         'Project date
         If prpProperties.Contains("PROP_PROJECTDATE") Then
             ' A missing or non-date value is replaced with today and written to the entity, so
             ' loading this tab can change the project.
-            If IsDate(prpProperties("PROP_PROJECTDATE").value) Then
-                dtProject.Value = CType(prpProperties("PROP_PROJECTDATE").value, Date)
+            If IsDate(prpProperties.Item("PROP_PROJECTDATE").value) Then
+                dtProject.Value = CType(prpProperties.Item("PROP_PROJECTDATE").value, Date)
             Else
                 dtProject.Value = Date.Today
-                prpProperties("PROP_PROJECTDATE").value = Date.Today
+                prpProperties.Item("PROP_PROJECTDATE").value = Date.Today
             End If
         End If
         'Picture
@@ -465,19 +465,19 @@ Friend Class ctlEditProject
         ' The external reference settings are filled only here, because SetTabProperties has no
         ' case for that page.
         If prpProperties.Contains("PROP_EXTERNALXMLLOCATION") Then
-            Me.ctlEditExternalReferences.ExternalXMLLocation = prpProperties("PROP_EXTERNALXMLLOCATION").value.ToString()
+            Me.ctlEditExternalReferences.ExternalXMLLocation = prpProperties.Item("PROP_EXTERNALXMLLOCATION").value.ToString()
         End If
         If prpProperties.Contains("PROP_REPDATABASENAME") Then
-            Me.ctlEditExternalReferences.RepDatabaseName = prpProperties("PROP_REPDATABASENAME").value.ToString()
+            Me.ctlEditExternalReferences.RepDatabaseName = prpProperties.Item("PROP_REPDATABASENAME").value.ToString()
         End If
         If prpProperties.Contains("PROP_REPSERVERNAME") Then
-            Me.ctlEditExternalReferences.RepServerName = prpProperties("PROP_REPSERVERNAME").value.ToString()
+            Me.ctlEditExternalReferences.RepServerName = prpProperties.Item("PROP_REPSERVERNAME").value.ToString()
         End If
         If prpProperties.Contains("PROP_REPPROJECTGUID") Then
-            Me.ctlEditExternalReferences.RepProjectGUID = prpProperties("PROP_REPPROJECTGUID").value.ToString()
+            Me.ctlEditExternalReferences.RepProjectGUID = prpProperties.Item("PROP_REPPROJECTGUID").value.ToString()
         End If
         If prpProperties.Contains("PROP_REPPROJECTNAME") Then
-            Me.ctlEditExternalReferences.RepProjectName = prpProperties("PROP_REPPROJECTNAME").value.ToString()
+            Me.ctlEditExternalReferences.RepProjectName = prpProperties.Item("PROP_REPPROJECTNAME").value.ToString()
         End If
         Me.ctlEditExternalReferences.SetDesktop(mEntity.Desktop)
 
@@ -493,7 +493,7 @@ Friend Class ctlEditProject
                 Case 1
                     mDummy = True
                     ' Appending empty text turns a Nothing or DBNull value into empty text.
-                    txtComments.Text = mEntity.Properties("PROP_COMMENT").value & ""
+                    txtComments.Text = mEntity.Properties.Item("PROP_COMMENT").value & ""
                     txtComments.Enabled = ControlEnabled
                     mDummy = False
                 Case 2

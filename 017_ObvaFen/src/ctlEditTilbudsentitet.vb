@@ -17,7 +17,7 @@ Public Class ctlEditTilbudsentitet
         If refEntity Is Nothing Then Return
 
         mEntity = refEntity
-        refEnterprise = mEntity.Properties("PROP_ENTERPRISE").Value
+        refEnterprise = mEntity.Properties.Item("PROP_ENTERPRISE").Value
 
         If ddEnterprise.Enabled = True Then
             ' ddEnterprise
@@ -25,15 +25,15 @@ Public Class ctlEditTilbudsentitet
             ' An entity without a trade takes the combo's selection after SetRootItem, so the
             ' stored and shown values agree.
             If refEnterprise Is Nothing Then
-                mEntity.Properties("PROP_ENTERPRISE").Value = ddEnterprise.SelectedItem
+                mEntity.Properties.Item("PROP_ENTERPRISE").Value = ddEnterprise.SelectedItem
             End If
         End If
 
         ' tbMaengde
-        tbMaengde.Text = mEntity.Properties("PROP_MAENGDE").ValueText
+        tbMaengde.Text = mEntity.Properties.Item("PROP_MAENGDE").ValueText
 
         ' tbEnhed
-        tbEnhed.Text = mEntity.Properties("PROP_ENHED").ValueText
+        tbEnhed.Text = mEntity.Properties.Item("PROP_ENHED").ValueText
 
         mInit = False
     End Sub
@@ -42,7 +42,7 @@ Public Class ctlEditTilbudsentitet
         Dim refNode As INode = e.refItem
 
         If mInit = False Then
-            mEntity.Properties("PROP_ENTERPRISE").Value = refNode
+            mEntity.Properties.Item("PROP_ENTERPRISE").Value = refNode
         End If
     End Sub
 
@@ -55,7 +55,7 @@ Public Class ctlEditTilbudsentitet
                 tbEnhed.Text = tbEnhed.Text.Substring(0, 16)
                 tbEnhed.SelectionStart = 16
             End If
-            mEntity.Properties("PROP_ENHED").Value = tbEnhed.Text
+            mEntity.Properties.Item("PROP_ENHED").Value = tbEnhed.Text
         End If
     End Sub
 
@@ -65,7 +65,7 @@ Public Class ctlEditTilbudsentitet
                 tbMaengde.Text = tbMaengde.Text.Substring(0, 16)
                 tbMaengde.SelectionStart = 16
             End If
-            mEntity.Properties("PROP_MAENGDE").Value = tbMaengde.Text
+            mEntity.Properties.Item("PROP_MAENGDE").Value = tbMaengde.Text
         End If
     End Sub
 End Class

@@ -240,7 +240,7 @@ Partial Friend Class ctlExternalReferences
         Dim mItem As NodeLib.INode
         mItem = e.refItem
 
-        Me.ctlMainView.refItem(Nothing, Nothing) = mItem
+        Me.ctlMainView.RootItem(Nothing, Nothing) = mItem
 
         ' Only a project node changes mSelectedManualProject; other nodes leave the previous
         ' project in place.

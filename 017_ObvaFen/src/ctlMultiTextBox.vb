@@ -28,7 +28,7 @@ Friend Class ctlMultiTextBox
 			MultiLine = Me.txtCtrl.Multiline
 		End Get
 		Set(ByVal Value As Integer)
-			
+			Me.txtCtrl.Multiline = Value
 		End Set
 	End Property
 	

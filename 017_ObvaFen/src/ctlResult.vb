@@ -100,7 +100,7 @@ Friend Class ctlResult
         ' later change of active query needs another Populate.
         If TypeOf refRootItem Is Project Then
             p = DirectCast(refRootItem, Project)
-            refRootItem = p.get_QueryObject(p.ActiveQuery)
+            refRootItem = p.QueryObject(p.ActiveQuery)
         End If
 
         If TypeOf refRootItem Is IEntity Then

@@ -86,7 +86,7 @@ Friend Class ctlView
 
   Private mRootItem As INode
   Private mDontErase As Boolean
-  Public WriteOnly Property RootItem(Optional ByVal entityToListViewTransformer As IEntityToListViewTransformer = Nothing, Optional ByVal filter As ctlFolders.ShowNodeFilter = Nothing) As INode
+  Default Public WriteOnly Property RootItem(ByVal entityToListViewTransformer As IEntityToListViewTransformer, Optional ByVal filter As ctlFolders.ShowNodeFilter = Nothing) As INode
 
     Set(ByVal Value As INode)
       mRootItem = Value

@@ -41,7 +41,7 @@ Public Sub SetItem(ByVal refItem As NodeLib.INode)
 
             ' True converts to -1 in VB, so Abs gives 1 (Checked) in the demo edition and 0
             ' (Unchecked) otherwise.
-            chkGuest.CheckState = System.Math.Abs(.Desktop.Settings.ProgramVersion = Velvotro.Settings.EProgramVersion.PROGRAM_VERSION_DEMO)
+            chkGuest.CheckState = System.Math.Abs(CInt(.Desktop.Settings.ProgramVersion = Velvotro.Settings.EProgramVersion.PROGRAM_VERSION_DEMO))
 
             ' Remote databases always start on the Guest account, replacing LastLogin and the
             ' stored password loaded above.

@@ -214,7 +214,7 @@ Friend Class frmEventHandler
         Dim oBuildingPart As Entity
         Dim oProject As Project
         Dim oProjectQuery As Query
-        Dim oNode As INode
+        Dim oNode As NodeLib.INode
         WriteLog("Before IsRequestedDBRegistered check", False)
         If IsRequestedDBRegistered(sServerName, sDBName, sDBFileName, oDB) Then
             WriteLog("After IsRequestedDBRegistered check", False)

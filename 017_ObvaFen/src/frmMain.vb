@@ -1029,6 +1029,7 @@ EH:
         AddHandler Global.Velvotro.Desktop.DefaultInstance.Settings.SplitViewChanged, AddressOf SplitViewChanged
 
         mBPasLicens = New BpasLicens(New LicenseReservedPersister)
+        AddHandler mBPasLicens.LogMessage, AddressOf WriteLogBPas
         mLicenseIdForm = New frmLicenseIdBPas(mBPasLicens)
         ' The LicenseFailed handler is attached before Initialize, so a failure reported during
         ' Initialize already shuts the application down.

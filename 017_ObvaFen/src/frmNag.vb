@@ -18,7 +18,7 @@ Partial Friend Class frmNag
 		ProgressBar1.Value = 0
 		ProgressBar2.Value = 0
         ' Day one of the trial shows 30; once DaysPassed reaches 31 the count is 0.
-        lblDaysLeft.Text = 30 - Velvotro.Desktop.Settings.DaysPassed + 1
+        lblDaysLeft.Text = 30 - Velvotro.Desktop.DefaultInstance.Settings.DaysPassed + 1
     If Val(lblDaysLeft.Text) <= 0 Then
             lblTimeout.Visible = True
         End If

@@ -39,9 +39,9 @@ Friend Class frmNew
 
             Select Case lstNew.SelectedItemKey
                 Case "PT_PROJECT"
-                    newEntity = proDB.CreateProject(Enums.enmProjectType.PROJECT)
+                    newEntity = proDB.CreateProject(Global.Enums.enmProjectType.PROJECT)
                 Case "PT_PRODUCTBANK"
-                    newEntity = proDB.CreateProject(Enums.enmProjectType.PRODUCTBANK)
+                    newEntity = proDB.CreateProject(Global.Enums.enmProjectType.PRODUCTBANK)
                 Case "ET_FILE"
                     ' The form stays hidden even when the file dialog is cancelled.
                     Me.HideMe()

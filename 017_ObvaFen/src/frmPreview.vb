@@ -191,7 +191,7 @@ Friend Class frmPreview
             End Try
 
             'lRes PNG
-            resizedBinPic = New System.Drawing.Bitmap(.PictureWidthPixelsOrig * .SizeLres, .PictureHeightPixelsOrig * .SizeLres)
+            resizedBinPic = New System.Drawing.Bitmap(CInt(.PictureWidthPixelsOrig * .SizeLres), CInt(.PictureHeightPixelsOrig * .SizeLres))
             graphic2 = Graphics.FromImage(resizedBinPic)
             graphic2.InterpolationMode = InterpolationMode.HighQualityBicubic
             ' The low-res and thumbnail images are drawn from newPic rather than from the source,
@@ -209,7 +209,7 @@ Friend Class frmPreview
             End Try
 
             'thumb PNG
-            resizedBinPic3 = New System.Drawing.Bitmap(.PictureWidthPixelsOrig * .SizeThumb, .PictureHeightPixelsOrig * .SizeThumb)
+            resizedBinPic3 = New System.Drawing.Bitmap(CInt(.PictureWidthPixelsOrig * .SizeThumb), CInt(.PictureHeightPixelsOrig * .SizeThumb))
             graphic3 = Graphics.FromImage(resizedBinPic3)
             graphic3.InterpolationMode = InterpolationMode.HighQualityBicubic
             graphic3.DrawImage(newPic, New Rectangle(0, 0, .PictureWidthPixelsOrig * .SizeThumb, .PictureHeightPixelsOrig * .SizeThumb), New Rectangle(0, 0, newPic.Width, newPic.Height), GraphicsUnit.Pixel)

@@ -235,7 +235,7 @@ Partial Friend Class frmPrint
         c = ""
         l = ""
         If Me.mEntityDoc.Entity.Properties.Contains("PROP_BTALPREFIX") Then
-            l = Me.mEntityDoc.Entity.Properties("PROP_BTALPREFIX").ValueText & " "
+            l = Me.mEntityDoc.Entity.Properties.Item("PROP_BTALPREFIX").ValueText & " "
         End If
         ' Builds "prefix type - name", e.g. prefix "12", type "Bygningsdel", name "Vægge/Gulve"
         ' gives "12 Bygningsdel - vægge gulve" after the replacements below.
@@ -386,8 +386,8 @@ Partial Friend Class frmPrint
 
         ' A revision number is used only when the property exists, holds a value, and a complete
         ' export was not requested.
-        If refEntity.BaseEntity.Properties.Contains("PROP_REVISIONNO") AndAlso Not IsDBNull(refEntity.BaseEntity.Properties("PROP_REVISIONNO").Value) AndAlso Not refEntity.BaseEntity.Properties("PROP_REVISIONNO") Is Nothing AndAlso Not completeExport Then
-            Me.mEntityDoc.RevisionId = CStr(refEntity.BaseEntity.Properties("PROP_REVISIONNO").Value)
+        If refEntity.BaseEntity.Properties.Contains("PROP_REVISIONNO") AndAlso Not IsDBNull(refEntity.BaseEntity.Properties.Item("PROP_REVISIONNO").Value) AndAlso Not refEntity.BaseEntity.Properties.Item("PROP_REVISIONNO") Is Nothing AndAlso Not completeExport Then
+            Me.mEntityDoc.RevisionId = CStr(refEntity.BaseEntity.Properties.Item("PROP_REVISIONNO").Value)
         Else
             Me.mEntityDoc.RevisionId = Nothing
         End If

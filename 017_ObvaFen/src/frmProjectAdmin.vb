@@ -203,14 +203,14 @@ Friend Class frmProjectAdmin
 		Me.btnHelp.Text = My.Resources.ResourceManager.GetString("str" & 105)
 
 		With Me.lstDatabaseUsers.Columns
-			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 112)), TwipsToPixelsX(1400))
-			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 122)), TwipsToPixelsX(2000))
+			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 112)), CInt(TwipsToPixelsX(1400)))
+			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 122)), CInt(TwipsToPixelsX(2000)))
 		End With
 
 		With Me.lstProjectUsers.Columns
-			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 112)), TwipsToPixelsX(1400))
-			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 122)), TwipsToPixelsX(2000))
-			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 220)), TwipsToPixelsX(2000))
+			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 112)), CInt(TwipsToPixelsX(1400)))
+			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 122)), CInt(TwipsToPixelsX(2000)))
+			.Add("", NOAMP(My.Resources.ResourceManager.GetString("str" & 220)), CInt(TwipsToPixelsX(2000)))
 
 		End With
 

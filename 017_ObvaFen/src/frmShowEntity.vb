@@ -75,6 +75,7 @@ Friend Class frmShowEntity
                 extCtl = objctl
                 Me.Controls.Add(objctl)
                 AddHandler extCtl.ItemAction, AddressOf ctlEdit_ItemAction
+                AddHandler extCtl.NameChanged, AddressOf ctlEdit_NameChanged
                 With extCtl
                     ' Fills the area between the divider line and the status bar. The anchors keep
                     ' it filling that area on resize.
@@ -134,6 +135,22 @@ Friend Class frmShowEntity
 
     Private Sub ctlEdit_ItemAction(ByVal sender As Object, ByVal args As ctlEdit.ItemActionEventArgs)
         LocalAction(args.refItem, args.dwAction, sender)
+    End Sub
+
+    ''' <summary>
+    ''' Undo and the context menu act in this window (sender is the control the menu was asked
+    ''' from); every other action goes to the main window's LocalAction.
+    ''' </summary>
+    Public Sub LocalAction(ByVal refItem As NodeLib.INode, ByVal dwAction As Velvotro.Enums.enmVelvotroFunctions, ByVal sender As Object)
+        Select Case dwAction
+            Case Velvotro.Enums.enmVelvotroFunctions.lfUndoEntity
+                mItem.Reset_Renamed()
+                extCtl.SetItem(mItem)
+            Case Velvotro.Enums.enmVelvotroFunctions.LF_CONTEXTMENU
+                frmNewPopup.DefaultInstance.ShowPopup(refItem, AddressOf frmMain.DefaultInstance.LocalAction, Me, sender)
+            Case Else
+                frmMain.DefaultInstance.LocalAction(refItem, dwAction)
+        End Select
     End Sub
 
     Private Sub ctlEdit_NameChanged(ByVal strNewName As String)
@@ -215,6 +232,7 @@ Friend Class frmShowEntity
         EntityForms.Remove(Me)
         If Not extCtl Is Nothing Then
             RemoveHandler extCtl.ItemAction, AddressOf ctlEdit_ItemAction
+            RemoveHandler extCtl.NameChanged, AddressOf ctlEdit_NameChanged
             Me.Controls.Remove(extCtl)
             extCtl.DetachFromDeskTop()
             extCtl.SetItem(Nothing)

@@ -378,4 +378,10 @@ Module modClientMacros
         End If
     End Function
 
+    ''' <summary>
+    ''' The client's controls, as error-code sources.
+    ''' </summary>
+    Public Enum eObvaFenControls
+        ctlProjectPanel
+    End Enum
 End Module

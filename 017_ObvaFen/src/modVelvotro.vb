@@ -436,7 +436,7 @@ Module modVelvotro
                                 baseName = baseName & " (kopi)"
                             End While
 
-                            refEntity.Properties("PROP_NAME").Value = baseName
+                            refEntity.Properties.Item("PROP_NAME").Value = baseName
                             ShowEntityForm(refEntity)
                         End If
 
@@ -1153,7 +1153,7 @@ Module modVelvotro
     ''' Nothing when none matches.
     ''' </summary>
     Private Function FindWork(ByVal refEntity As Velvotro.Entity) As Velvotro.IEntity
-        Dim tmpWork As NodeLib.INode = refEntity.Properties("PROP_WORKTYPE").Value
+        Dim tmpWork As NodeLib.INode = refEntity.Properties.Item("PROP_WORKTYPE").Value
         For Each work In frmShowEntity.MarkedForRevision.Keys
 
             If tmpWork.Key = work.Key Then
@@ -1182,7 +1182,7 @@ Module modVelvotro
         Dim parent As IEntity
 
         If refEntity.EntityType.Key = "ET_WORKDESCR" Then
-            tmpWork = refEntity.Properties("PROP_WORKTYPE").Value
+            tmpWork = refEntity.Properties.Item("PROP_WORKTYPE").Value
             ' When no work matches, the ByRef flag keeps whatever value the caller passed in.
             For Each work In frmShowEntity.MarkedForRevision.Keys
                 If tmpWork.Key = work.Key Then
@@ -1216,7 +1216,7 @@ Module modVelvotro
     End Sub
 
 
-    Private Function IndexFactory(ByVal path As String, ByVal version As Integer) As Velvotro.Indexer
+    Private Function IndexFactory(ByVal path As String, ByVal version As Integer) As Indexing.Indexer
         ' Index messages go to LG_INDEX_MESSAGE through WriteIndexLog. Its Object return, always
         ' Nothing, fits Func(Of String, Object).
         Return New Indexing.XapianIndexer(path, version, New Func(Of String, Object)(AddressOf WriteIndexLog))
@@ -1225,6 +1225,65 @@ Module modVelvotro
     Private Function DatabaseFactory(ByVal path As String, ByVal databaseGUID As String) As Indexing.IndexTable
         Return New Indexing.IndexTable(databaseGUID, New Func(Of String, Object)(AddressOf WriteIndexLog))
     End Function
+
+    ''' <summary>
+    ''' Runs first in the main form's constructor, before its controls are built: starts the log,
+    ''' sets the version the desktop is made with, shows the splash, makes the desktop, hands the
+    ''' form its search manager and subscribes the handlers of the events that the desktop, the data
+    ''' layer, the document parsers and the indexer raise.
+    ''' </summary>
+    Public Sub MainStart(ByVal mainForm As frmMain)
+        ' Every group is written except debugging lines (which IsDebugMode lets through in a debug
+        ' build) and SQL lines, which follow the setting.
+        For Each group As Enums.enmLogGroup In [Enum].GetValues(GetType(Enums.enmLogGroup))
+            mLogGroupState(group) = (group <> Enums.enmLogGroup.LG_DEBUG)
+        Next
+        mLogGroupState(Enums.enmLogGroup.lgSql) = My.Settings.enmLogGroup_lgSQL
+        ClearLog()
+        AddHandler Velvotro.modVelvotro.mLogEvent, AddressOf WriteLogVelvotro
+        AddHandler KernelData.LogCallback.DefaultInstance.mMessage, AddressOf DoLogging
+        AddHandler Utility.NodeTimer.mReport, AddressOf DoTimeLogging
+        AddHandler AlvaLor.DocxXMLParser.mLogEvent, AddressOf WriteExportLog
+        AddHandler AlvaLor.PdfXmlParser.mLogEvent, AddressOf WriteExportLog
+        WriteLog("MainStart " & My.Application.Info.Version.ToString, Enums.enmLogGroup.LG_ANY_MESSAGE)
+
+        With My.Application.Info.Version
+            gApplicationVersion = New ApplicationVersion(.Major, .Minor, .Revision, My.Settings.ProjectImportAllowed)
+        End With
+
+        ' The splash is the form's default instance, which LocalAction closes if it is still up.
+        ' Showing it makes the desktop, which takes gApplicationVersion, so only once that is set.
+        gfrmSplash = frmSplash
+        gfrmSplash.Show()
+        gfrmSplash.SetProgress(10)
+        gfrmSplash.SetDesktop()
+        gfrmSplash.SetProgress(40)
+
+        Dim events As IEventManager = EventManager.DefaultInstance
+        events.Subscribe(Of LogEvent)(AddressOf WriteMessage)
+        events.Subscribe(Of IndexingMessageEvent)(AddressOf WriteIndexMessage)
+        events.Subscribe(Of VelvotroIndexer.DatabaseCannotBeIndexed)(AddressOf DatabaseCannotBeIndexed)
+        events.Subscribe(Of NodeToolTipEvent)(AddressOf ToolTipCreator)
+        events.Subscribe(Of AlertEvent)(AddressOf mainForm.DisplayAlert)
+        events.Subscribe(Of DisplaySearchEvent)(AddressOf mainForm.DisplaySearchPanelResult)
+        events.Subscribe(Of DisplayProjectDblClickEvent)(AddressOf mainForm.DisplayProjectDblClick)
+        events.Subscribe(Of TenderList.ExportStartRequestedEvent)(AddressOf mainForm.StartTenderListExport)
+
+        mainForm.SearchManager = New VelvotroIndexer.SearchManager()
+        If My.Settings.IndexDatabases Then
+            ' The manager empties its index folder when it is made. An indexing failure is logged
+            ' by the event manager and does not stop the action that raised the event.
+            Dim indexManager As New VelvotroIndexer.DatabaseManager(CType(events, EventManager), AddressOf DatabaseFactory, GetTempPath() & "VelvotroIndex", AddressOf New KernelData.DBConnectionProvider(False).GetConnection, mainForm.SearchManager, Function(value As IndexDocData) True, AddressOf WriteIndexLog)
+            events.Subscribe(Of DatabaseRegistered)(AddressOf indexManager.RegisterDatabase, False)
+            events.Subscribe(Of DatabaseDeleted)(AddressOf indexManager.UnregisterDatabase, False)
+            events.Subscribe(Of EntityStartSaveEvent)(AddressOf indexManager.StartEntitySave, False)
+            events.Subscribe(Of EntityEndSaveEvent)(AddressOf indexManager.EndEntitySave, False)
+            events.Subscribe(Of EntityCreatedEvent)(AddressOf indexManager.AddToIndex, False)
+            events.Subscribe(Of EntityUpdatedEvent)(AddressOf indexManager.UpdateIndex, False)
+            events.Subscribe(Of EntityDeletedEvent)(AddressOf indexManager.DeleteFromIndex, False)
+        End If
+        gfrmSplash.SetProgress(70)
+    End Sub
 
     Public Class Reflection
 

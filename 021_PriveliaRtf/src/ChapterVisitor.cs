@@ -52,7 +52,10 @@ namespace Privelia.Rtf
     {
         BULLET,
         NUMBERS,
-        LETTER
+        LETTER,
+        Unordered = BULLET,
+        Numeric = NUMBERS,
+        Alphabetic = LETTER
     }
 
     public enum Alignment
@@ -60,7 +63,11 @@ namespace Privelia.Rtf
         LEFT,
         CENTER,
         RIGHT,
-        JUSTIFY
+        JUSTIFY,
+        Left = LEFT,
+        Center = CENTER,
+        Justified = JUSTIFY,
+        Right = RIGHT
     }
 
     public enum TextType
@@ -82,7 +89,8 @@ namespace Privelia.Rtf
         MAC,
         EMF,
         OS2METAFILE,
-        WMF
+        WMF,
+        Jpeg = JPEG
     }
 
     public enum UnderlineType
@@ -104,6 +112,9 @@ namespace Privelia.Rtf
         THICKLONGDASHED,
         DOUBLEWAVE,
         WORD,
-        WAVE    
+        WAVE,
+        None = NONE,
+        Single = CONTINUOUS,
+        Double = DOUBLE
     }
 }

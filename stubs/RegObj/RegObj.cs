@@ -31,6 +31,9 @@ namespace RegObj
 		HKEY_CURRENT_CONFIG = unchecked((int)0x80000005),
 	}
 
+	/// <summary>The library's creatable class, as the client's code names it.</summary>
+	public class Registry : RegistryClass { }
+
 	public class RegistryClass
 	{
 		/// <summary>The key at a path that starts with the root name; throws if it is missing.</summary>
@@ -40,12 +43,12 @@ namespace RegObj
 			RegistryKey root;
 			switch (parts[0].ToUpperInvariant())
 			{
-				case "HKEY_CLASSES_ROOT": root = Registry.ClassesRoot; break;
-				case "HKEY_CURRENT_USER": root = Registry.CurrentUser; break;
-				case "HKEY_LOCAL_MACHINE": root = Registry.LocalMachine; break;
-				case "HKEY_USERS": root = Registry.Users; break;
-				case "HKEY_PERFORMANCE_DATA": root = Registry.PerformanceData; break;
-				case "HKEY_CURRENT_CONFIG": root = Registry.CurrentConfig; break;
+				case "HKEY_CLASSES_ROOT": root = Microsoft.Win32.Registry.ClassesRoot; break;
+				case "HKEY_CURRENT_USER": root = Microsoft.Win32.Registry.CurrentUser; break;
+				case "HKEY_LOCAL_MACHINE": root = Microsoft.Win32.Registry.LocalMachine; break;
+				case "HKEY_USERS": root = Microsoft.Win32.Registry.Users; break;
+				case "HKEY_PERFORMANCE_DATA": root = Microsoft.Win32.Registry.PerformanceData; break;
+				case "HKEY_CURRENT_CONFIG": root = Microsoft.Win32.Registry.CurrentConfig; break;
 				default: throw new ArgumentException("Unknown root key: " + parts[0]);
 			}
 			RegKey key = new RegKey(root, parts.Length > 1 ? parts[1] : "");

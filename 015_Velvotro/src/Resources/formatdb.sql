@@ -162,8 +162,6 @@ INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDe
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('STATUS_DRAFT','DK','Under udarbejdelse',NULL,'Objektet er under udarbejdelse');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('STATUS_OK','REG_STATUS',NULL,NULL,0,0,NULL,81);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('STATUS_OK','DK','Færdigbehandlet',NULL,'Objektet er færdigbehandlet af bruger');
-INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('STATUS_REVISION','REG_STATUS',NULL,NULL,0,0,NULL,82);
-INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('STATUS_REVISION','DK','Revision',NULL,'');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('REG_ROLETYPES',NULL,NULL,NULL,0,0,NULL,83);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('REG_ROLETYPES','DK','Roller',NULL,'Oversigt over relationsroller mellem forskellige objekter');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('RL_NONE','REG_ROLETYPES',NULL,NULL,0,0,NULL,84);
@@ -196,8 +194,6 @@ INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDe
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('ET_DATABASE','DK','Database',NULL,'En database er et informationsobjekt som indeholder oplysninger om selve databasen');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('ET_PROJECT','REG_DATABASEENTITIES',NULL,NULL,0,0,NULL,98);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('ET_PROJECT','DK','Projekt',NULL,'Et projekt definerer alle faser i byggeriet, inkl. byggesagen');
-INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('ET_FOLDER','REG_DATABASEENTITIES',NULL,NULL,0,0,NULL,99);
-INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('ET_FOLDER','DK','Mappe',NULL,'');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('ET_USER','REG_DATABASEENTITIES',NULL,NULL,0,0,NULL,100);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('ET_USER','DK','Bruger',NULL,'En bruger har adgang til databasen på baggrund af den sikkerhedsrolle som brugeren er tildelt');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('ET_USERGROUP','REG_DATABASEENTITIES',NULL,NULL,0,0,NULL,101);
@@ -370,10 +366,6 @@ INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, Pr
 INSERT INTO PropertyTypeLanguage (LanguageCode, PropertyTagCode, PropertyTypeName, PropertyTypeValues, PropertyDefaultValue, DefaultUnitType, PropertyMask) VALUES ('DK','PROP_CHAPTERHELP','Vejledning',NULL,NULL,NULL,NULL);
 INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden, PropertySearchType) VALUES ('PROP_CHAPTERNODEREF','REG_DESCRIPTIONTYPES','NULL','PCAT_SYSTEMGENERAL',0,0,38,0,NULL);
 INSERT INTO PropertyTypeLanguage (LanguageCode, PropertyTagCode, PropertyTypeName, PropertyTypeValues, PropertyDefaultValue, DefaultUnitType, PropertyMask) VALUES ('DK','PROP_CHAPTERNODEREF','Beskrivelsespunkt',NULL,NULL,NULL,NULL);
-INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden, PropertySearchType) VALUES ('PROP_PREVIOUSREVISION','DT_TEXT','NULL','PCAT_SYSTEMGENERAL',0,0,39,0,NULL);
-INSERT INTO PropertyTypeLanguage (LanguageCode, PropertyTagCode, PropertyTypeName, PropertyTypeValues, PropertyDefaultValue, DefaultUnitType, PropertyMask) VALUES ('DK','PROP_PREVIOUSREVISION','Forrige revision',NULL,NULL,NULL,NULL);
-INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden, PropertySearchType) VALUES ('PROP_REVISIONNUMBER','DT_TEXT','NULL','PCAT_GENERAL',0,0,40,0,NULL);
-INSERT INTO PropertyTypeLanguage (LanguageCode, PropertyTagCode, PropertyTypeName, PropertyTypeValues, PropertyDefaultValue, DefaultUnitType, PropertyMask) VALUES ('DK','PROP_REVISIONNUMBER','Revisionsnummer',NULL,NULL,NULL,NULL);
 INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden, PropertySearchType) VALUES ('PROP_FILENAME','DT_TEXT','NULL','PCAT_GENERAL',0,0,41,0,NULL);
 INSERT INTO PropertyTypeLanguage (LanguageCode, PropertyTagCode, PropertyTypeName, PropertyTypeValues, PropertyDefaultValue, DefaultUnitType, PropertyMask) VALUES ('DK','PROP_FILENAME','Filnavn',NULL,NULL,NULL,NULL);
 INSERT INTO PropertyTypes (PropertyTagCode, DataType, RuleType, CategoryType, PropertyDeletable, PropertyDeleted, PropertySortOrder, PropertyHidden, PropertySearchType) VALUES ('PROP_FILESIZE','DT_LONG','NULL','PCAT_GENERAL',0,0,42,0,NULL);

@@ -836,7 +836,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://www.servicehost.example/services/ControllerWS")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:2147/services/ControllerWS")>  _
         Public ReadOnly Property ObvaFen_dk_pelvitor_www_ControllerService() As String
             Get
                 Return CType(Me("ObvaFen_dk_pelvitor_www_ControllerService"),String)
