@@ -153,9 +153,8 @@ Module modRegistry
 			ByVal ValueName As String) As Boolean
 		
 		
-		' A missing value is ignored. A missing key makes OpenSubKey return Nothing and the call
-		' throws, so True means the delete ran.
-		RegRootKey(regRootType).OpenSubKey(LeafKey, True).DeleteValue(ValueName, False)
+		' A missing value, or a missing key, leaves nothing to delete.
+		RegRootKey(regRootType).OpenSubKey(LeafKey, True)?.DeleteValue(ValueName, False)
 		Return True
 	End Function
 	

@@ -31,7 +31,7 @@ Public Class DatabaseManager
         ' Subdirectories are emptied first, then files, then base itself. Directory.Delete without
         ' the recursive flag fails on a non-empty directory. The base folder itself is removed as
         ' well.
-        For Each dir In System.IO.Directory.GetDirectories(base)
+        For Each dir As String In System.IO.Directory.GetDirectories(base)
             'write to log
             mWriteLog.Invoke("DatabaseManager:CleanDirectory() - CleanDirectory(Dir)")
 
@@ -115,11 +115,11 @@ Public Class DatabaseManager
 
         Dim registered As Boolean = False
 
-        Dim userFound As Users = Nothing
+        Dim userFound As Indexing.Users = Nothing
 
         Try
             Using dbConnection As DbConnection = mConnectionProvider(eventObject.Database.DatabaseGUID)
-                Dim dataContext As New System.Data.Linq.DataContext(dbConnection)
+                Dim dataContext As New System.Data.Linq.DataContext(IndexBuilder.ForLinq(dbConnection))
 
                 ' AdminUser returns Nothing when no user has security level 2.
                 userFound = Me.AdminUser(dataContext)
@@ -192,11 +192,11 @@ Public Class DatabaseManager
     ''' Scans the whole Users table and returns the first user whose userSecurityLevel is 2, or
     ''' Nothing if there is none.
     ''' </summary>
-    Private Function AdminUser(ByVal dataContext As System.Data.Linq.DataContext) As Users
+    Private Function AdminUser(ByVal dataContext As System.Data.Linq.DataContext) As Indexing.Users
 
         'write to logg
         mWriteLog.Invoke("DatabaseManager:AdminUser()")
-        For Each userEntity In dataContext.GetTable(Of Users)()
+        For Each userEntity In dataContext.GetTable(Of Indexing.Users)()
             'write to logg
             mWriteLog.Invoke("dataContext.GetTable(Of Users)")
             If CInt(userEntity.userSecurityLevel) = CInt(2) Then

@@ -94,7 +94,7 @@ Public Class IndexBuilder
     ''' </summary>
     Public Shared Function ForLinq(connection As DbConnection) As DbConnection
         If IsMySql(connection) Then
-            connection.Open()
+            If connection.State <> ConnectionState.Open Then connection.Open()
             Using command = connection.CreateCommand
                 command.CommandText = "SET SESSION sql_mode = 'MSSQL'"
                 command.ExecuteNonQuery()

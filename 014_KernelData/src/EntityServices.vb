@@ -176,17 +176,17 @@ Partial Public Class EntityServices
         refConn = GetConnection(strApplication, strDatabaseGUID, "", "", "", False, "", "", -1, "", fPublicCall)
 
         Using refConn
-            strSQL = "SELECT max(ep1.ValueLong) AS MaxValue FROM EntityProperties ep1, EntityProperties ep2 WHERE ep1.ProjectGUID = '" & SqlEscape(strProjectGUID) & "'" & " AND ep1.ProjectGUID = ep2.ProjectGUID" & " AND ep1.EntityGUID = ep2.EntityGUID" & " AND ep1.PropertyTagCode='PROP_SFBREVISIONNO' " & " AND ep2.PropertyTagCode='PROP_SFBCLASS'" & " AND ep2.ValueNodeKey='" & SqlEscape(strSfbRegistryKey) & "' "
+            strSQL = "SELECT max(ep1.ValueLong) AS MaxRevision FROM EntityProperties ep1, EntityProperties ep2 WHERE ep1.ProjectGUID = '" & SqlEscape(strProjectGUID) & "'" & " AND ep1.ProjectGUID = ep2.ProjectGUID" & " AND ep1.EntityGUID = ep2.EntityGUID" & " AND ep1.PropertyTagCode='PROP_SFBREVISIONNO' " & " AND ep2.PropertyTagCode='PROP_SFBCLASS'" & " AND ep2.ValueNodeKey='" & SqlEscape(strSfbRegistryKey) & "' "
             rs = ExecuteSQL(refConn, strSQL, True)
             Using rs
                 rs.Read()
-                If IsDBNull(rs.Item("MaxValue")) Then
+                If IsDBNull(rs.Item("MaxRevision")) Then
                     GetNewSfbRevision = dwStartValue
 
                 ElseIf statusType = "STATUS_REVISION" Or statusType = "STATUS_REVISION_DRAFT" Then
-                    GetNewSfbRevision = rs.Item("MaxValue")
+                    GetNewSfbRevision = rs.Item("MaxRevision")
                 Else
-                    GetNewSfbRevision = rs.Item("MaxValue") + 1
+                    GetNewSfbRevision = rs.Item("MaxRevision") + 1
                 End If
             End Using
         End Using

@@ -169,7 +169,7 @@ Partial Public Class Database
                     If Me.DatabaseType = "JET4" Then
                         Kill(strFilename)
                     Else
-                        cnDatabase = MACRO_GETCONNECTION(MACRO_GETCONNECTIONSTRING(, m.ServerName, , , strUID, strPWD, strDatabaseType))
+                        cnDatabase = MACRO_GETCONNECTION(, m.ServerName, , , strUID, strPWD, strDatabaseType)
                         With cnDatabase
                             .Open()
                             Call MACRO_EXECUTESQL(cnDatabase, "DROP DATABASE " & QuoteDatabaseName(m.DatabaseName))

@@ -323,6 +323,12 @@ Public Class Entity
 
     Public ReadOnly Property Properties() As Properties Implements IEntity.Properties
         Get
+            ' A stored entity known only by its header (a search or list row) reads its values first.
+            If Not m.PropertiesRead AndAlso Not m.IsNew AndAlso Not m.DataBase Is Nothing AndAlso m.DataBase.Connected Then
+                Dim oRs As System.Data.DataTableReader = CType(Location.ReadEntity(m.DataBase, m.EntityGUID, m.Project, m.InitWithBlobData), System.Data.DataTableReader)
+                If oRs.Read() Then x_InitFromRecordset(oRs)
+                oRs.Close()
+            End If
             p_EnsureProperties()
             Return m.Properties
         End Get
@@ -875,6 +881,8 @@ Public Class Entity
     Public Function MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = Nothing, Optional ByVal refSegmentEntityKeys As ICollection(Of String) = Nothing) As IEntity Implements IEntity.MakeRevision
         Dim refRevision As New Revision(mEventManager)
         refRevision.Initialize(p_Top(), m.Project, revisionName, revisionDate, refSegmentEntityKeys)
+        ' The revision is stored at once: the revision list reads it from the database.
+        refRevision.ClonedEntity.Save()
         Return refRevision.ClonedEntity
     End Function
 

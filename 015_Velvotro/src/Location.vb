@@ -332,13 +332,13 @@ Imports KernelData
     End Function
 
     ''' <summary>
-    ''' Local only, run over the shared mConnection inside a TransactionScope, otherwise over a
+    ''' Local only, run over the shared mConnection while a TransactionScope holds it open, otherwise over a
     ''' connection of its own. For a remote location the result is Nothing.
     ''' </summary>
     Friend Function RunSQL(refDatabase As Database, strSql As String) As DbDataReader
         If Not m.IsRemote Then
             With refDatabase
-                If mConnection Is Nothing Then
+                If mConnection Is Nothing OrElse mConnection.State <> ConnectionState.Open Then
                     Using refConn As DbConnection = KernelData.modDataLayerFunctions.GetConnection(My.Application.Info.AssemblyName, .DatabaseGUID)
                         RunSQL = gDatabaseServices.RunSQL(My.Application.Info.AssemblyName, .DatabaseGUID, .UserLogon, .UserPassword, strSql, False, refConn)
                     End Using

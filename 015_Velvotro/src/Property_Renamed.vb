@@ -291,7 +291,7 @@ Imports Velvotro.modVelvotroMACROS
                     ' Nothing means not loaded yet, so the content is read through the owning
                     ' entity's Location. This branch needs an entity.
                     If m.Value Is Nothing Then
-                        Dim strText As String = Nothing
+                        Dim strText As Object = Nothing
                         Dim arrData As Object = Nothing
 
                         Select Case Me.PropertyType.FieldType.Key

@@ -22,8 +22,8 @@ Partial Public Class Query
         Public DisableDetailSearch As Boolean         'Nødvendig for søgning i XML-felter. 
         Public SelectableEntityTypes As RegistryNodes        'Liste af valgbare fagbovejtstyper
         'fordi søgevinduet pt. bruger fagobjekt-lister
-        Public SearchName As Boolean                  'Foretag søgning i fagobjektet navn eller titel
-        Public SearchWork As Boolean                  'Foretag fuldtekstsøgning i værk-dokumentet
+        Public SearchName As String                   'Foretag søgning i fagobjektet navn eller titel
+        Public SearchWork As String                   'Foretag fuldtekstsøgning i værk-dokumentet
         Public SearchProperties As Properties            'Foretag søgning i de udvalgte felter
 
         Public SelectedEntity As IEntity             'Véd stamoplysninger for det refererende fagobjekt

@@ -28,7 +28,7 @@ Public Class RegistryNodes
             'this is why it is declared as a Variant
             'Syntax: Set foo = x.Item(xyz) or Set foo = x.Item(5)
 
-            If mCol.Contains(vKey) Then
+            If (IsNumeric(vKey) AndAlso Not TypeOf vKey Is String AndAlso vKey >= 1 AndAlso vKey <= mCol.Count) OrElse mCol.Contains(vKey) Then
                 item = mCol.Item(vKey)
             Else
                 Return Nothing

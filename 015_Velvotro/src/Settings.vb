@@ -525,9 +525,9 @@ Public Class Settings
     End Property
     Public Property XSDPath() As String
         Get
-            ' An empty path falls back to an XSD subfolder of the application folder.
+            ' An empty path falls back to the schema in the XSD subfolder of the application folder.
             If Len(m.XSDPath) = 0 Then '/// Ellers findes en arbejdssti
-                XSDPath = MACRO_FIXPATH(APP_PATH) & "XSD\"
+                XSDPath = MACRO_FIXPATH(APP_PATH) & "XSD\bipsdocument.xsd"
             Else
                 XSDPath = m.XSDPath
             End If

@@ -81,7 +81,7 @@ namespace AlvaLor
                 var children = ((IEntity)document).get_Children("RL_WORKDESCR");
                 // Index 1 of the RL_WORKDESCR sub-nodes is taken as the work description, and text
                 // is written into that child rather than into the building part itself.
-                var subnode = children.get_SubNodes("RL_WORKDESCR")[1];
+                var subnode = ((NodeLib.INode)children).get_SubNodes("RL_WORKDESCR")[1];
                 document = ((Link)subnode).ChildEntity;
             }
             else if (docType == "Document")
@@ -115,7 +115,7 @@ namespace AlvaLor
                 {
                     // Only chapters whose name matches the preface element's name receive its RTF.
                     // The front page ("Forside") is always skipped.
-                    if (link.ChildEntity.Properties["PROP_NAME"].ValueText == genericNode.Name && genericNode.Name != "Forside")
+                    if (link.ChildEntity.Properties.get_item("PROP_NAME").ValueText == genericNode.Name && genericNode.Name != "Forside")
                     {
                         if (ProgressEvent != null)
                         {
@@ -127,7 +127,7 @@ namespace AlvaLor
                         // field.
                         writingVisitor = new RtfWritingVisitor();
                         RecurseToChildren(genericNode, writingVisitor, document, document);
-                        link.ChildEntity.Properties["PROP_CHAPTERTEXT"].Value = writingVisitor.Rtf;
+                        link.ChildEntity.Properties.get_item("PROP_CHAPTERTEXT").Value = writingVisitor.Rtf;
                     }
                 }
             }
@@ -152,7 +152,7 @@ namespace AlvaLor
                 buildingPart.EntityName = genericNode.Attributes.GetNamedItem("overskrift").Value;
                 mBuildingparts.Add(buildingPart);
                 var children = ((IEntity)buildingPart).get_Children("RL_WORKDESCR");
-                var subnode = children.get_SubNodes("RL_WORKDESCR")[1];
+                var subnode = ((NodeLib.INode)children).get_SubNodes("RL_WORKDESCR")[1];
                 document = ((Link)subnode).ChildEntity;
                 RecurseToChildren(genericNode, document, document, document);
                 document = oldDocument;
@@ -168,7 +168,7 @@ namespace AlvaLor
                     link = ((IEntity)current).CreateChild(
                         document.GetType() == typeof(BuildingPart) || document.GetType() == typeof(WorkDescr) ? "RL_CHAPTER" : "RL_DOCCHAPTER");
             }
-            link.ChildEntity.Properties["PROP_NAME"].Value = genericNode.Attributes.GetNamedItem("overskrift").Value;
+            link.ChildEntity.Properties.get_item("PROP_NAME").Value = genericNode.Attributes.GetNamedItem("overskrift").Value;
             if ( ProgressEvent != null )
             {
                 // The percentage is computed with integer division after a pre-increment. For
@@ -185,7 +185,7 @@ namespace AlvaLor
             // decides which chapter property receives the RTF.
             writingVisitor = new RtfWritingVisitor();
             RecurseToChildren(genericNode, writingVisitor, document, document);
-            ((Link)current).ChildEntity.Properties[mTextMap[genericNode.LocalName]].Value = writingVisitor.Rtf;
+            ((Link)current).ChildEntity.Properties.get_item(mTextMap[genericNode.LocalName]).Value = writingVisitor.Rtf;
         }
 
         protected override void AddParagraph(XmlNode genericNode, object current, object parent, object parentColumn)
@@ -538,7 +538,7 @@ namespace AlvaLor
             if (attachedDocument != null)
             {
                 ((IEntity)attachedDocument).Save();
-                ((IEntity)document).Properties["PROP_WORKTYPE"].Value = attachedDocument;
+                ((IEntity)document).Properties.get_item("PROP_WORKTYPE").Value = attachedDocument;
             }
             foreach (IEntity ent in mBuildingparts)
             {
@@ -549,7 +549,7 @@ namespace AlvaLor
             // child of a building part.
             if (document.GetType() == typeof(WorkDescr))
             {
-                ((IEntity)document).BaseEntity().GetParent.Save();
+                ((IEntity)document).BaseEntity().GetParent().Save();
             }
             else
                 ((IEntity)document).Save();
@@ -574,25 +574,25 @@ namespace AlvaLor
 
             if (refEntity is TortalinDescription)
             {
-                if (refEntity.Properties.Contains("PROP_PUBLIKATIONSMAANED"))
+                if (refEntity.Properties["PROP_PUBLIKATIONSMAANED"])
                 {
-                    refEntity.Properties["PROP_PUBLIKATIONSMAANED"].Value
+                    refEntity.Properties.get_item("PROP_PUBLIKATIONSMAANED").Value
                         = stamdata.Bipsstamdata.Publikationsmaaned;
                 }
-                if (refEntity.Properties.Contains("PROP_PUBLIKATIONSDAG"))
+                if (refEntity.Properties["PROP_PUBLIKATIONSDAG"])
                 {
-                    refEntity.Properties["PROP_PUBLIKATIONSDAG"].Value
+                    refEntity.Properties.get_item("PROP_PUBLIKATIONSDAG").Value
                         = stamdata.Bipsstamdata.Publikationsdag;
                 }
 
-                if (refEntity.Properties.Contains("PROP_BTALPREFIX"))
+                if (refEntity.Properties["PROP_BTALPREFIX"])
                 {
-                    refEntity.Properties["PROP_BTALPREFIX"].Value
+                    refEntity.Properties.get_item("PROP_BTALPREFIX").Value
                         = stamdata.Bipsstamdata.Publikationsnummer;
                 }
-                if (refEntity.Properties.Contains("PROP_ISBN_NO"))
+                if (refEntity.Properties["PROP_ISBN_NO"])
                 {
-                    refEntity.Properties["PROP_ISBN_NO"].Value = stamdata.Bipsstamdata.Isbn;
+                    refEntity.Properties.get_item("PROP_ISBN_NO").Value = stamdata.Bipsstamdata.Isbn;
                 }
             }
 
@@ -603,50 +603,50 @@ namespace AlvaLor
             {
                 // Customer, case and project-date values go on the project, while the rest go on
                 // the entity. Each value is written only when that property exists.
-                if( refEntity.Project.Properties.Contains("PROP_BUILDINGCASE"))
+                if( refEntity.Project.Properties["PROP_BUILDINGCASE"])
                 {
-                    refEntity.Project.Properties["PROP_BUILDINGCASE"].Value
+                    refEntity.Project.Properties.get_item("PROP_BUILDINGCASE").Value
                         = stamdata.Brugerstamdata.Byggesag;
 
                 }
-                if (refEntity.Project.Properties.Contains("PROP_CUSTOMERNAME"))
+                if (refEntity.Project.Properties["PROP_CUSTOMERNAME"])
                 {
-                    refEntity.Project.Properties["PROP_CUSTOMERNAME"].Value
+                    refEntity.Project.Properties.get_item("PROP_CUSTOMERNAME").Value
                         = stamdata.Brugerstamdata.Bygherre;
                 }
-                if (refEntity.Properties.Contains("PROP_ENTERPRISE"))
+                if (refEntity.Properties["PROP_ENTERPRISE"])
                 {
-                    refEntity.Properties["PROP_ENTERPRISE"].Value
+                    refEntity.Properties.get_item("PROP_ENTERPRISE").Value
                         = stamdata.Brugerstamdata.Entreprise;
                 }
-                if (refEntity.Properties.Contains("PROP_GODKENDT"))
+                if (refEntity.Properties["PROP_GODKENDT"])
                 {
-                    refEntity.Properties["PROP_GODKENDT"].Value
+                    refEntity.Properties.get_item("PROP_GODKENDT").Value
                         = stamdata.Brugerstamdata.Godkendt;
                 }
-                if (refEntity.Properties.Contains("PROP_KONTROLERET"))
+                if (refEntity.Properties["PROP_KONTROLERET"])
                 {
-                    refEntity.Properties["PROP_KONTROLERET"].Value
+                    refEntity.Properties.get_item("PROP_KONTROLERET").Value
                         = stamdata.Brugerstamdata.Kontrol;
                 }
-                if (refEntity.Properties.Contains("PROP_REVISIONDATE"))
+                if (refEntity.Properties["PROP_REVISIONDATE"])
                 {
-                    refEntity.Properties["PROP_REVISIONDATE"].Value
+                    refEntity.Properties.get_item("PROP_REVISIONDATE").Value
                         = stamdata.Brugerstamdata.Revisionsdato;
                 }
-                if (refEntity.Properties.Contains("PROP_REVISIONNO"))
+                if (refEntity.Properties["PROP_REVISIONNO"])
                 {
-                    refEntity.Properties["PROP_REVISIONNO"].Value
+                    refEntity.Properties.get_item("PROP_REVISIONNO").Value
                         = stamdata.Brugerstamdata.Revisionsid;
                 }
-                if (refEntity.Properties.Contains("PROP_UDARBEJDET"))
+                if (refEntity.Properties["PROP_UDARBEJDET"])
                 {
-                    refEntity.Properties["PROP_UDARBEJDET"].Value
+                    refEntity.Properties.get_item("PROP_UDARBEJDET").Value
                         = stamdata.Brugerstamdata.Udarbejdet;
                 }
-                if (refEntity.Project.Properties.Contains("PROP_PROJECTDATE"))
+                if (refEntity.Project.Properties["PROP_PROJECTDATE"])
                 {
-                    refEntity.Project.Properties["PROP_PROJECTDATE"].Value
+                    refEntity.Project.Properties.get_item("PROP_PROJECTDATE").Value
                         = stamdata.Brugerstamdata.Udgivelsesdato;
                 }
 
@@ -693,19 +693,29 @@ namespace VelvotroXmlParser
             mProjectStack.Push(project);
             // The project is saved right away when it is pushed, and saved again when it is popped
             // in LeaveProject or LeaveFolder.
-            mProjectStack.Peek().Save();
+            ((IEntity)mProjectStack.Peek()).Save();
 
         }
 
         public void LeaveProject()
         {
-            mProjectStack.Peek().Save();
+            ((IEntity)mProjectStack.Peek()).Save();
             mProjectStack.Pop();
+        }
+
+        public void VisitFolder(string name)
+        {
+            // A folder is a project inside the innermost open project; it is pushed so that its
+            // descriptions and subfolders go into it, and LeaveFolder saves and pops it.
+            var folder = (Velvotro.Project)mProjectStack.Peek().CreateRootEntity("ET_FOLDER");
+            folder.EntityName = name;
+            mProjectStack.Push(folder);
+            ((IEntity)mProjectStack.Peek()).Save();
         }
 
         public void LeaveFolder()
         {
-            mProjectStack.Peek().Save();
+            ((IEntity)mProjectStack.Peek()).Save();
             mProjectStack.Pop();
         }
 

@@ -25,9 +25,17 @@ Namespace My
             End Get
         End Property
 
-        'Lines "description;propKey;colTag" read by ExportConstants' lookups.
+        'Lines "description;propKey;colTag" read by ExportConstants' lookups; the column tags are
+        'the text elements of the export XML (and of VelvotroXmlParser's map).
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("<?xml version=""1.0"" encoding=""utf-16""?><ArrayOfString xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"" />")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<?xml version=""1.0"" encoding=""utf-16""?><ArrayOfString xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"">" & _
+            "<string>Projektspecifik beskrivelse;PROP_CHAPTERTEXT;projekttekst</string>" & _
+            "<string>Indhold;PROP_CHAPTERTEXT;projekttekst</string>" & _
+            "<string>Basisbeskrivelse;PROP_CHAPTERBASISTEXT;basistekst</string>" & _
+            "<string>Vejledning;PROP_CHAPTERHELP;vejledningstekst</string>" & _
+            "<string>KS;PROP_QUALITYCOMMENTS;kstekst</string>" & _
+            "<string>Kommentarer;PROP_COMMENTS;kommentarertekst</string>" & _
+            "<string>Firmaspecifik beskrivelse;PROP_COMPANYTEXT;firmaspecifiktekst</string></ArrayOfString>")>  _
         Public ReadOnly Property textTypes() As Global.System.Collections.Specialized.StringCollection
             Get
                 Return CType(Me("textTypes"), Global.System.Collections.Specialized.StringCollection)
