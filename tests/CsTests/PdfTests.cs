@@ -14,7 +14,7 @@ namespace CsTests
     {
         private static string Template
         {
-            get { return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "templates", "DefaultTemplate.pdft"); }
+            get { return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "DefaultTemplate.pdft"); }
         }
 
         private static string Text(string text)
