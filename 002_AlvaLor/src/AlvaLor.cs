@@ -509,7 +509,8 @@ namespace AlvaLor
             {
                 foreach (XmlNode node in beskrivelser.ChildNodes)
                 {
-                    ColumnNames.Add(node.LocalName);
+                    if (node.NodeType == XmlNodeType.Element)
+                        ColumnNames.Add(node.LocalName);
                 }
             }
 

@@ -107,7 +107,7 @@ Public Class Desktop
         End Get
     End Property
 
-    ReadOnly Property ConnectedDatabases() As Databases
+    ReadOnly Property ConnectedDatabases() As Databases Implements IDesktop.ConnectedDatabases
         Get
             Dim refDatabases As New Databases(mRegistryService, mEventManager)
 

@@ -258,11 +258,11 @@ Public Class Entity
 
 #Region "Events and dirty state"
 
-    Friend Sub x_DisableEvents()
+    Public Sub x_DisableEvents()
         m.EventsDisabled += 1
     End Sub
 
-    Friend Sub x_EnableEvents()
+    Public Sub x_EnableEvents()
         If m.EventsDisabled > 0 Then m.EventsDisabled -= 1
     End Sub
 
@@ -771,7 +771,9 @@ Public Class Entity
         Dim vData As Object = x_BuildPackage(dwBytes, fFullSave)
         Dim refProject As Project = m.Project
         If TypeOf refTop Is Project Then refProject = CType(refTop, Project)
-        Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, Nothing)
+        ' The root's own data goes with the package, so the data layer indexes the saved texts under it.
+        Dim rootDocData As New IndexDocData(MACRO_PROJECTGUID(refProject), m.EntityGUID, m.EntityTypeKey, vData(1)(3), EntityName, EntityDescription, CreatedBy, CreatedDate, ChangedBy, ChangedDate, GuarantyStamp, m.EntityTypeKey, m.EntityGUID, "", If(refProject Is Nothing, "", refProject.ProjectName))
+        Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
         x_AcceptSaved(dtChanged)
         Return True
     End Function

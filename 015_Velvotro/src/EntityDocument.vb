@@ -248,7 +248,6 @@ Public Class EntityDocument
 
     Friend Sub x_Progress(ByVal dwLevel As Integer, ByVal strText As String, ByVal iPercent As Short)
         RaiseEvent Progress(dwLevel, strText, iPercent)
-        Application.DoEvents()
     End Sub
 
     ''' <summary>

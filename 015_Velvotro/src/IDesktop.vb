@@ -12,4 +12,5 @@ Public Interface IDesktop
 
     Function MyComputer() As Location
     ReadOnly Property Settings As Settings
+    ReadOnly Property ConnectedDatabases As Databases
 End Interface

@@ -46,6 +46,7 @@ Imports KernelData
 
     Public Enum enmSupportTypes
         stRemoveUser
+        Delete = stRemoveUser
     End Enum
     Public ReadOnly Property UniqueID() As Object
         Get

@@ -322,7 +322,7 @@ Partial Public Class RegistryNode
     End Property
 
 
-    Private ReadOnly Property INode_SubItems(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
+    Public ReadOnly Property SubNodes(Optional ByVal strRole As String = "") As NodeLib.INodes Implements NodeLib.INode.SubNodes
         Get
             Return Me.m.ChildNodes
         End Get

@@ -514,7 +514,7 @@ Public Class Settings
         Get
             ' An empty path falls back to a Templates subfolder of the application folder.
             If Len(m.TemplatePath) = 0 Then '/// Ellers findes en arbejdssti
-                TemplatePath = MACRO_FIXPATH(APP_PATH) & "Templates\"
+                TemplatePath = ApplicationPath & "Templates\"
             Else
                 TemplatePath = m.TemplatePath
             End If
@@ -527,7 +527,7 @@ Public Class Settings
         Get
             ' An empty path falls back to the schema in the XSD subfolder of the application folder.
             If Len(m.XSDPath) = 0 Then '/// Ellers findes en arbejdssti
-                XSDPath = MACRO_FIXPATH(APP_PATH) & "XSD\bipsdocument.xsd"
+                XSDPath = ApplicationPath & "XSD\bipsdocument.xsd"
             Else
                 XSDPath = m.XSDPath
             End If
@@ -540,7 +540,7 @@ Public Class Settings
         Get
             ' An empty path falls back to a Documents subfolder of the application folder.
             If Len(m.DocPath) = 0 Then '/// Ellers findes en arbejdssti
-                DocPath = MACRO_FIXPATH(APP_PATH) & "Documents\"
+                DocPath = ApplicationPath & "Documents\"
             Else
                 DocPath = m.DocPath
             End If

@@ -6,6 +6,13 @@ Imports VB = Microsoft.VisualBasic
 <System.Runtime.InteropServices.ProgId("User_NET.User")> Partial Public Class User
     Implements IUser
 
+    'The levels SecurityLevel holds, as SecurityLevelName names them.
+    Public Enum enmSecurityLevel
+        Guest = 0
+        User = 1
+        Admin = 2
+    End Enum
+
 #Region "Usercontrols"
     Public Property Selected() As Boolean Implements IUser.Selected
         Get

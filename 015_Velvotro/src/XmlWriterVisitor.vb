@@ -364,7 +364,8 @@ Public Class XmlWriterVisitor
         Dim revisionDateString As String = ""
         Dim xe As XElement = New XElement("afsnit")
         xe.Add(New XAttribute("overskrift", sectionName))
-        xe.Add(New XAttribute("revisionsid", revisionID))
+        ' A revision number read from an unset property arrives as Nothing and is written empty.
+        xe.Add(New XAttribute("revisionsid", If(revisionID, "")))
         ' Nothing for a Date is its minimum value, which produces an empty revisionsdato instead
         ' of a date string.
         If revisionDate <> Nothing Then

@@ -313,7 +313,7 @@ Friend Class ctlProjectPanel
         Const cTHIS_PROC As String = "ctlTreeSfB_ItemSelected"
 
         Dim refItem As NodeLib.INode
-        Dim refEntity As Velvotro.Enterprise
+        Dim refEntity As Velvotro.EnprepriseNode
         Dim Search As Velvotro.Query
         Dim refRegNode As Velvotro.RegistryNode
 

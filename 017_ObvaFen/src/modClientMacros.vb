@@ -24,7 +24,7 @@ Module modClientMacros
     Public Const PLANES As Short = 14
 
     Public Function MACRO_COLORDEPTH(ByVal hdc As Integer) As Integer
-        MACRO_COLORDEPTH = GetDeviceCaps(hdc, 12)
+        MACRO_COLORDEPTH = Screen.PrimaryScreen.BitsPerPixel
     End Function
 
     ''' <summary>

@@ -5,13 +5,26 @@ using System.Runtime.InteropServices;
 
 namespace Scripting
 {
+	/// <summary>The interface of FileSystemObject that callers declare their variables as.</summary>
+	public interface IFileSystem3
+	{
+		bool FolderExists(string FolderSpec);
+		bool FileExists(string FileSpec);
+	}
+
 	[ProgId("Scripting.FileSystemObject")]
-	public class FileSystemObject
+	public class FileSystemObject : IFileSystem3
 	{
 		/// <summary>Whether the folder exists.</summary>
 		public bool FolderExists(string FolderSpec)
 		{
 			return Directory.Exists(FolderSpec);
+		}
+
+		/// <summary>Whether the file exists.</summary>
+		public bool FileExists(string FileSpec)
+		{
+			return File.Exists(FileSpec);
 		}
 	}
 
