@@ -770,7 +770,8 @@ Public Class Entity
         Dim dwBytes As Integer
         Dim vData As Object = x_BuildPackage(dwBytes, fFullSave)
         Dim refProject As Project = m.Project
-        If TypeOf refTop Is Project Then refProject = CType(refTop, Project)
+        ' A folder is saved in the project it lies in (m.Project); only a project is its own.
+        If TypeOf refTop Is Project AndAlso Not TypeOf refTop Is Folder Then refProject = CType(refTop, Project)
         ' The root's own data goes with the package, so the data layer indexes the saved texts under it.
         Dim rootDocData As New IndexDocData(MACRO_PROJECTGUID(refProject), m.EntityGUID, m.EntityTypeKey, vData(1)(3), EntityName, EntityDescription, CreatedBy, CreatedDate, ChangedBy, ChangedDate, GuarantyStamp, m.EntityTypeKey, m.EntityGUID, "", If(refProject Is Nothing, "", refProject.ProjectName))
         Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
