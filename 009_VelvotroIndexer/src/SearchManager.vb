@@ -45,12 +45,13 @@ Public Class SearchManager
         For Each refProject As Project In Desktop.DefaultInstance.ConnectedProjects
             Dim key As String = refProject.DataBase.DatabaseGUID & "/" & refProject.ProjectGUID
             If hits.ContainsKey(key) Then
-                ' The query lists the project's entities a page at a time; its own state is put
-                ' back afterwards.
+                ' The query lists the project's entities of every type a page at a time; its own
+                ' state is put back afterwards.
                 Dim refQuery As Query = refProject.QueryObject("MAIN")
                 refQuery.PushState()
                 Try
                     refQuery.Initialize(False, True, Nothing, False)
+                    refQuery.EntityType = Nothing
                     refQuery.Search()
                     Do
                         For Each refEntity As IEntity In refQuery.ResultEntities
