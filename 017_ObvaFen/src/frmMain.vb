@@ -1064,6 +1064,8 @@ EH:
 
         Desktop.DefaultInstance.Quit()
         Me.Close()
+        ' Ends the process also where the modal licence dialog keeps the forms above from closing.
+        End
     End Sub
 
     Private Sub SplitContainer1_SplitterMoved(sender As Object, e As SplitterEventArgs) Handles SplitContainer1.SplitterMoved
