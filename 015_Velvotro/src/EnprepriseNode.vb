@@ -12,15 +12,15 @@ Public Class EnprepriseNode
 
 
             Case 60
-                ' One Work with attached building parts disables it; other sub nodes are skipped.
+                ' One Work with attached building parts enables it; other sub nodes are skipped.
                 For Each tmpNode As NodeLib.INode In Me.SubNodes
                     If TypeOf tmpNode Is Work Then
                         If MACRO_FINDATTACHED_BUILDINGPARTS(tmpNode).Count > 0 Then
-                            Return NodeLib.Enums.enmButtonStatus.BTS_DISABLED
+                            Return NodeLib.Enums.enmButtonStatus.BTS_ENABLED
                         End If
                     End If
                 Next
-                Return NodeLib.Enums.enmButtonStatus.BTS_ENABLED
+                Return NodeLib.Enums.enmButtonStatus.BTS_DISABLED
             Case Else
                 Return NodeLib.Enums.enmButtonStatus.BTS_HIDDEN
 

@@ -131,6 +131,7 @@ Public Class Entity
 
     ''' <summary>
     ''' Creates one property per property type of the entity type, once the database is connected.
+    ''' Every entity also holds a name and a description, which the listings join on.
     ''' </summary>
     Private Sub p_EnsureProperties()
         If m.PropertiesRead Or m.DataBase Is Nothing Then Exit Sub
@@ -143,6 +144,9 @@ Public Class Entity
             If Not m.Properties(refPropertyType.Key) Then
                 m.Properties.x_Add(refPropertyType.x_CreateProperty(Me, m.DataBase))
             End If
+        Next
+        For Each strTag As String In New String() {"PROP_NAME", "PROP_DESCRIPTION"}
+            If Not m.Properties(strTag) Then m.Properties.x_Add(m.DataBase.PropertyTypes.item(strTag).x_CreateProperty(Me, m.DataBase))
         Next
         x_EnableEvents()
         If m.IsNew AndAlso m.StatusType Is Nothing Then

@@ -61,9 +61,8 @@ Imports Velvotro.modVelvotroMACROS
             m.DataBase_Renamed = refDatabase
         End If
         
-        ' And binds tighter than Or, so DBNull is cleared to Nothing for every type, and any
-        ' non-reference value is also cleared for an object property.
-        If Me.IsObject AndAlso Not IsReference(m.Value) Or IsDBNull(m.Value) Then
+        ' An object property holds Nothing when it has no node; other types keep DBNull.
+        If Me.IsObject AndAlso (Not IsReference(m.Value) Or IsDBNull(m.Value)) Then
             m.Value = Nothing
         End If
 
