@@ -50,9 +50,8 @@ Public Class IndexBuilder
 
                 Dim lastIndexedId As Integer
 
-                ' Needs at least one row above IndexVersion; with none, Min has no value and
-                ' throws.
-                lastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion Select r.id).Min
+                ' With no row above IndexVersion, Min has no value and the loop below reads nothing.
+                lastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion Select CType(r.id, Integer?)).Min.GetValueOrDefault()
 
                 ' Only the indexer changes IndexVersion, so the loop ends once it reaches the
                 ' highest buffered id.

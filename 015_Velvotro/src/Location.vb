@@ -66,8 +66,9 @@ Imports KernelData
             'open connection and check installed version
             Using conn As DbConnection = GetConnection(My.Application.Info.AssemblyName, refDatabase.DatabaseGUID, "", "", "", False, "", "", -1, "", False)
                 ' The connection string is upper-cased before the search, so "OleDb" in any case
-                ' skips the check and leaves the result False.
-                If Not conn.ConnectionString.ToUpper.Contains("OLEDB") Then
+                ' skips the check and leaves the result False; so does a MySQL database, whose
+                ' server version is not SQL Server's.
+                If Not conn.ConnectionString.ToUpper.Contains("OLEDB") AndAlso UCase$(Trim$(refDatabase.DatabaseType)) <> "MYSQL" Then
                     Try
                         ' Only the first two characters are parsed, so this depends on a
                         ' two-digit, zero-padded major version.

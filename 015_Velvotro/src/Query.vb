@@ -508,8 +508,8 @@ Implements NodeLib.INode
         ' The argument is typed RegistryNodes, so this binds to the private overload and uses the
         ' restored list as it is. If ClearAll left it Nothing, the top-level entity types are
         ' used. Without polymorph search, this also resets EntityType to item 1, replacing the
-        ' restored one.
-        Initialize(m.AdvancedSearchMode, m.PolymorphSearch, m.SelectableEntityTypes, m.DisableDetailSearch)
+        ' restored one. A state pushed before the query was set up stays not set up.
+        If m.Initialized Then Initialize(m.AdvancedSearchMode, m.PolymorphSearch, m.SelectableEntityTypes, m.DisableDetailSearch)
         WriteLog(" after pop m.SearchWork: " & m.SearchWork, False)
 
     End Sub

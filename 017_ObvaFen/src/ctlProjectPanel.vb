@@ -290,7 +290,7 @@ Friend Class ctlProjectPanel
 
 
     ''' <summary>
-    ''' Passes the search panel's item and action to the host unchanged.
+    ''' The search panel's query, searched, is shown in the main view.
     ''' </summary>
     Private Sub ctlSearchPanel_ItemAction(ByVal Sender As Object, ByVal e As ctlSearchPanel.ItemActionEventArgs) Handles CtlSearchPanel.ItemAction
 
@@ -300,7 +300,7 @@ Friend Class ctlProjectPanel
         refItem = e.refItem
         dwAction = e.dwAction
 
-        RaiseEvent ItemAction(Me, New ItemActionEventArgs(refItem, dwAction))
+        EventManager.DefaultInstance.Raise(New DisplayProjectDblClickEvent(CType(refItem, Velvotro.Query)))
 
     End Sub
 

@@ -129,8 +129,10 @@ Partial Friend Class frmPrint
         ' chosen on the dialog.
         Me.mEntityDoc.IncludeTexts.Clear()
         Me.mEntityDoc.IncludeTexts.Add("Projektspecifik beskrivelse")
-        ' The preview is written to a temp file name with ".xml" appended.
-        Me.mEntityDoc.Start(My.Computer.FileSystem.GetTempFileName & ".xml", templateName, 1, 0)
+        ' The preview is written to a temp file name with the driver's extension appended, and
+        ' opened in the program the system gives that kind of file.
+        Dim previewFile As String = My.Computer.FileSystem.GetTempFileName & Me.mEntityDoc.GetFileExtension
+        If Me.mEntityDoc.Start(previewFile, templateName, 1, 0) Then Utility.Shell.Open(previewFile)
 
         p_GUIPrinting(False)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default

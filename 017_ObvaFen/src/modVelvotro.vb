@@ -1281,6 +1281,10 @@ Module modVelvotro
             events.Subscribe(Of EntityCreatedEvent)(AddressOf indexManager.AddToIndex, False)
             events.Subscribe(Of EntityUpdatedEvent)(AddressOf indexManager.UpdateIndex, False)
             events.Subscribe(Of EntityDeletedEvent)(AddressOf indexManager.DeleteFromIndex, False)
+            ' The databases registered before this start are indexed as a new registration is.
+            For Each refDatabase As Velvotro.Database In Desktop.DefaultInstance.MyComputer.Databases
+                events.Raise(New DatabaseRegistered(refDatabase))
+            Next
         End If
         gfrmSplash.SetProgress(70)
     End Sub

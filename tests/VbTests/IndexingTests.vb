@@ -84,6 +84,10 @@ Public Class IndexingTests
     Public Sub SavedTextIsFoundByItsStemUntilDeleted()
         CreateDatabase()
         Dim basePath = Path.Combine(Path.GetTempPath(), TestDatabase)
+        ' A new database's empty buffer table still gives an index, with nothing in it.
+        Dim emptyIndexer = New IndexBuilder(AddressOf Connect, DatabaseGuid, basePath, AddressOf Log).BuildIndexer
+        Assert.Empty(Found(emptyIndexer, "huset"))
+        emptyIndexer.Dispose()
         Dim manager As New IndexManagerImpl(Nothing, Function(p, g) New IndexTable(g, AddressOf Log), basePath, AddressOf Connect,
                                             Function(p, d) False, New TextExtractor, Function(d) True, AddressOf Log)
         Assert.NotNull(manager.RegisterDatabaseByGuid(DatabaseGuid))
