@@ -27,7 +27,8 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
 			double number;
 			if (Expression is string && !string.IsNullOrEmpty(Style) && double.TryParse((string)Expression, out number))
 				Expression = number;
-			if (Expression is DateTime && !string.IsNullOrEmpty(Style))
+			// Named styles ("General Date", "Short Time" ...) go to Strings.Format as they are.
+			if (Expression is DateTime && !string.IsNullOrEmpty(Style) && !Style.EndsWith(" Date", StringComparison.OrdinalIgnoreCase) && !Style.EndsWith(" Time", StringComparison.OrdinalIgnoreCase))
 				Style = DateStyle(Style);
 			return Strings.Format(Expression, Style);
 		}
