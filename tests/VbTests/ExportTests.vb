@@ -17,11 +17,9 @@ Public Class ExportTests
     Private mDatabase As Database
 
     Private Function NewBuildingPart() As IEntity
-        modVelvotro.gApplicationVersion = New ApplicationVersion(1, 0, 0, True)
         ' The test runner runs a shadow copy; the templates and the schema lie beside the original.
         modVelvotro.APP_PATH = AppDomain.CurrentDomain.BaseDirectory
-        Dim d As Desktop = Desktop.DefaultInstance
-        mDatabase = d.MyComputer.CreateServerDatabase("127.0.0.1", "exadmin", "expass", "expass", mName, "velvotro", "velvotro", "MYSQL")
+        mDatabase = VelvotroDatabase.StartDesktop().MyComputer.CreateServerDatabase("127.0.0.1", "exadmin", "expass", "expass", mName, "velvotro", "velvotro", "MYSQL")
         mDatabase.Disconnect()
         mDatabase.Connect("exadmin", "expass")
         Dim p As Project = mDatabase.CreateProject(0)
@@ -100,10 +98,7 @@ Public Class ExportTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", "", , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            modVelvotroMACROS.MACRO_EXECUTESQL(conn, "DROP DATABASE IF EXISTS " & mName)
-        End Using
+        VelvotroDatabase.Drop(mName)
         If mDatabase IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & mDatabase.DatabaseGUID, False)
         If Directory.Exists(mFolder) Then Directory.Delete(mFolder, True)
     End Sub

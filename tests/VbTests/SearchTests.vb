@@ -72,8 +72,7 @@ Public Class SearchTests
 
     <Fact>
     Public Sub SavedPartsAreFoundByTheirTextsUntilDeleted()
-        modVelvotro.gApplicationVersion = New ApplicationVersion(1, 0, 0, True)
-        mDatabase = Desktop.DefaultInstance.MyComputer.CreateServerDatabase("127.0.0.1", "sradmin", "srpass", "srpass", mName, "velvotro", "velvotro", "MYSQL")
+        mDatabase = VelvotroDatabase.StartDesktop().MyComputer.CreateServerDatabase("127.0.0.1", "sradmin", "srpass", "srpass", mName, "velvotro", "velvotro", "MYSQL")
         StartIndexing(New SearchManager)
 
         Dim project As Project = mDatabase.CreateProject(enmProjectType.ptProject)
@@ -108,10 +107,7 @@ Public Class SearchTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Using conn As DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", "", , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            modVelvotroMACROS.MACRO_EXECUTESQL(conn, "DROP DATABASE IF EXISTS " & mName)
-        End Using
+        VelvotroDatabase.Drop(mName)
         If mDatabase IsNot Nothing Then
             Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & mDatabase.DatabaseGUID, False)
             If Directory.Exists(QueueFolder()) Then Directory.Delete(QueueFolder(), True)

@@ -120,10 +120,7 @@ Public Class TenderListTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(mPath)
-        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", "", , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            modVelvotroMACROS.MACRO_EXECUTESQL(conn, "DROP DATABASE IF EXISTS " & mName)
-        End Using
+        VelvotroDatabase.Drop(mName)
         ' Creation registers the database before it connects, so a failed creation leaves it registered too.
         Using databases As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Velvotro\Databases", True)
             For Each guid As String In databases.GetSubKeyNames()
