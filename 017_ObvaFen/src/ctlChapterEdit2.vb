@@ -35,7 +35,28 @@ Friend Class ctlChapterEdit2
     ''' building-part chapter is deleted.
     ''' </summary>
     Private mBuildingPartsExpanded As Object
-    Private Declare Function LockWindowUpdate Lib "user32" (ByVal hwnd As IntPtr) As Long
+    Private Shared mLockedWindow As Control
+
+    ''' <summary>
+    ''' In place of user32's LockWindowUpdate: holds back the layout of the control with that
+    ''' handle until a call with 0, which lays it out and redraws it whole. One control is held at
+    ''' a time: while one is, another call gives 0 and holds nothing.
+    ''' </summary>
+    Private Shared Function LockWindowUpdate(ByVal hwnd As IntPtr) As Long
+        If hwnd = IntPtr.Zero Then
+            If Not mLockedWindow Is Nothing Then
+                mLockedWindow.ResumeLayout()
+                mLockedWindow.Invalidate(True)
+            End If
+            mLockedWindow = Nothing
+            LockWindowUpdate = 1
+        ElseIf mLockedWindow Is Nothing Then
+            mLockedWindow = Control.FromHandle(hwnd)
+            mLockedWindow.SuspendLayout()
+            LockWindowUpdate = 1
+        End If
+    End Function
+
     Private mAutoText As String
     Private m As udtChapterEdit2
 
