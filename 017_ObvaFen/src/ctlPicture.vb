@@ -499,8 +499,12 @@ ErrHandle:
     ''' cancel out to pixels. DWG and Userdefined leave the size as it is.
     ''' </summary>
     Private Sub ctlPicture_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+        Static Resizing As Boolean
         Dim TwipX As Single
 
+        ' The size set here raises Resize again (and a dock sets it back): that one changes nothing.
+        If Resizing Then Exit Sub
+        Resizing = True
         TwipX = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX()
         Select Case m.PictureType
             Case enmPicType.PNGhRes
@@ -517,6 +521,7 @@ ErrHandle:
             Case enmPicType.Userdefined
                 'do nothing
         End Select
+        Resizing = False
 
     End Sub
 
