@@ -9,7 +9,7 @@ Friend Class frmNew
 	Dim mItem As INode
 	
 	Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
-		Me.Hide()
+		SetVisibilty(Me, False)
 		Me.Refresh()
 	End Sub
 	
@@ -89,7 +89,7 @@ Friend Class frmNew
 
     End Sub
     Public Sub HideMe()
-        Me.Hide()
+        SetVisibilty(Me, False)
         Me.Refresh()
         ' DoEvents lets the hidden form repaint away before the next window or modal dialog
         ' appears.

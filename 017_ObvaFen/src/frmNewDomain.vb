@@ -14,14 +14,14 @@ Friend Class frmNewDomain
 
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
         mCancel = True
-        Me.Hide()
+        SetVisibilty(Me, False)
     End Sub
 
     Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
         mCancel = False
         ' Saves the full address from CreateURL, not the raw text.
         Velvotro.Desktop.DefaultInstance.Settings.DomainAdd(Velvotro.Desktop.DefaultInstance.CreateURL(txtDomain.Text).FullAddress)
-        Me.Hide()
+        SetVisibilty(Me, False)
     End Sub
 
     Private Sub txtDomain_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDomain.TextChanged

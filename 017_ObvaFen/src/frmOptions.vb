@@ -91,7 +91,7 @@ Friend Class frmOptions
     End Sub
 
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
-        Me.Hide()
+        SetVisibilty(Me, False)
     End Sub
 
     Private Sub btnHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnHelp.Click
@@ -141,7 +141,7 @@ Friend Class frmOptions
                 .Save()
             End With
             ' Hide rather than Close keeps DefaultInstance reusable.
-            Me.Hide()
+            SetVisibilty(Me, False)
         Catch ex As Exception
             ERRORHANDLER(ex)
         End Try

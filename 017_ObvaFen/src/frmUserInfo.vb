@@ -11,7 +11,7 @@ Friend Class frmUserInfo
 	Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
 		
 		mCancel = True
-		Me.Hide()
+		SetVisibilty(Me, False)
         Me.Refresh()
         Application.DoEvents()
 		
@@ -55,7 +55,7 @@ Friend Class frmUserInfo
 		mCancel = False
 		' Hides rather than closes, so the caller can still read UserLogon and the passwords
 		' afterwards.
-		Me.Hide()
+		SetVisibilty(Me, False)
         ' Repaints and pumps messages so the window vanishes before the caller continues.
         Me.Refresh()
         Application.DoEvents()

@@ -181,6 +181,9 @@ Module modControls
                 frmObject = DirectCast(refObject, Form)
                 hWnd = frmObject.Handle.ToInt32
                 frmObject.Visible = fVisible
+                ' A modal dialog ended by hiding gives its owner back, as Windows does (Mono only
+                ' does so when the dialog is closed).
+                If Not fVisible And frmObject.Modal And Not frmObject.Owner Is Nothing Then frmObject.Owner.Enabled = True
                 frmObject.Refresh()
             Case TypeOf refObject Is UserControl
                 udcObject = DirectCast(refObject, UserControl)
