@@ -126,11 +126,11 @@ Friend Class ctlMultiTextBox
 				.ReadOnly = Not Value
 				
 				If Value = False Then
-					' FromOle values with the high bit set map to Windows system colours, so the
-					' read-only and editable backgrounds follow the theme.
-					.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+					' The system colours (Mono's FromOle does not map them), so the read-only and
+					' editable backgrounds follow the theme.
+					.BackColor = System.Drawing.SystemColors.Control
 				Else
-					.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+					.BackColor = System.Drawing.SystemColors.Window
 				End If
 			End With
 		End Set
@@ -187,7 +187,7 @@ Friend Class ctlMultiTextBox
 	'UPGRADE_WARNING: Event ctlMultiTextBox.Resize may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.2003/commoner/redir/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Private Sub ctlMultiTextBox_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 		If mShowBorder Then
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000010)
+			Me.BackColor = System.Drawing.SystemColors.ControlDark
 		End If
 		' 32 twips is about 2 pixels at 96 DPI, which leaves a 1-pixel frame around txtCtrl at (1,
 		' 1). For example, a width of 320 px gives 4800 - 32 = 4768 twips, about 318 px. Math.Abs

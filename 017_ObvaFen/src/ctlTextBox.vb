@@ -14,6 +14,8 @@ Friend Class ctlTextBox
 	Public Sub New()
 		MyBase.New()
 		MultiLine = False
+		' The text takes the font the form gives the box, as a plain text box does.
+		txtCtrl.ResetFont()
 		With My.Settings
 			Text = .ctlTextBox_Text
 			MaxLength = .ctlTextBox_MaxLength
