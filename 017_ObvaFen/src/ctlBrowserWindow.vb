@@ -81,6 +81,12 @@ Friend Class ctlBrowserWindow
         ctlBrowser.Visible = True
         RaiseEvent StopDistractor(Me, Nothing)
     End Sub
+    Private Sub ctlBrowser_CanGoChanged(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles ctlBrowser.CanGoBackChanged, ctlBrowser.CanGoForwardChanged
+        ' A navigation changed the history: the host learns whether back and forward can go.
+        mCanGoBack = ctlBrowser.CanGoBack
+        mCanGoForward = ctlBrowser.CanGoForward
+        RaiseEvent NavigationChanged(Me, New NavigationChangedEventArgs(mCanGoBack, mCanGoForward))
+    End Sub
     Private Sub UserControl_Show()
         ' The stored address is used once and cleared, so a later show does not reload it.
         If Len(mStoredURL) > 0 Then

@@ -54,6 +54,10 @@ Friend Class ctlView
     RaiseEvent StopDistractor(Me, Nothing)
   End Sub
 
+  Private Sub ctlBrowser_NavigationChanged(ByVal Sender As Object, ByVal e As ctlBrowserWindow.NavigationChangedEventArgs) Handles ctlBrowser.NavigationChanged
+    RaiseEvent NavigationChanged(e.CanGoBack, e.CanGoForward)
+  End Sub
+
   Private Sub ctlResult_FilesDropped(ByVal Sender As Object, ByVal e As ctlResult.FilesDroppedEventArgs)
     RaiseEvent FilesDropped(Me, New FilesDroppedEventArgs(e.refFiles))
   End Sub
@@ -185,6 +189,7 @@ Friend Class ctlView
   End Class
 
 
+  Public Event NavigationChanged(ByVal CanGoBack As Boolean, ByVal CanGoForward As Boolean)
   Public Event StartDistractor(ByVal Sender As Object, ByVal e As EventArgs)
   Public Event StopDistractor(ByVal Sender As Object, ByVal e As EventArgs)
   Public Event FilesDropped(ByVal Sender As Object, ByVal e As FilesDroppedEventArgs)

@@ -304,7 +304,7 @@ End Sub
 	End Sub
 	
 	
-	Private Sub ctlMainView_NavigationChanged(ByVal CanGoBack As Boolean, ByVal CanGoForward As Boolean)
+	Private Sub ctlMainView_NavigationChanged(ByVal CanGoBack As Boolean, ByVal CanGoForward As Boolean) Handles ctlMainView.NavigationChanged
 		tlbMain.CanGoBack = CanGoBack
 		tlbMain.CanGoForward = CanGoForward
 	End Sub
