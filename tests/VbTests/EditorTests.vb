@@ -1,0 +1,57 @@
+Imports System.Windows.Forms
+Imports Velvotro
+Imports Xunit
+
+''' <summary>
+''' Entity editors as the client opens them: frmShowEntity.SetItem hosts the entity's editor in
+''' ctlEdit; and a modal dialog that ends by hiding itself gives its owner back.
+''' </summary>
+<Collection("VelvotroDatabase")>
+Public Class EditorTests
+    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+    Private ReadOnly f As VelvotroDatabase
+
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    <Fact>
+    Public Sub BuildingPartOpensInItsEditor()
+        Dim part As IEntity = f.NewProject(0, "Editorprojekt").CreateRootEntity("ET_BUILDINGPART")
+        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
+        Try
+            CallByName(form, "SetItem", CallType.Method, part)
+            form.Show()
+            Application.DoEvents()
+            Assert.Single(form.Controls.Find("ctlEditBuildingPart", True))
+            Assert.Equal("[Bygningsdel] - Bygningsdel (ny)", form.Text)
+        Finally
+            ' As the client closes it: the editor is taken off the form, then the form closes.
+            CallByName(form, "FormHide", CallType.Method)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DialogEndedByHidingGivesItsOwnerBack()
+        Dim owner As New Form
+        Dim dialog = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmUserInfo"), True), Form)
+        ' Presses the dialog's Gem once it is up (it hides the dialog, so the caller can read it).
+        Dim pressSave As New Timer With {.Interval = 100}
+        AddHandler pressSave.Tick, Sub()
+                                         If dialog.Visible Then
+                                             pressSave.Stop()
+                                             CType(dialog.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                         End If
+                                     End Sub
+        Try
+            owner.Show()
+            pressSave.Start()
+            dialog.ShowDialog(owner)
+            Assert.True(owner.Enabled)
+        Finally
+            pressSave.Dispose()
+            dialog.Dispose()
+            owner.Dispose()
+        End Try
+    End Sub
+End Class

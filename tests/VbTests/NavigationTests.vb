@@ -1,0 +1,38 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The main view's browser history sets the toolbar's back and forward buttons: the WebBrowser's
+''' history events reach frmMain through ctlBrowserWindow and ctlView.
+''' </summary>
+Public Class NavigationTests
+    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+
+    <Fact>
+    Public Sub HistoryChangeSetsBackAndForward()
+        ' A desktop and an event manager of its own, as ClientTests gives frmMain.
+        Velvotro.modVelvotro.Main()
+        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
+        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Velvotro.Desktop.DefaultInstance = Nothing
+        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
+        Try
+            Dim browser = CType(main.Controls.Find("ctlMainView", True)(0).Controls.Find("ctlBrowser", True).OfType(Of WebBrowser)().Single(), WebBrowser)
+            Dim toolbar = CType(main.Controls.Find("tlbMain", True).OfType(Of ToolStrip)().Single(), ToolStrip)
+            Assert.True(toolbar.Items("PREVIOUS").Enabled)
+            ' The page history changed (Mono's WebBrowser loads no pages, so the event is raised
+            ' as the browser raises it): this view can go neither back nor forward.
+            GetType(WebBrowser).GetMethod("OnCanGoBackChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(browser, {EventArgs.Empty})
+            Assert.False(toolbar.Items("PREVIOUS").Enabled)
+            Assert.False(toolbar.Items("NEXT").Enabled)
+        Finally
+            For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                form.Dispose()
+            Next
+            main.Dispose()
+            ZennoLio.EventManager.DefaultInstance = savedEvents
+            Velvotro.Desktop.DefaultInstance = savedDesktop
+        End Try
+    End Sub
+End Class
