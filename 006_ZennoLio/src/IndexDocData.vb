@@ -24,8 +24,8 @@ Public Class IndexDocData
     Private mEntityGUID As String = ""
     Private mPropertyKey As String = ""
     ''' <summary>
-    ''' A value containing "/" is split into separate pairs, and for "a:b:c" only "b" is kept, so
-    ''' such values do not survive a round trip.
+    ''' A value's "%", "/" and ":" are written as "%25", "%2F" and "%3A", so a value such as a date
+    ''' written with "/" comes back whole.
     ''' </summary>
     Private propertySeparatorStr As String = "/"
     Private valueSeparatorStr As String = ":"
@@ -100,7 +100,7 @@ Public Class IndexDocData
             Try
                 ' Any failure is ignored: unknown names, the read-only Key pair, or a pair without
                 ' ":". Properties absent from the text keep their "" default.
-                Me.GetType().InvokeMember(nvp(0), BindingFlags.SetProperty, Nothing, Me, New Object() {nvp(1)})
+                Me.GetType().InvokeMember(nvp(0), BindingFlags.SetProperty, Nothing, Me, New Object() {nvp(1).Replace("%3A", ":").Replace("%2F", "/").Replace("%25", "%")})
             Catch ex As Exception
             End Try
         Next
@@ -299,7 +299,7 @@ Public Class IndexDocData
             propertyValue = CType(Me.GetType().InvokeMember(propertyInfo.Name, BindingFlags.GetProperty, Nothing, Me, Nothing), String)
             ' Every pair, including the last, is followed by "/", e.g.
             ' "ProjectGUID:p1/RootEntityGUID:r1/".
-            properties.Append(propertyInfo.Name + valueSeparatorStr + propertyValue).Append(propertySeparatorStr)
+            properties.Append(propertyInfo.Name + valueSeparatorStr + (propertyValue & "").Replace("%", "%25").Replace("/", "%2F").Replace(":", "%3A")).Append(propertySeparatorStr)
         Next
         Return properties.ToString()
     End Function

@@ -58,6 +58,8 @@ Public Class DatabaseManager
         mIndexTableMap = New Dictionary(Of Database, IndexTable)
         mSearchManager = searchManager
         mWriteLog = writeLog
+        ' What the saves commit to a database's buffer table reaches its search index at once.
+        AddHandler IndexFileStorageCommitter.Instance.Committed, AddressOf UpdateSearchIndex
 
         ' Every construction wipes the whole index base path. Any failure, such as the folder not
         ' existing, is only logged, so construction still succeeds.
@@ -169,6 +171,20 @@ Public Class DatabaseManager
             mWriteLog.Invoke("index created for db " & databaseGuid)
         Catch ex As Exception
             mWriteLog.Invoke("Failed to create index for database " & databaseGuid)
+            mWriteLog.Invoke(ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the buffer rows committed since the database's search index was built or last
+    ''' updated; catches everything, as it runs on the committer's timer thread.
+    ''' </summary>
+    Private Sub UpdateSearchIndex(ByVal databaseGuid As String)
+        Try
+            Dim builder As New IndexBuilder(mConnectionProvider, databaseGuid, mIndexBasePath, mWriteLog)
+            mSearchManager.UpdateIndexer(databaseGuid, Sub(indexer) builder.UpdateIndex(indexer, 1000))
+        Catch ex As Exception
+            mWriteLog.Invoke("Failed to update index for database " & databaseGuid)
             mWriteLog.Invoke(ex.ToString)
         End Try
     End Sub

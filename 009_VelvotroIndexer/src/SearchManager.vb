@@ -19,6 +19,15 @@ Public Class SearchManager
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' Runs update on the database's indexer, if it has one, while no search reads it.
+    ''' </summary>
+    Public Sub UpdateIndexer(ByVal databaseGuid As String, ByVal update As Action(Of Indexing.Indexer))
+        SyncLock mIndexers
+            If mIndexers.ContainsKey(databaseGuid) Then update(mIndexers(databaseGuid))
+        End SyncLock
+    End Sub
+
     Public Sub RemoveIndexer(ByVal databaseGuid As String)
         SyncLock mIndexers
             If mIndexers.ContainsKey(databaseGuid) Then

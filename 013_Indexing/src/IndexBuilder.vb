@@ -41,7 +41,11 @@ Public Class IndexBuilder
         Return indexer
     End Function
 
-    Private Sub UpdateIndex(index As Indexer, maxRowsPrChunk As Integer)
+    ''' <summary>
+    ''' Brings the indexer up to date with the buffer rows after its version: NEW rows are added,
+    ''' an UPDATE row replaces its key's document, a DELETE row removes it.
+    ''' </summary>
+    Public Sub UpdateIndex(index As Indexer, maxRowsPrChunk As Integer)
         mWriteLog("IndexTable:UpdateIndex()")
 
         Using th As DbConnection = ForLinq(mConnectionPRovider.Invoke(mDatabaseGuid))
@@ -74,7 +78,13 @@ Public Class IndexBuilder
 
                     For Each row In rowsAfterLastIndexedId
                         ' The row id is passed on so the indexer can advance IndexVersion.
-                        index.AddToIndex(New IndexDocData(row.docdata), row.doccontent, row.id)
+                        If row.state = "DELETE" Then
+                            index.DeleteFromIndex(New IndexDocData(row.docdata), row.id)
+                        ElseIf row.state = "UPDATE" Then
+                            index.UpdateIndex(New IndexDocData(row.docdata), row.doccontent, row.id)
+                        Else
+                            index.AddToIndex(New IndexDocData(row.docdata), row.doccontent, row.id)
+                        End If
                     Next
 
                     lastIndexedId += maxRowsPrChunk

@@ -16,6 +16,11 @@ Public Class IndexFileStorageCommitter
     Private mTimer As Timers.Timer
     Private mStopped As Boolean
 
+    ''' <summary>
+    ''' A database's queued files are in its BufferTable.
+    ''' </summary>
+    Public Event Committed(ByVal databaseGuid As String)
+
     Public Shared ReadOnly Property Instance As IndexFileStorageCommitter
         Get
             Return mInstance
@@ -51,7 +56,8 @@ Public Class IndexFileStorageCommitter
 
     ''' <summary>
     ''' Commits the files of each database folder, oldest first: "insert" writes the content of
-    ''' the doc data (a new row, or the row of that doc data), "delete" removes the doc data's row.
+    ''' the doc data (state NEW, or UPDATE in place of the row of the document's key), "delete"
+    ''' puts a DELETE row in place of the key's row.
     ''' A file is deleted once committed; a database that fails keeps its files for the next round.
     ''' </summary>
     Private Sub CommitQueuedFiles()
@@ -71,20 +77,26 @@ Public Class IndexFileStorageCommitter
                                 Dim docdata = text.Substring(0, lineEnd).TrimEnd(vbCr)
                                 Dim content = text.Substring(lineEnd + 1)
                                 If content.EndsWith(Environment.NewLine) Then content = content.Substring(0, content.Length - Environment.NewLine.Length)
-                                Dim row = table.Where(Function(r) r.docdata = docdata).ToList.FirstOrDefault
+                                ' The row of the document's key (its data also holds the root's
+                                ' changed date, which differs on every save) gives way to a row
+                                ' with a new id, which the live index reads after its version.
+                                Dim doc As New IndexDocData(docdata)
+                                Dim row = table.Where(Function(r) r.docdata.Contains(doc.EntityGUID)).ToList.FirstOrDefault(Function(r) doc.IsEqualTo(New IndexDocData(r.docdata)))
+                                If row IsNot Nothing Then
+                                    table.DeleteOnSubmit(row)
+                                    db.SubmitChanges()
+                                End If
                                 If Path.GetExtension(file) = ".delete" Then
-                                    If row IsNot Nothing Then table.DeleteOnSubmit(row)
-                                ElseIf row Is Nothing Then
-                                    table.InsertOnSubmit(New BufferTableWriter With {.docdata = docdata, .doccontent = content, .state = "NEW"})
+                                    If row IsNot Nothing Then table.InsertOnSubmit(New BufferTableWriter With {.docdata = docdata, .doccontent = "", .state = "DELETE"})
                                 Else
-                                    row.doccontent = content
-                                    row.state = "UPDATE"
+                                    table.InsertOnSubmit(New BufferTableWriter With {.docdata = docdata, .doccontent = content, .state = If(row Is Nothing, "NEW", "UPDATE")})
                                 End If
                                 db.SubmitChanges()
                                 IO.File.Delete(file)
                             Next
                         End Using
                     End Using
+                    RaiseEvent Committed(Path.GetFileName(folder))
                 Catch ex As Exception
                     mWriteLog(ex.ToString)
                 End Try

@@ -51,7 +51,8 @@ Public Class IndexingTests
         Using connection = Connect(DatabaseGuid)
             connection.Open()
             Using command = connection.CreateCommand
-                command.CommandText = "SELECT COUNT(*) FROM BufferTable"
+                ' A deleted document keeps a row, marked DELETE, for the live index to read.
+                command.CommandText = "SELECT COUNT(*) FROM BufferTable WHERE state <> 'DELETE'"
                 Return CLng(command.ExecuteScalar)
             End Using
         End Using
