@@ -23,7 +23,7 @@ Public Class IndexBuilder
     Private Function GenerateIndexDirectory() As String
         mWriteLog("IndexTable:GenerateIndexDirectory() ")
         ' The ticks suffix gives each build its own folder under base\Xapian\databaseGuid.
-        Return mIndexBasePath & "\Xapian\" & mDatabaseGuid & "\" & DateTime.Now.Ticks.ToString
+        Return Path.Combine(mIndexBasePath, "Xapian", mDatabaseGuid, DateTime.Now.Ticks.ToString)
     End Function
 
     Public Function BuildIndexer() As Indexer
