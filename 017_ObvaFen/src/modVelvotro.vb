@@ -37,10 +37,10 @@ Module modVelvotro
     End Function
 
     ''' <summary>
-    ''' The trailing backslash lets callers append file names directly.
+    ''' The trailing separator lets callers append file names directly.
     ''' </summary>
     Public Function GetTempPath() As String
-        Return My.Computer.FileSystem.SpecialDirectories.Temp & "\"
+        Return My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar
     End Function
 
 
