@@ -38,6 +38,13 @@ Partial Public Class EntityClipboard
     End Get
   End Property
 
+  ' The copies the last Paste made: linked roots first, the pasted entity's own copy last.
+  Public ReadOnly Property CopiedRoots() As _Entities
+    Get
+      CopiedRoots = m.CopiedRoots
+    End Get
+  End Property
+
 
   Public ReadOnly Property OriginProject() As Project
     Get

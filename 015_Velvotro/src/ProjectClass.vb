@@ -458,6 +458,7 @@ Partial Public Class Project
                             ' loop is running.
                             System.Windows.Forms.Application.DoEvents()
                             Desktop.ClipboardData.Paste(refDestProject, m.DontAsk, m.AlwaysOverwrite)
+                            x_ExportWorkLink(objEntity, Desktop.ClipboardData.CopiedRoots.Item(Desktop.ClipboardData.RootsCopiedCount))
                             objEntity.Reset_Renamed()
                         End If
                     Next
@@ -477,6 +478,25 @@ Partial Public Class Project
         End If
     End Function
 
+    ''' <summary>
+    ''' The copy loses references to other entities, so a part's link to its work (PROP_WORKTYPE,
+    ''' which groups the tender list) is set again here: works are copied first and remembered by
+    ''' their original's GUID, and a copied part or detail takes the copy of its original's work.
+    ''' </summary>
+    Private Sub x_ExportWorkLink(ByVal refEntity As IEntity, ByVal refCopy As IEntity)
+        Select Case refEntity.EntityType.Key
+            Case "ET_WORK"
+                m.ExportedWorks.Add(refCopy, refEntity.EntityGUID)
+            Case "ET_BUILDINGPART", "ET_DETAIL"
+                ' A read link is a node whose key is the work's GUID.
+                Dim objWork As NodeLib.INode = refEntity("RL_WORKDESCR")(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value
+                If objWork IsNot Nothing AndAlso m.ExportedWorks.Contains(objWork.Key) Then
+                    refCopy("RL_WORKDESCR")(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value = m.ExportedWorks(objWork.Key)
+                    refCopy.Save()
+                End If
+        End Select
+    End Sub
+
     Public Function ExportTo(ByVal refDestProject As Project)
         ' Process events are switched off for the whole export. The previous state is restored at
         ' SKIP, which every path reaches, including any runtime error through On Error GoTo SKIP.
@@ -487,6 +507,7 @@ Partial Public Class Project
         ' export does not carry over into the paste calls.
         m.AlwaysOverwrite = False
         m.DontAsk = False
+        m.ExportedWorks = New Collection
         RaiseEvent ProcessMessage(Enums.enmMessageType.enmOK, "Starter eksport", 0, fCanceled)
         ' With no destination, only the start message is sent, and the method goes straight to
         ' restoring process events.

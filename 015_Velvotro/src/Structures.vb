@@ -50,6 +50,7 @@ Partial Public Class Project
         Dim QueryObjects As NodeLib.Nodes
         Dim DontAsk As Boolean
         Dim AlwaysOverwrite As Boolean
+        Dim ExportedWorks As Collection
     End Structure
     Private m As udtProject
 End Class

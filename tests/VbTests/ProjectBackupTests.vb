@@ -1,0 +1,33 @@
+Imports Velvotro
+Imports Xunit
+
+''' <summary>Project backup (the project popup's Backup...): ProjectClass.ExportTo into another project.</summary>
+<Collection("VelvotroDatabase")>
+Public Class ProjectBackupTests
+    Private ReadOnly f As VelvotroDatabase
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    <Fact>
+    Public Sub BackupKeepsThePartsLinkToItsWork()
+        Dim source As Project = f.NewProject(0, "pb original")
+        Dim work As IEntity = source.CreateRootEntity("ET_WORK")
+        work.EntityName = "pb Tag"
+        work.Properties.Item("PROP_ENTERPRISE").Value = f.Database.RegistryNodes("REG_ENTERPRISETYPES").ChildNodes.Item(1)
+        Assert.True(work.Save())
+        Dim part As IEntity = source.CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "pb Tagflade"
+        part("RL_WORKDESCR").Item(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value = work
+        Assert.True(part.Save())
+
+        Dim backup As Project = f.NewProject(0, "pb backup")
+        source.ExportTo(backup)
+
+        ' The tender list groups a work's parts by this link: the copy's work lists the copy's part.
+        Dim copiedWork As IEntity = VelvotroDatabase.Find(backup, "pb Tag").Item(1)
+        Dim attached As Entities = modVelvotroMACROS.MACRO_FINDATTACHED_BUILDINGPARTS(copiedWork)
+        Assert.Equal(1, attached.Count)
+        Assert.Equal("pb Tagflade", attached.Item(1).EntityName)
+    End Sub
+End Class
