@@ -403,7 +403,9 @@ Public Class Settings
             Dim strSkabsk As String = m.DefaultWeb
 
             If Not Value.Contains("://") Then Value = "http://" & Value
-            m.DefaultWeb = New Uri(Value).ToString
+            ' Stored as the registry default is, without the trailing "/" that the getter adds and
+            ' Uri gives a bare host.
+            m.DefaultWeb = New Uri(Value).ToString.TrimEnd("/"c)
             ' The old and new values are compared after normalization. Re-entering an equivalent
             ' address therefore shows no restart message.
             If strSkabsk <> m.DefaultWeb Then MessageBox.Show(My.Resources.RES_APPLICATION_MUST_BE_RESTARTED)

@@ -1,0 +1,30 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>Funktioner > Indstillinger: the standard portal address as frmOptions gives it back.</summary>
+Public Class SettingsUrlTests
+    <Fact>
+    Public Sub UnchangedPortalShowsNoRestartMessageAndAChangedOneDoes()
+        Dim settings As New Velvotro.Settings
+        ' Counts and closes each message box (the restart message) while it is up.
+        Dim messages As Integer = 0
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
+                                        messages += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            ' OK with nothing changed: the form hands back the text the getter gave it.
+            settings.DefaultWeb = settings.DefaultWeb
+            Assert.Equal(0, messages)
+            settings.DefaultWeb = "www.other.example"
+            Assert.Equal(1, messages)
+            Assert.Equal("http://www.other.example/", settings.DefaultWeb)
+        Finally
+            closer.Dispose()
+        End Try
+    End Sub
+End Class
