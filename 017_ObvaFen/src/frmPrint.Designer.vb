@@ -125,7 +125,6 @@ Partial Class frmPrint
 		'
 		Me.btnCancel.BackColor = System.Drawing.SystemColors.Control
 		Me.btnCancel.Cursor = System.Windows.Forms.Cursors.Default
-		Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
 		Me.btnCancel.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.btnCancel.ForeColor = System.Drawing.SystemColors.ControlText
 		Me.btnCancel.Location = New System.Drawing.Point(260, 556)
