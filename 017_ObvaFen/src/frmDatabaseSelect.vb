@@ -80,6 +80,33 @@ Friend Class frmDatabaseSelect
 		
 	End Sub
 	
+	''' <summary>
+	''' The MySQL tab's 'Vis databaser', as btnBrowse_Click on the SQL Server tab.
+	''' </summary>
+	Private Sub Button1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
+		Dim mUserName As String
+		Dim mPassword As String
+
+		Try
+			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+			If RadioButton2.Checked Then
+				mUserName = CtlTextBox2.Text
+				mPassword = CtlTextBox3.Text
+			End If
+
+			Databases = Velvotro.Desktop.DefaultInstance.MyComputer.GetServerDatabases(CtlTextBox1.Text, mUserName, mPassword, Me.CurrDBKey)
+			mLocations(mCurrDBType) = CtlTextBox1.Text
+			mPWDs(mCurrDBType) = CtlTextBox3.Text
+			mUIDs(mCurrDBType) = CtlTextBox2.Text
+			TextBox2.Enabled = True
+		Catch ex As Exception
+			SHOWALERT(ex)
+		Finally
+			Me.Cursor = System.Windows.Forms.Cursors.Default
+		End Try
+
+	End Sub
+
 	Private Sub btnClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnClose.Click
 		Me.Close()
 	End Sub
@@ -229,8 +256,8 @@ Friend Class frmDatabaseSelect
 					Me.CtlList1.SetListData(Value, "DATABASES", Nothing, Nothing)
 					Me.CtlList1.SelectByName(Me.TextBox1.Text)
 				Case enmDBType.dbMySQL
-					Me.CtlList2.SetListData(Value, "DATABASES", Nothing, Nothing)
-					Me.CtlList2.SelectByName(Me.TextBox2.Text)
+					Me.lstDatabases.SetListData(Value, "DATABASES", Nothing, Nothing)
+					Me.lstDatabases.SelectByName(Me.TextBox2.Text)
 			End Select
 			
 		End Set
@@ -262,6 +289,13 @@ Friend Class frmDatabaseSelect
             Me.dbFolderTextBox.Text = Velvotro.Desktop.DefaultInstance.Settings.DatabasePath
 			lstFolders_Change(Nothing, New System.EventArgs())
 			
+		ElseIf mCurrDBType = enmDBType.dbMySQL Then
+			' The MySQL tab has server, login and password boxes of its own.
+			CtlTextBox1.Text = IIf(Len(mLocations(mCurrDBType)) = 0, Velvotro.Desktop.DefaultInstance.Settings.SQLServer, mLocations(mCurrDBType))
+			RadioButton1.Checked = mSecurity(mCurrDBType) = 0
+			RadioButton2.Checked = mSecurity(mCurrDBType) = 1
+			CtlTextBox3.Text = mPWDs(mCurrDBType)
+			CtlTextBox2.Text = mUIDs(mCurrDBType)
 		Else
 				
 			frameSQL.Visible = True
@@ -343,6 +377,17 @@ Friend Class frmDatabaseSelect
         End If
     End Sub
 
+    ''' <summary>
+    ''' The MySQL tab's login choice, as optSecurity on the SQL Server tab.
+    ''' </summary>
+    Private Sub RadioButton_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged
+        If eventSender.Checked Then
+            CtlTextBox2.ViewOnly = RadioButton1.Checked
+            CtlTextBox3.ViewOnly = CtlTextBox2.ViewOnly
+            mSecurity(mCurrDBType) = IIf(RadioButton1.Checked, 0, 1)
+        End If
+    End Sub
+
     Private Sub lstDatabases_ItemSelected(ByVal Sender As Object, ByVal e As ctlList.ItemSelectedEventArgs) Handles lstDatabases.ItemSelected
         Dim CurrItem As INode
         CurrItem = e.refItem
@@ -354,7 +399,7 @@ Friend Class frmDatabaseSelect
                 ' Creating requires a known server location and a non-blank name that matches no
                 ' listed database.
                 If Len(mLocations(mCurrDBType)) > 0 Then
-                    If Len(Trim(txtNew.Text)) > 0 Then
+                    If Len(Trim(TextBox2.Text)) > 0 Then
                         mCurrAction = enmAction.dbActionCreate
                     Else
                         mCurrAction = enmAction.dbActionNone
@@ -367,7 +412,7 @@ Friend Class frmDatabaseSelect
                 ' handler does not select again and call back into this handler.
                 If Not mInit Then
                     mInit = True
-                    Me.txtNew.Text = CurrItem.Name
+                    Me.TextBox2.Text = CurrItem.Name
                     mInit = False
                 End If
 
@@ -546,10 +591,10 @@ Friend Class frmDatabaseSelect
 
         If mCurrDBType = enmDBType.dbMySQL Then
             If (Not mDatabases(enmDBType.dbMySQL) Is Nothing) Then
-                txtNew.Enabled = True
+                TextBox2.Enabled = True
             Else
-                txtNew.Enabled = False
-                btnBrowse.Focus()
+                TextBox2.Enabled = False
+                Button1.Focus()
             End If
         End If
 

@@ -123,7 +123,7 @@ Friend Class frmNew
 			Else
 				Me.Text = "Tilføj til projekt '" & MACRO_ITEMPROJECT(refItem).ProjectName & "'"
 			End If
-		Else
+		ElseIf Not MACRO_ITEMDATABASE(refItem) Is Nothing Then
 			Me.Text = "Tilføj til database '" & MACRO_ITEMDATABASE(refItem).Name & "'"
 		End If
 		
@@ -176,7 +176,14 @@ Friend Class frmNew
 		btnOK.Enabled = Len(strEntityType) > 0
 		lblStatusBar.Text = NOAMP(My.Resources.ResourceManager.GetString("str" & 119)) & " " & e.strName
 		
-		objProDBNode = MACRO_ITEMDATABASE(mItem).RegistryNodes(strEntityType)
+		' A location has no database: its entries (new databases) have no registry node and are
+		' shown by their name.
+		If Not MACRO_ITEMDATABASE(mItem) Is Nothing Then
+			objProDBNode = MACRO_ITEMDATABASE(mItem).RegistryNodes(strEntityType)
+		Else
+			lblName.Text = e.strName
+			lblDescription.Text = ""
+		End If
 
         ' If the entity type has no registry node, the labels keep the text of the previous
         ' selection.
