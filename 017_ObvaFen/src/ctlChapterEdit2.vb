@@ -35,7 +35,17 @@ Friend Class ctlChapterEdit2
     ''' building-part chapter is deleted.
     ''' </summary>
     Private mBuildingPartsExpanded As Object
-    Private Declare Function LockWindowUpdate Lib "user32" (ByVal hwnd As IntPtr) As Long
+    Private Shared mLockedWindow As System.Windows.Forms.Control
+    ''' <summary>
+    ''' user32's LockWindowUpdate through Windows Forms: one window at a time has its layout
+    ''' suspended, and a call with 0 resumes it.
+    ''' </summary>
+    Private Shared Function LockWindowUpdate(ByVal hwnd As IntPtr) As Long
+        If Not mLockedWindow Is Nothing Then mLockedWindow.ResumeLayout()
+        mLockedWindow = System.Windows.Forms.Control.FromHandle(hwnd)
+        If Not mLockedWindow Is Nothing Then mLockedWindow.SuspendLayout()
+        Return 1
+    End Function
     Private mAutoText As String
     Private m As udtChapterEdit2
 

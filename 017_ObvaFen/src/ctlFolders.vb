@@ -81,8 +81,9 @@ Friend Class ctlFolders
     Public WriteOnly Property SelectedItem() As NodeLib.INode
         Set(ByVal value As NodeLib.INode)
             ' The item goes to the tree whose inner control has focus, and the other tree is
-            ' cleared. This keeps a selection in only one tree.
-            If Me.ctlFoldersControl.ctlTree_Renamed.Focused Then
+            ' cleared. This keeps a selection in only one tree. Without the split the lower tree
+            ' has no root, so the item always goes to the upper one.
+            If Me.ctlFoldersControl.ctlTree_Renamed.Focused Or Not mShowSplit Then
                 Me.ctlFoldersControl.SelectedItem = value
                 Me.ctlFoldersControlProjects.SelectedItem = Nothing
             Else

@@ -79,7 +79,7 @@ Partial Class ctlResult
         Me.lstResult.AllowDrop = True
         Me.lstResult.AllowFileDrop = False
         Me.lstResult.Appearance = MSComctlLib.AppearanceConstants.ccFlat
-        Me.lstResult.AutoUpdate = False
+        Me.lstResult.AutoUpdate = True
         Me.lstResult.BackColor = System.Drawing.SystemColors.ControlDark
         Me.lstResult.ControlEnabled = True
         Me.lstResult.Dock = System.Windows.Forms.DockStyle.Fill
