@@ -795,10 +795,11 @@ Partial Friend Class ctlTree
 
     Private Sub p_RemoveSubNodes(ByVal refTreeNode As TreeNode)
         If refTreeNode IsNot Nothing Then
-            ' Removes depth first, always from the first child, until none remain.
+            ' Removes depth first, always from the first child, until none remain. The child is
+            ' removed from its own parent's collection, as Mono removes only a node of that one.
             Do While refTreeNode.GetNodeCount(False) > 0
                 p_RemoveSubNodes(refTreeNode.FirstNode)
-                Me.ctlTree_Renamed.Nodes.Remove(refTreeNode.FirstNode)
+                refTreeNode.Nodes.Remove(refTreeNode.FirstNode)
             Loop
         End If
     End Sub
