@@ -879,9 +879,6 @@ EH:
                     If GlobalAction(refItem, enmVelvotroFunctions.INTERNET_START_8) Then
 
                         Desktop.DefaultInstance.x_ProcessStart("Opdaterer projekttræet...", True)
-                        ' The database node is drawn anew with its projects, so they show under it
-                        ' and the first can be selected.
-                        Desktop.DefaultInstance.RedrawItem_Renamed(refItem, True)
                         If MACRO_ITEMDATABASE(refItem).Projects.Count > 0 Then
                             ' Projects is indexed from 1, so this selects the first project of the
                             ' database in both the tree and the toolbar.

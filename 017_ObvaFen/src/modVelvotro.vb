@@ -483,8 +483,10 @@ Module modVelvotro
                         End With
 
                         ' The result is the database's connection state after this step, whether
-                        ' or not the dialog was shown.
+                        ' or not the dialog was shown. A connected database's node is drawn anew
+                        ' with its projects.
                         GlobalAction = MACRO_ITEMDATABASE(refItem).Connected
+                        If GlobalAction Then Desktop.DefaultInstance.RedrawItem_Renamed(MACRO_ITEMDATABASE(refItem), True)
 
                     Case Velvotro.Enums.enmVelvotroFunctions.LFID_DISCONNECT
 
