@@ -1,0 +1,114 @@
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports Xunit
+Imports Velvotro
+
+' Databases made, registered and connected through the client's own forms (Friend, so reached late
+' bound and by control name). Modal dialogs are answered by a timer, as a user would.
+<Collection("VelvotroDatabase")>
+Public Class DatabaseUiTests
+    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+    Private ReadOnly f As VelvotroDatabase
+
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    Private Shared Function Ctl(ByVal parent As Control, ByVal name As String) As Object
+        Return parent.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>A timer that hands each visible form of the given name to answer, while a modal dialog runs.</summary>
+    Private Shared Function Answer(ByVal formName As String, ByVal answerForm As Action(Of Form)) As Timer
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If frm.Visible AndAlso frm.Name = formName Then answerForm(frm)
+                                   ' An error shown on the way is closed, so the test ends on its asserts.
+                                   If frm.Visible AndAlso frm.Name = "frmMessage" Then CType(Ctl(frm, "btnAbort"), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub ui_NewOnMyComputerOffersNewDatabases()
+        Dim frm As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmNew"), True)
+        Try
+            frm.SetItem(VelvotroDatabase.StartDesktop().MyComputer)
+            Dim lv As ListView = Ctl(frm, "lv")
+            Assert.Equal({"ET_DATABASESQL7", "ET_DATABASEJET4"}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Name).ToArray())
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ui_MySqlTabMakesANewDatabase()
+        Dim name As String = f.Name & "_ui"
+        Dim desktop As Desktop = VelvotroDatabase.StartDesktop()
+        Dim frm As Form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmDatabaseSelect"), True), Form)
+        Dim t As Timer = Answer("frmUserInfo", Sub(info)
+                                                    Ctl(info, "txtPassword").Text = "pw"
+                                                    Ctl(info, "txtRepeatPassword").Text = "pw"
+                                                    CType(Ctl(info, "btnSave"), Button).PerformClick()
+                                                End Sub)
+        Dim made As Database = Nothing
+        Try
+            frm.Show()
+            CType(Ctl(frm, "vsIndexTab1"), TabControl).SelectedIndex = 2
+            Ctl(frm, "CtlTextBox1").Text = "127.0.0.1"
+            CType(Ctl(frm, "RadioButton2"), RadioButton).Checked = True
+            Ctl(frm, "CtlTextBox2").Text = "velvotro"
+            Ctl(frm, "CtlTextBox3").Text = "velvotro"
+            CType(Ctl(frm, "Button1"), Button).PerformClick()
+            Ctl(frm, "TextBox2").Text = name
+            CType(Ctl(frm, "btnCreate"), Button).PerformClick()
+            made = desktop.MyComputer.Databases.Cast(Of Database)().FirstOrDefault(Function(d) d.DatabaseName = name)
+            Assert.NotNull(made)
+            Assert.True(made.Connected)
+        Finally
+            t.Dispose()
+            frm.Dispose()
+            If made IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & made.DatabaseGUID, False)
+            VelvotroDatabase.Drop(name)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' CONNECT on the main form, on a desktop of its own: the menus follow the new state and the
+    ''' projects show under the database's node.
+    ''' </summary>
+    <Fact>
+    Public Sub ui_ConnectRefreshesMenusAndTree()
+        Dim p As Project = f.NewProject(0, "ui projekt")
+        Velvotro.modVelvotro.Main()
+        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
+        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Velvotro.Desktop.DefaultInstance = Nothing
+        Dim main As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True)
+        Dim t As Timer = Nothing
+        Try
+            Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
+            t = Answer("frmConnect", Sub(c)
+                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
+                                         Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
+                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
+                                     End Sub)
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.INTERNET_START_8)
+            Assert.True(main._mnuDatabaseNew_0.Enabled)
+            Dim tree As TreeView = Ctl(Ctl(main, "ctlFoldersControl"), "ctlTree_Renamed")
+            Assert.True(tree.Nodes.Find(db.Key, True)(0).Nodes.ContainsKey(CType(p, NodeLib.INode).Key))
+        Finally
+            If t IsNot Nothing Then t.Dispose()
+            For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                frm.Dispose()
+            Next
+            main.Dispose()
+            ZennoLio.EventManager.DefaultInstance = savedEvents
+            Velvotro.Desktop.DefaultInstance = savedDesktop
+        End Try
+    End Sub
+End Class
