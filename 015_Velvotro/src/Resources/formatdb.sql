@@ -428,6 +428,7 @@ INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUE
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_PROJECT','PROP_DEFAULTLENGTHUNIT',32);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_PROJECT','PROP_DEFAULTVOLUMEUNIT',33);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_PROJECT','PROP_DEFAULTWEIGHTUNIT',34);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_PROJECT','PROP_COMMENT',35);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_FOLDER','PROP_NAME',35);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_FOLDER','PROP_CREATEDBY',36);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_FOLDER','PROP_CREATEDDATE',37);
