@@ -906,6 +906,10 @@ EH:
                         '=== Local: pass to Core
                         ctlTreeView.SelectedItem = Desktop.DefaultInstance.MyComputer
                         tlbMain.CurrentItem = Desktop.DefaultInstance.MyComputer
+                    Else
+                        ' Left disconnected: the database stays the current item, shown in its new
+                        ' state.
+                        ctlTreeView.SelectedItem = refItem
                     End If
 
                 Case enmVelvotroFunctions.PURGE_27
