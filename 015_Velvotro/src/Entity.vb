@@ -46,6 +46,9 @@ Public Class Entity
         Dim Roles As Roles
         Dim DeletedLinks As Links
         Dim ParentLinks As Collection
+        Dim SavedValues As Collection
+        Dim SavedStatusTypeKey As String
+        Dim SavedName As String
     End Structure
     Private m As udtEntity
     Private mEventManager As EventManager
@@ -221,6 +224,7 @@ Public Class Entity
         Loop While fMore AndAlso (IsDBNull(vGUID) OrElse CStr(p_Column(oRs, "EntityGUID")) = CStr(vGUID))
         If m.Properties("PROP_NAME") Then m.Name = m.Properties.item("PROP_NAME").ValueText
         m.IsDirty = False
+        p_KeepSavedValues()
         x_EnableEvents()
         Return fMore
     End Function
@@ -368,10 +372,12 @@ Public Class Entity
         End Set
     End Property
 
+    ''' <summary>
+    ''' What the lists show under Navn: the entity's name.
+    ''' </summary>
     Public ReadOnly Property EntityDescription() As String Implements IEntity.EntityDescription
         Get
-            If Properties("PROP_DESCRIPTION") Then Return m.Properties.item("PROP_DESCRIPTION").ValueText
-            Return ""
+            Return EntityName
         End Get
     End Property
 
@@ -732,15 +738,36 @@ Public Class Entity
     End Function
 
     ''' <summary>
-    ''' Drops the loaded links and property values, so they are read again on next use. A new
-    ''' entity keeps its values.
+    ''' Undoes the changes since the entity was last read or saved: its property values and status
+    ''' come back, and its links are dropped so they are read again on next use. A new entity has
+    ''' nothing read or saved and keeps its values.
     ''' </summary>
     Public Sub Reset_Renamed() Implements IEntity.Reset_Renamed
         If m.IsNew Then Exit Sub
+        If Not m.SavedValues Is Nothing Then
+            For Each vSaved As Object In m.SavedValues
+                If m.Properties(vSaved(0)) Then m.Properties.item(vSaved(0)).x_RestoreValue(vSaved(1))
+            Next
+            m.StatusTypeKey = m.SavedStatusTypeKey
+            m.StatusType = Nothing
+            m.Name = m.SavedName
+        End If
         m.Roles.Reset_Renamed()
         m.DeletedLinks.x_Clear()
         m.LinksDirty = False
         m.IsDirty = False
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the values as read or saved, for Reset_Renamed.
+    ''' </summary>
+    Private Sub p_KeepSavedValues()
+        m.SavedValues = New Collection
+        For Each refProperty As Property_Renamed In m.Properties
+            m.SavedValues.Add(New Object() {refProperty.Key, refProperty.x_RawValue})
+        Next
+        m.SavedStatusTypeKey = m.StatusTypeKey
+        m.SavedName = m.Name
     End Sub
 
     Public Function BaseEntity() As Entity Implements IEntity.BaseEntity
@@ -853,6 +880,7 @@ Public Class Entity
         m.IsDirty = False
         m.LinksDirty = False
         m.ChangedDate = CStr(dtChanged)
+        p_KeepSavedValues()
     End Sub
 
     ''' <summary>
@@ -909,9 +937,12 @@ Public Class Entity
         End Get
     End Property
 
+    ''' <summary>
+    ''' Properties: a double-click opens the entity's form, as for the desktop and a report.
+    ''' </summary>
     Public ReadOnly Property DefaultAction() As Integer Implements INode.DefaultAction
         Get
-            Return Enums.enmVelvotroFunctions.lfOpen
+            Return Enums.enmVelvotroFunctions.lfProperties
         End Get
     End Property
 
@@ -921,16 +952,67 @@ Public Class Entity
         End Get
     End Property
 
+    ''' <summary>
+    ''' Answers bsEnabled (with bsChecked for a toggle that is on) for a function the entity offers
+    ''' in its present state, and bsNoChange for one it does not: the callers test for exactly
+    ''' bsEnabled or for any answer at all. Saving and changing need the user's write access.
+    ''' </summary>
     Public Function QueryFunctionality(ByVal dwActionCode As Integer) As NodeLib.Enums.enmButtonStatus Implements INode.QueryFunctionality
+        Dim fWrite As Boolean = p_WriteAccess()
+        Dim fDeleted As Boolean = (m.StatusTypeKey = "STATUS_DELETED")
+        Dim fOn As Boolean
         Select Case dwActionCode
             Case Enums.enmVelvotroFunctions.lfSave
-                If IsDirty Or m.IsNew Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsVisible
-            Case Enums.enmVelvotroFunctions.lfOpen, Enums.enmVelvotroFunctions.lfCopy, Enums.enmVelvotroFunctions.lfPrint
-                Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsVisible
-            Case Enums.enmVelvotroFunctions.lfDelete, Enums.enmVelvotroFunctions.lfDuplicate
-                If m.EditMode Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsVisible
+                fOn = fWrite
+            Case Enums.enmVelvotroFunctions.lfOpen, Enums.enmVelvotroFunctions.lfProperties, Enums.enmVelvotroFunctions.lfPrint, Enums.enmVelvotroFunctions.lfShowPreview
+                fOn = True
+            Case Enums.enmVelvotroFunctions.lfCopy
+                fOn = Not m.IsNew
+            Case Enums.enmVelvotroFunctions.lfPaste
+                fOn = fWrite AndAlso Not Desktop.ClipboardData.IsEmpty
+            Case Enums.enmVelvotroFunctions.lfDelete
+                fOn = fWrite AndAlso Not (m.IsNew And m.IsRoot)
+            Case Enums.enmVelvotroFunctions.lfDuplicate
+                fOn = fWrite AndAlso m.IsRoot AndAlso Not m.IsNew AndAlso Not fDeleted
+            Case Enums.enmVelvotroFunctions.lfCopyToTarget
+                fOn = m.IsRoot AndAlso Not m.IsNew AndAlso Not fDeleted
+            Case Enums.enmVelvotroFunctions.lfUndelete
+                fOn = fWrite AndAlso fDeleted
+            Case Enums.enmVelvotroFunctions.lfToggleMark, Enums.enmVelvotroFunctions.lfToggleMarks
+                fOn = fWrite AndAlso Not m.IsNew AndAlso Not fDeleted
+                If fOn AndAlso m.StatusTypeKey = "STATUS_OK" Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsChecked
+            Case Enums.enmVelvotroFunctions.lfToggleMarkAutoNum
+                fOn = fWrite AndAlso (m.EntityTypeKey = "ET_CHAPTER" Or m.EntityTypeKey = "ET_STATICCHAPTER")
+                If fOn AndAlso m.AutoNumbered Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsChecked
+            Case Enums.enmVelvotroFunctions.lfDeleteLink
+                fOn = m.EditMode
+            Case Enums.enmVelvotroFunctions.lfShowRevisions
+                fOn = m.IsRoot AndAlso Not m.IsNew
+            Case Enums.enmVelvotroFunctions.lfMarkForRevision
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso Not m.MarkedForRevision
+            Case Enums.enmVelvotroFunctions.lfUnMarkForRevision
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso m.MarkedForRevision
+            Case Enums.enmVelvotroFunctions.lfReviseMarked, Enums.enmVelvotroFunctions.lfReviseDescription
+                fOn = Not m.IsRoot AndAlso Not m.IsNew
+            Case Enums.enmVelvotroFunctions.lfImportDatabase
+                fOn = TypeOf p_Top() Is Database AndAlso m.DataBase.Connected AndAlso m.DataBase.UserSecurityLevel = 2
         End Select
+        If fOn Then Return NodeLib.Enums.enmButtonStatus.bsEnabled
         Return NodeLib.Enums.enmButtonStatus.bsNoChange
+    End Function
+
+    ''' <summary>
+    ''' Whether the user may change the entity: the project's write access (a project answers for
+    ''' itself; a new one is made by a database user), else, for the database's own entities, a
+    ''' connected user of the database.
+    ''' </summary>
+    Private Function p_WriteAccess() As Boolean
+        Dim refTop As IEntity = p_Top()
+        Dim refProject As Project = m.Project
+        If TypeOf refTop Is Project AndAlso Not TypeOf refTop Is Folder Then refProject = CType(refTop, Project)
+        If Not refProject Is Nothing AndAlso Not (m.IsNew And refProject Is refTop) Then Return refProject.WriteAccess
+        If m.DataBase Is Nothing OrElse Not m.DataBase.Connected Then Return False
+        Return m.DataBase.UserSecurityLevel > 0
     End Function
 
 #End Region

@@ -214,7 +214,7 @@ Public Class Enums
         LFID_SHARE = PROJECT_INTERNET_41
         LFID_DBUNREGISTER = UNZIP_DOCUMENTATION_43
         LFID_GLOBAL_PROPERTIES = EDIT_SETTINGS_44
-        LFID_OPTIONS = GLOBAL_SETTING_50
+        LFID_OPTIONS = lfProperties
         LFID_SHOWREVISIONS = lfShowRevisions
         LDCM_DELETE_ENTERPRISETYPE = lfDeleteRegNode
         LFID_MARK_LINK_REVISION = DATABASE_MESSAGE_55
@@ -224,7 +224,7 @@ Public Class Enums
         LFID_IMPORTROOT = lfImportDatabase
         ConnectDatabase = lfConnect
         OpenDatabase = DATABASE_OPEN_5
-        OpenItem = OPEN_ITEM_3
+        OpenItem = lfOpen
         OpenQuery = GOTO_ITEM_47
         VelvotroAction_Query_Opening = GOTO_ITEM_47
         DEL = lfDelete
@@ -246,7 +246,7 @@ Public Class Enums
         CAN_CREATE_LINK = lfDeleteLink
         LFID_SINGLESTATUS = 100
         LFID_DELETE_MARKED = 101
-        LFID_CUT = 102
+        LFID_CUT = lfCopyToTarget
         LFID_PASTELINKED = 103
         LFID_RENAME = 104
         LFID_ADVANCED_SEACRH = 105

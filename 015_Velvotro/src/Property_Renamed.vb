@@ -372,6 +372,21 @@ Imports Velvotro.modVelvotroMACROS
 #Region "INTERNAL FUNCTIONS"
     
     ''' <summary>
+    ''' The stored value as it stands (a blob not read yet stays Nothing), and its restore as a
+    ''' pristine value, for the entity's undo.
+    ''' </summary>
+    Friend ReadOnly Property x_RawValue() As Object
+        Get
+            Return m.Value
+        End Get
+    End Property
+
+    Friend Sub x_RestoreValue(ByVal vValue As Object)
+        m.Value = vValue
+        m.IsDirty = False
+    End Sub
+
+    ''' <summary>
     ''' False makes the value pristine. True notifies the entity only on the clean-to-dirty
     ''' transition that p_DirtyChanged detects.
     ''' </summary>

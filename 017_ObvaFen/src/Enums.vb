@@ -13,7 +13,8 @@ Public Enum enmDoActions
     DoCreate = Velvotro.Enums.enmVelvotroFunctions.lfNew
     DoConnect = Velvotro.Enums.enmVelvotroFunctions.lfConnect
     DoDisconnect = Velvotro.Enums.enmVelvotroFunctions.lfDisconnect
-    DoPrepare = Velvotro.Enums.enmVelvotroFunctions.lfOpen
+    ' OPEN (Åben) opens the item's form, as an entity's default action does.
+    DoPrepare = Velvotro.Enums.enmVelvotroFunctions.lfProperties
     DoSave = Velvotro.Enums.enmVelvotroFunctions.lfSave
     DoCloseItem = Velvotro.Enums.enmVelvotroFunctions.lfCloseWindow
     DoPrevious = Velvotro.Enums.enmVelvotroFunctions.lfGoBack
