@@ -363,7 +363,8 @@ Public Class Entity
 
     Public Property EntityName() As String Implements IEntity.EntityName
         Get
-            If m.PropertiesRead AndAlso m.Properties("PROP_NAME") Then Return m.Properties.item("PROP_NAME").ValueText
+            ' The properties of a database that is not connected can't be read; its name is kept.
+            If m.PropertiesRead AndAlso m.Properties("PROP_NAME") AndAlso (m.DataBase Is Nothing OrElse m.DataBase.Connected) Then Return m.Properties.item("PROP_NAME").ValueText
             Return m.Name & ""
         End Get
         Set(ByVal Value As String)
@@ -987,11 +988,13 @@ Public Class Entity
             Case Enums.enmVelvotroFunctions.lfDeleteLink
                 fOn = m.EditMode
             Case Enums.enmVelvotroFunctions.lfShowRevisions
-                fOn = m.IsRoot AndAlso Not m.IsNew
+                ' Revisions are made of the types that carry the revision flags.
+                fOn = m.IsRoot AndAlso Not m.IsNew AndAlso Not EntityType Is Nothing AndAlso EntityType.PropertyTypes.Contains("PROP_GLOBALLYREVIDED")
             Case Enums.enmVelvotroFunctions.lfMarkForRevision
-                fOn = fWrite AndAlso Not m.IsRoot AndAlso Not m.MarkedForRevision
+                ' The wrapper keeps the mark (IEntityBase.MarkedForRevision).
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso Not p_Top().MarkedForRevision
             Case Enums.enmVelvotroFunctions.lfUnMarkForRevision
-                fOn = fWrite AndAlso Not m.IsRoot AndAlso m.MarkedForRevision
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso p_Top().MarkedForRevision
             Case Enums.enmVelvotroFunctions.lfReviseMarked, Enums.enmVelvotroFunctions.lfReviseDescription
                 fOn = Not m.IsRoot AndAlso Not m.IsNew
             Case Enums.enmVelvotroFunctions.lfImportDatabase

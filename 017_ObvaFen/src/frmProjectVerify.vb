@@ -17,16 +17,17 @@ Friend Class frmProjectVerify
 	
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
         mCancel = True
-        ' Hide, not Close, ends the modal display but keeps the form alive, so the caller can
-        ' still read CancelError and SelectedItem afterwards.
-        Me.Hide()
+        ' Closing a modal form ends its display but keeps the form alive, so the caller can
+        ' still read CancelError and SelectedItem afterwards; under Mono a form ended by Hide
+        ' leaves its owner disabled.
+        Me.Close()
         Me.Refresh()
         Application.DoEvents()
     End Sub
 	
     Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
 		mCancel = False
-        Me.Hide()
+        Me.Close()
         Me.Refresh()
         Application.DoEvents()
     End Sub
