@@ -991,10 +991,9 @@ Public Class Entity
                 ' Revisions are made of the types that carry the revision flags.
                 fOn = m.IsRoot AndAlso Not m.IsNew AndAlso Not EntityType Is Nothing AndAlso EntityType.PropertyTypes.Contains("PROP_GLOBALLYREVIDED")
             Case Enums.enmVelvotroFunctions.lfMarkForRevision
-                ' The wrapper keeps the mark (IEntityBase.MarkedForRevision).
-                fOn = fWrite AndAlso Not m.IsRoot AndAlso Not p_Top().MarkedForRevision
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso Not p_MarkedForRevision()
             Case Enums.enmVelvotroFunctions.lfUnMarkForRevision
-                fOn = fWrite AndAlso Not m.IsRoot AndAlso p_Top().MarkedForRevision
+                fOn = fWrite AndAlso Not m.IsRoot AndAlso p_MarkedForRevision()
             Case Enums.enmVelvotroFunctions.lfReviseMarked, Enums.enmVelvotroFunctions.lfReviseDescription
                 fOn = Not m.IsRoot AndAlso Not m.IsNew
             Case Enums.enmVelvotroFunctions.lfImportDatabase
@@ -1002,6 +1001,17 @@ Public Class Entity
         End Select
         If fOn Then Return NodeLib.Enums.enmButtonStatus.bsEnabled
         Return NodeLib.Enums.enmButtonStatus.bsNoChange
+    End Function
+
+    ''' <summary>
+    ''' The mark for revision, which the wrapper keeps (IEntityBase.MarkedForRevision): the child
+    ''' of the link that holds this entity.
+    ''' </summary>
+    Private Function p_MarkedForRevision() As Boolean
+        For Each refLink As Link In m.ParentLinks
+            Return refLink.ChildEntity.MarkedForRevision
+        Next
+        Return p_Top().MarkedForRevision
     End Function
 
     ''' <summary>
