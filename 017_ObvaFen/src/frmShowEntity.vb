@@ -146,6 +146,7 @@ Friend Class frmShowEntity
             Case Velvotro.Enums.enmVelvotroFunctions.lfUndoEntity
                 mItem.Reset_Renamed()
                 extCtl.SetItem(mItem)
+                ctlEdit_NameChanged(mItem.EntityName)
             Case Velvotro.Enums.enmVelvotroFunctions.LF_CONTEXTMENU
                 frmNewPopup.DefaultInstance.ShowPopup(refItem, AddressOf frmMain.DefaultInstance.LocalAction, Me, sender)
             Case Else
