@@ -8,10 +8,19 @@ Imports Microsoft.VisualBasic.Compatibility
 <System.Runtime.InteropServices.ProgId("CFileInfo_NET.CFileInfo")> Public Class CFileInfo
     Implements INode
     ''' <summary>
-    ''' ANSI form of ShellExecute. A return value of 32 or less means failure, and the constants
+    ''' ShellExecute, through .NET. A return value of 32 or less means failure, and the constants
     ''' below name those codes.
     ''' </summary>
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Private Function ShellExecute(ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        ' Through .NET: the system's opener for the file (Utility.Shell.Open); 33 is success.
+        If Not IO.File.Exists(lpFile) Then Return SE_ERR_FNF
+        Try
+            Utility.Shell.Open(lpFile)
+            Return 33
+        Catch
+            Return SE_ERR_NOASSOC
+        End Try
+    End Function
 
     Private mBuffer() As Byte
     Private mInitialized As Boolean
@@ -90,14 +99,14 @@ Imports Microsoft.VisualBasic.Compatibility
         End Get
     End Property
     ''' <summary>
-    ''' Part after the last backslash, or the whole stored name if there is none. For example,
+    ''' Part after the last path separator, or the whole stored name if there is none. For example,
     ''' "C:\docs\plan.dwg" gives "plan.dwg".
     ''' </summary>
     Public ReadOnly Property FileName() As String
         Get
-            If InStr(mFileName, "\") Then
+            If InStr(mFileName, IO.Path.DirectorySeparatorChar) Then
                 FileName = StrReverse(mFileName)
-                FileName = Left(FileName, InStr(FileName, "\") - 1)
+                FileName = Left(FileName, InStr(FileName, IO.Path.DirectorySeparatorChar) - 1)
                 FileName = StrReverse(FileName)
             Else
                 FileName = mFileName
@@ -105,14 +114,14 @@ Imports Microsoft.VisualBasic.Compatibility
         End Get
     End Property
     ''' <summary>
-    ''' Part before the last backslash, without that backslash. For example, "C:\docs\plan.dwg"
+    ''' Part before the last path separator, without it. For example, "C:\docs\plan.dwg"
     ''' gives "C:\docs".
     ''' </summary>
     Public ReadOnly Property FilePath() As String
         Get
-            If InStr(mFileName, "\") Then
+            If InStr(mFileName, IO.Path.DirectorySeparatorChar) Then
                 FilePath = StrReverse(mFileName)
-                FilePath = Mid(FilePath, InStr(FilePath, "\") + 1)
+                FilePath = Mid(FilePath, InStr(FilePath, IO.Path.DirectorySeparatorChar) + 1)
                 FilePath = StrReverse(FilePath)
             Else
                 FilePath = ""

@@ -172,12 +172,79 @@ Public Module modFileFunctions
     End Structure
 
     Public Declare Sub CopyMemory Lib "kernel32.dll" Alias "RtlMoveMemory" (ByRef Destination As IntPtr, ByRef Source As IntPtr, ByVal Length As Integer)
-    Public Declare Function GetFileVersionInfoSize Lib "version.dll" Alias "GetFileVersionInfoSizeA" (ByVal lptstrFilename As String, ByRef lpdwHandle As Integer) As Integer
-    Public Declare Function GetFileVersionInfo Lib "version.dll" Alias "GetFileVersionInfoA" (ByVal lptstrFilename As String, ByVal dwHandle As Integer, ByVal dwLen As Integer, ByRef lpData As IntPtr) As Integer
+    ''' <summary>
+    ''' version.dll's size query, through .NET: nonzero when the file carries a version resource, 0
+    ''' when it has none or cannot be read.
+    ''' </summary>
+    Public Function GetFileVersionInfoSize(ByVal lptstrFilename As String, ByRef lpdwHandle As Integer) As Integer
+        lpdwHandle = 0
+        Try
+            If Len(System.Diagnostics.FileVersionInfo.GetVersionInfo(lptstrFilename).FileVersion) > 0 Then
+                GetFileVersionInfoSize = Runtime.InteropServices.Marshal.SizeOf(GetType(VS_FIXEDFILEINFO))
+            End If
+        Catch
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' version.dll's block read, through .NET: the raw block cannot come back through the one
+    ''' ByRef IntPtr, so it reports the read as failed (0) and the caller keeps its no-version marker.
+    ''' </summary>
+    Public Function GetFileVersionInfo(ByVal lptstrFilename As String, ByVal dwHandle As Integer, ByVal dwLen As Integer, ByRef lpData As IntPtr) As Integer
+        GetFileVersionInfo = 0
+    End Function
+
     Public Declare Function VerQueryValue Lib "version.dll" Alias "VerQueryValueA" (ByRef pBlock As Byte, ByVal lpSubBlock As String, ByRef lplpBuffer As Integer, ByRef puLen As Integer) As Integer
-    Public Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfoA" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As Integer
-    Public Declare Function DrawIcon Lib "user32" (ByVal hDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal hIcon As Integer) As Integer
-    Public Declare Function DestroyIcon Lib "user32" (ByVal hIcon As Integer) As Integer
+
+    ''' <summary>
+    ''' Icons handed out by SHGetFileInfo, by the number given as hIcon, until DestroyIcon.
+    ''' </summary>
+    Private mIcons As New Collections.Generic.Dictionary(Of Integer, System.Drawing.Icon)
+    Private mLastIcon As Integer
+
+    ''' <summary>
+    ''' shell32's file info, through .NET: the type name from the extension's registered class (or
+    ''' "EXT File", as the shell names an unregistered type) and, with SHGFI_ICON, an icon for the
+    ''' file, which the file need not exist for. Returns 1.
+    ''' </summary>
+    Public Function SHGetFileInfo(ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As Integer
+        Dim strExt As String = UCase(Mid(IO.Path.GetExtension(pszPath), 2))
+        Dim strType As String = ""
+        If (uFlags And SHGFI_TYPENAME) <> 0 Then
+            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("." & strExt)
+            If Not key Is Nothing Then key = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(key.GetValue("") & "")
+            If Not key Is Nothing Then strType = key.GetValue("") & ""
+            If strType = "" Then strType = Trim(strExt & " File")
+            psfi.szTypeName = strType.ToCharArray()
+        End If
+        If (uFlags And SHGFI_ICON) <> 0 Then
+            Dim ico As System.Drawing.Icon = System.Drawing.SystemIcons.WinLogo
+            If IO.File.Exists(pszPath) Then ico = System.Drawing.Icon.ExtractAssociatedIcon(pszPath)
+            mLastIcon = mLastIcon + 1
+            mIcons(mLastIcon) = New System.Drawing.Icon(ico, IIf((uFlags And SHGFI_SMALLICON) <> 0, 16, 32), IIf((uFlags And SHGFI_SMALLICON) <> 0, 16, 32))
+            psfi.hIcon = mLastIcon
+        End If
+        SHGetFileInfo = 1
+    End Function
+
+    ''' <summary>
+    ''' user32's DrawIcon, through Windows Forms: hDC is the handle of the window drawn on, as the
+    ''' callers pass it.
+    ''' </summary>
+    Public Function DrawIcon(ByVal hDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal hIcon As Integer) As Integer
+        If Not mIcons.ContainsKey(hIcon) Then Exit Function
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(New IntPtr(hDC))
+            g.DrawIcon(mIcons(hIcon), x, y)
+        End Using
+        DrawIcon = 1
+    End Function
+
+    Public Function DestroyIcon(ByVal hIcon As Integer) As Integer
+        If Not mIcons.ContainsKey(hIcon) Then Exit Function
+        mIcons(hIcon).Dispose()
+        mIcons.Remove(hIcon)
+        DestroyIcon = 1
+    End Function
 
     ' string c functions
     Public Function MACRO_FIXPATH(ByVal strPath As String) As String

@@ -137,6 +137,12 @@ Partial  Friend Class ctlPicture
             PicturePNGhRes = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PicturePNGhRes)
         End Get
         Set(ByVal Value As Object)
+            ' Stored as the thumbnail's setter stores it.
+            If Value Is Nothing Or IsDBNull(Value) Then
+                m.PicturePNGhRes = Nothing
+            Else
+                m.PicturePNGhRes = CType(Value, Byte()).Clone
+            End If
         End Set
     End Property
 
@@ -145,6 +151,12 @@ Partial  Friend Class ctlPicture
             PicturePNGlRes = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PicturePNGlRes)
         End Get
         Set(ByVal Value As Object)
+            ' Stored as the thumbnail's setter stores it.
+            If Value Is Nothing Or IsDBNull(Value) Then
+                m.PicturePNGlRes = Nothing
+            Else
+                m.PicturePNGlRes = CType(Value, Byte()).Clone
+            End If
         End Set
     End Property
 
@@ -282,9 +294,9 @@ Partial  Friend Class ctlPicture
         sFilename = FileForename(sFilename)
         ' The same three names in TempDir are reused on every browse, so each browse overwrites
         ' the previous files.
-        m.FilenamePNGhRes = m.TempDir & "\lConstr100.PNG"
-        m.FilenamePNGlRes = m.TempDir & "\lConstr50.PNG"
-        m.FilenamePNGthumb = m.TempDir & "\lConstr30.PNG"
+        m.FilenamePNGhRes = m.TempDir & IO.Path.DirectorySeparatorChar & "lConstr100.PNG"
+        m.FilenamePNGlRes = m.TempDir & IO.Path.DirectorySeparatorChar & "lConstr50.PNG"
+        m.FilenamePNGthumb = m.TempDir & IO.Path.DirectorySeparatorChar & "lConstr30.PNG"
 
         'Save old situation for backup if cancel
 

@@ -77,7 +77,7 @@ Partial Class ctlResult
         'lstResult
         '
         Me.lstResult.AllowDrop = True
-        Me.lstResult.AllowFileDrop = False
+        Me.lstResult.AllowFileDrop = True
         Me.lstResult.Appearance = MSComctlLib.AppearanceConstants.ccFlat
         Me.lstResult.AutoUpdate = False
         Me.lstResult.BackColor = System.Drawing.SystemColors.ControlDark

@@ -54,7 +54,7 @@ Friend Class ctlView
     RaiseEvent StopDistractor(Me, Nothing)
   End Sub
 
-  Private Sub ctlResult_FilesDropped(ByVal Sender As Object, ByVal e As ctlResult.FilesDroppedEventArgs)
+  Private Sub ctlResult_FilesDropped(ByVal Sender As Object, ByVal e As ctlResult.FilesDroppedEventArgs) Handles ctlResult.FilesDropped
     RaiseEvent FilesDropped(Me, New FilesDroppedEventArgs(e.refFiles))
   End Sub
 

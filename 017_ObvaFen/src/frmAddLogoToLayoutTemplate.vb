@@ -68,9 +68,9 @@ Public Class frmAddLogoToLayoutTemplate
 
         ' Indlæser fil:
         Dim str As String = System.Reflection.Assembly.GetExecutingAssembly().Location
-        ' Takes the folder of the running assembly, keeping the backslash, e.g. C:\App\Client.exe
+        ' Takes the folder of the running assembly, keeping the separator, e.g. C:\App\Client.exe
         ' gives C:\App\templates.
-        lastIndex = str.LastIndexOf("\")
+        lastIndex = str.LastIndexOf(IO.Path.DirectorySeparatorChar)
         str = str.Substring(0, lastIndex + 1)
         str = str + "templates"
         openFileDialogLayoutFile.InitialDirectory = str

@@ -265,7 +265,8 @@ Private Shared mInstance As frmMain
 	End Sub
 	
 	
-	Private Sub ctlMainView_FilesDropped(ByVal refDroppedFiles As NodeLib.Nodes)
+	Private Sub ctlMainView_FilesDropped(ByVal sender As Object, ByVal args As ctlView.FilesDroppedEventArgs) Handles ctlMainView.FilesDropped
+	Dim refDroppedFiles As NodeLib.Nodes = args.refDroppedFiles
 	Dim i As Integer
     Dim refFiles As Collection
     Dim refProject As Project

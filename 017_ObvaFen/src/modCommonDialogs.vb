@@ -29,8 +29,47 @@ Module modCommonDialogs
         Public lpTemplateName As String
     End Structure
 
-    Private Declare Function GetSaveFileName Lib "comdlg32.dll" Alias "GetSaveFileNameA" (ByRef lpofn As OPENFILENAME) As Integer
-    Private Declare Function GetOpenFileName Lib "comdlg32.dll" Alias "GetOpenFileNameA" (ByRef lpofn As OPENFILENAME) As Integer
+    ''' <summary>
+    ''' comdlg32's save dialog, through Windows Forms: the chosen path goes back in lpstrFile ended by
+    ''' a null, as the caller reads it. Returns 1 when a file is chosen, else 0.
+    ''' </summary>
+    Private Function GetSaveFileName(ByRef lpofn As OPENFILENAME) As Integer
+        Dim dlg As New SaveFileDialog
+        dlg.OverwritePrompt = (lpofn.flags And OFN_OVERWRITEPROMPT) <> 0
+        dlg.FileName = Trim(Replace(lpofn.lpstrFile, vbNullChar, ""))
+        GetSaveFileName = ShowFileDialog(dlg, lpofn)
+        If GetSaveFileName Then lpofn.lpstrFile = dlg.FileName & vbNullChar
+    End Function
+
+    ''' <summary>
+    ''' comdlg32's open dialog, through Windows Forms: the chosen path goes back in lpstrFile as the
+    ''' marshalled string comes back from the API. Returns 1 when a file is chosen, else 0.
+    ''' </summary>
+    Private Function GetOpenFileName(ByRef lpofn As OPENFILENAME) As Integer
+        Dim dlg As New OpenFileDialog
+        dlg.CheckFileExists = (lpofn.flags And OFN_FILEMUSTEXIST) <> 0
+        GetOpenFileName = ShowFileDialog(dlg, lpofn)
+        If GetOpenFileName Then lpofn.lpstrFile = dlg.FileName
+    End Function
+
+    ''' <summary>
+    ''' What the two dialogs share: the null-separated filter pairs (an unpaired last name is left
+    ''' out, as the API does), filter index, start folder and title.
+    ''' </summary>
+    Private Function ShowFileDialog(ByVal dlg As FileDialog, ByRef lpofn As OPENFILENAME) As Integer
+        Dim parts() As String = Split(Replace(lpofn.lpstrFilter, vbNullChar & vbNullChar, ""), vbNullChar)
+        Dim strFilter As String = ""
+        Dim i As Integer
+        For i = 0 To UBound(parts) - 1 Step 2
+            strFilter = strFilter & IIf(i > 0, "|", "") & parts(i) & "|" & parts(i + 1)
+        Next
+        dlg.Filter = strFilter
+        dlg.FilterIndex = lpofn.nFilterIndex
+        dlg.CheckPathExists = (lpofn.flags And OFN_PATHMUSTEXIST) <> 0
+        dlg.InitialDirectory = Replace(lpofn.lpstrInitialDir, vbNullChar, "")
+        If lpofn.lpstrTitle <> "" Then dlg.Title = lpofn.lpstrTitle
+        If dlg.ShowDialog() = DialogResult.OK Then ShowFileDialog = 1
+    End Function
     Private Const OFN_HIDEREADONLY As Short = &H4s
     Private Const OFN_OVERWRITEPROMPT As Short = &H2
     Private Const OFN_PATHMUSTEXIST As Short = &H800s
@@ -61,8 +100,8 @@ Module modCommonDialogs
             strInitDir = CurDir$()
         End If
 
-        If Right(strInitDir, 1) <> "\" Then
-            strInitDir = strInitDir & "\"
+        If Right(strInitDir, 1) <> IO.Path.DirectorySeparatorChar Then
+            strInitDir = strInitDir & IO.Path.DirectorySeparatorChar
         End If
 
         Dim lngResult As Integer
@@ -126,8 +165,8 @@ Module modCommonDialogs
             strInitDir = CurDir$()
         End If
 
-        If Right(strInitDir, 1) <> "\" Then
-            strInitDir = strInitDir & "\"
+        If Right(strInitDir, 1) <> IO.Path.DirectorySeparatorChar Then
+            strInitDir = strInitDir & IO.Path.DirectorySeparatorChar
         End If
 
         Dim lngResult As Integer

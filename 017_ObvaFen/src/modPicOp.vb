@@ -137,9 +137,8 @@ Public Function FileToBin(ByRef sFilename As String, Optional ByRef bKillFile As
 	' loaded here.
 	FileOpen(e, sFilename, OpenMode.Binary, OpenAccess.Read, OpenShare.LockRead)
  
-	' ReDim takes an upper bound, so the array holds LOF + 1 bytes; for a 10-byte file that is 11
-	' elements, the last one past the file's end and left at zero.
-	ReDim b(LOF(e))
+	' ReDim takes an upper bound, so the array holds exactly LOF bytes.
+	ReDim b(LOF(e) - 1)
 	FileGet(e, b)
 	FileClose(e)
  
