@@ -7,14 +7,15 @@ Friend Class frmVirusWarning
     Private mCancel As Boolean
     Private Sub btnNo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnNo.Click
         mCancel = True
-        ' Hide rather than Close, so the caller can still read CancelError afterwards.
-        Me.Hide()
+        ' Close ends the modal dialog without disposing it, so the caller can still read CancelError
+        ' afterwards; Hide would leave the owner disabled under Mono.
+        Me.Close()
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
     End Sub
     Private Sub btnYes_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnYes.Click
         mCancel = False
-        Me.Hide()
+        Me.Close()
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
     End Sub
