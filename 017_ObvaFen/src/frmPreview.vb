@@ -156,8 +156,9 @@ Friend Class frmPreview
 
         With m.parent_Renamed
             'hRes PNG
-            ' Scale picture to original size, then save to new bitmap
-            myBitmap = System.Drawing.Bitmap.FromFile(.FileName)
+            ' Scale picture to original size, then save to new bitmap; a drawing is read from the
+            ' picture LoadFile rasterised it to.
+            myBitmap = System.Drawing.Bitmap.FromFile(IIf(.PictureTypeSource = ctlPicture.enmPicTypeSource.DWGtype, .FilenamePNGlRes, .FileName))
             offsetX = 0
             offsetY = 0
             ' Letterbox the source into the original pixel size. If the source is taller in
