@@ -248,13 +248,13 @@ Public Module modFileFunctions
 
     ' string c functions
     Public Function MACRO_FIXPATH(ByVal strPath As String) As String
-        ' Trims first so trailing blanks never sit in front of the added backslash.
+        ' Trims first so trailing blanks never sit in front of the added separator.
         strPath = Trim(strPath)
 
-        ' Empty input stays empty instead of becoming a lone backslash.
+        ' Empty input stays empty instead of becoming a lone separator.
         If Len(strPath) > 0 Then
-            If Right$(strPath, 1) <> "\" Then
-                strPath = strPath & "\"
+            If Right$(strPath, 1) <> IO.Path.DirectorySeparatorChar Then
+                strPath = strPath & IO.Path.DirectorySeparatorChar
             End If
         End If
 
