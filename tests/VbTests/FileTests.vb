@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports Velvotro
+
+''' <summary>Files added to a project from the client: dropped on the main list, as a user drops them.</summary>
+<Collection("VelvotroDatabase")>
+Public Class FileTests
+    Private Const All As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Shared ReadOnly Client As Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+    Private ReadOnly f As VelvotroDatabase
+
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    Private Shared Function Member(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType().GetProperty(name, All).GetValue(o)
+    End Function
+
+    <Fact>
+    Public Sub FileDroppedOnTheMainListIsAddedToTheProject()
+        Dim p As Project = f.NewProject(0, "files")
+        Dim file As String = Path.Combine(Path.GetTempPath(), "drop_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".txt")
+        IO.File.WriteAllText(file, "tegning")
+        ' The main form as the client starts it, on a desktop and event manager of its own.
+        Velvotro.modVelvotro.Main()
+        Dim savedDesktop = Desktop.DefaultInstance
+        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Desktop.DefaultInstance = Nothing
+        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
+        Try
+            ' The project is the current item, as selecting it in the tree makes it.
+            CType(Member(Member(main, "tlbMain"), "GUIObject"), GUI).CurrentItem = p
+            Dim list As Object = Member(Member(Member(main, "ctlMainView"), "ctlResult"), "lstResult")
+            Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {file}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+            list.GetType().GetMethod("lvList_DragDrop", All).Invoke(list, New Object() {Member(list, "lvList"), drop})
+        Finally
+            For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                form.Dispose()
+            Next
+            main.Dispose()
+            ZennoLio.EventManager.DefaultInstance = savedEvents
+            Desktop.DefaultInstance = savedDesktop
+            IO.File.Delete(file)
+        End Try
+        Dim found As Entities = VelvotroDatabase.Find(p, Path.GetFileName(file))
+        Assert.Equal(1, found.Count)
+        Assert.Equal("tegning", Text.Encoding.ASCII.GetString(CType(found.Item(1).Properties.Item("PROP_FILECONTENT").Value, Byte())))
+    End Sub
+
+    <Fact>
+    Public Sub FileToBinReadsTheFileWhole()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllBytes(file, New Byte() {65, 67, 49, 48, 49, 52})
+        Try
+            Dim read = Client.GetType("ObvaFen.modPicOp").GetMethod("FileToBin", All).Invoke(Nothing, New Object() {file, False})
+            Assert.Equal(New Byte() {65, 67, 49, 48, 49, 52}, CType(read, Byte()))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+End Class
