@@ -3,8 +3,8 @@ Imports Microsoft.VisualBasic.Compatibility
 
 Module modCommonDialogs
     ''' <summary>
-    ''' Mirrors the comdlg32 OPENFILENAME layout by position; Declare marshals the strings as ANSI,
-    ''' matching the A entry points.
+    ''' Mirrors the comdlg32 OPENFILENAME layout by position; GetOpenFileName and GetSaveFileName
+    ''' below read it and fill it as the comdlg32 calls did.
     ''' </summary>
     Private Structure OPENFILENAME
         Public lStructSize As Integer
