@@ -58,7 +58,7 @@ Friend Class ctlView
     RaiseEvent NavigationChanged(e.CanGoBack, e.CanGoForward)
   End Sub
 
-  Private Sub ctlResult_FilesDropped(ByVal Sender As Object, ByVal e As ctlResult.FilesDroppedEventArgs)
+  Private Sub ctlResult_FilesDropped(ByVal Sender As Object, ByVal e As ctlResult.FilesDroppedEventArgs) Handles ctlResult.FilesDropped
     RaiseEvent FilesDropped(Me, New FilesDroppedEventArgs(e.refFiles))
   End Sub
 
