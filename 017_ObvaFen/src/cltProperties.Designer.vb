@@ -18,6 +18,7 @@ Partial Class cltProperties
     Public ToolTip1 As System.Windows.Forms.ToolTip
     Public cdOpen As System.Windows.Forms.OpenFileDialog
     Friend WithEvents dtCtrl As System.Windows.Forms.DateTimePicker
+    Friend WithEvents grdProps As System.Windows.Forms.DataGridView
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
@@ -29,7 +30,27 @@ Partial Class cltProperties
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.cdOpen = New System.Windows.Forms.OpenFileDialog()
         Me.dtCtrl = New System.Windows.Forms.DateTimePicker()
+        Me.grdProps = New System.Windows.Forms.DataGridView()
         Me.SuspendLayout()
+        '
+        'grdProps: one row a property; the columns follow enmPropColumns
+        '
+        Me.grdProps.AllowUserToAddRows = False
+        Me.grdProps.AllowUserToDeleteRows = False
+        Me.grdProps.RowHeadersVisible = False
+        Me.grdProps.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
+        Me.grdProps.Columns.Add("colProperty", "Egenskab")
+        Me.grdProps.Columns.Add("colCompare", "Sammenlign")
+        Me.grdProps.Columns.Add("colValue", "Værdi")
+        Me.grdProps.Columns.Add("colUnit", "Enhed")
+        Me.grdProps.Columns.Add("colSortOrder", "Sortering")
+        Me.grdProps.Columns(0).ReadOnly = True
+        Me.grdProps.Columns(1).Visible = False
+        Me.grdProps.Columns(3).ReadOnly = True
+        Me.grdProps.Columns(4).Visible = False
+        Me.grdProps.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grdProps.TabIndex = 0
+        Me.grdProps.Name = "grdProps"
         '
         'ToolTip1
         '
@@ -51,6 +72,7 @@ Partial Class cltProperties
         Me.dtCtrl.Visible = False
         Me.dtCtrl.Name = "dtCtrl"
         Me.Controls.Add(dtCtrl)
+        Me.Controls.Add(grdProps)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

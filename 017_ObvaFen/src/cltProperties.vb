@@ -106,7 +106,24 @@ Friend Class cltProperties
         End Get
     End Property
 
+    ''' <summary>
+    ''' One row a visible property: its name, its value with the editor its type calls for (a pick
+    ''' list from the register or from the language's values, the date picker, a file, or text),
+    ''' its unit; in search mode also its compare type.
+    ''' </summary>
     Public Sub Redraw()
+        Dim objProp As Property_Renamed
+        Dim objRow As System.Windows.Forms.DataGridViewRow
+        Dim strCombo As String
+        Dim fInitMode As Boolean = mInitMode
+
+        mInitMode = True
+        mEditMode = False
+        dtCtrl.Visible = False
+        grdProps.Rows.Clear()
+        grdProps.Columns(enmPropColumns.colCompare).Visible = mSearchMode
+        mInitMode = fInitMode
+
         If mProperties Is Nothing Then
             Exit Sub
         End If
@@ -115,6 +132,160 @@ Friend Class cltProperties
             Exit Sub
         End If
 
+        mInitMode = True
+        grdProps.ReadOnly = Not mEnabled
+        For Each objProp In mProperties
+            If Not objProp.PropertyType.Hidden Then
+                objRow = grdProps.Rows(grdProps.Rows.Add(objProp.Name, Nothing, Nothing, If(objProp.UnitType Is Nothing, "", objProp.UnitType.NodeName), objProp.PropertyType.SortOrder))
+                objRow.Tag = objProp.Key
+                Select Case objProp.PropertyType.FieldType.Key
+                    Case "FT_NODEKEY", "FT_LANGUAGECODE", "FT_ENTITY"
+                        SetComboCell(objRow, BuildRegistryCombo(objProp.PropertyType.DataType.Key, objProp.PropertyType.Required), colItems, objProp)
+                    Case "FT_TEXTBLOB", "FT_BYTEBLOB"
+                        objRow.Cells(enmPropColumns.colValue) = New System.Windows.Forms.DataGridViewButtonCell
+                        objRow.Cells(enmPropColumns.colValue).Value = "..."
+                    Case Else
+                        strCombo = BuildSpecialCombo(objProp)
+                        If Len(strCombo) > 0 Then
+                            SetComboCell(objRow, strCombo, Nothing, objProp)
+                        Else
+                            objRow.Cells(enmPropColumns.colValue).Value = objProp.ValueText
+                        End If
+                End Select
+                ' Audit fields are kept by the entity itself and never saved from here.
+                Select Case objProp.Key
+                    Case "PROP_CREATEDBY", "PROP_CREATEDDATE", "PROP_CHANGEDBY", "PROP_CHANGEDDATE"
+                        objRow.Cells(enmPropColumns.colValue).ReadOnly = True
+                End Select
+                If mSearchMode Then
+                    objRow.Cells(enmPropColumns.colCompare) = New System.Windows.Forms.DataGridViewComboBoxCell
+                    objRow.Cells(enmPropColumns.colCompare).Tag = ComboItems(objProp.PropertyType.FieldType.InfoList.GetValues("NROL_COMPARETYPES"), CType(objRow.Cells(enmPropColumns.colCompare), System.Windows.Forms.DataGridViewComboBoxCell))
+                    If objProp.CompareType Is Nothing Then objProp.CompareType = objProp.DefaultCompareType
+                    If Not objProp.CompareType Is Nothing Then objRow.Cells(enmPropColumns.colCompare).Value = objProp.CompareType.NodeName
+                End If
+            End If
+        Next objProp
+        mInitMode = fInitMode
+
+    End Sub
+
+    ''' <summary>
+    ''' Makes the row's value cell a pick list of strCombo ("#pos;name|..."); pos is the item's
+    ''' 1-based place in colNodes, whose node the cell's Tag keeps by name. Without colNodes the
+    ''' names are the values themselves. The property's own value is always among the items.
+    ''' </summary>
+    Private Sub SetComboCell(ByVal objRow As System.Windows.Forms.DataGridViewRow, ByVal strCombo As String, ByVal colNodes As NodeLib.INodes, ByVal objProp As Property_Renamed)
+        Dim objCell As New System.Windows.Forms.DataGridViewComboBoxCell
+        Dim colPicked As New Dictionary(Of String, Object)
+        Dim arrNodes As New List(Of Object)
+        Dim n As Object
+        Dim strItem As String
+        Dim strName As String
+
+        If Not colNodes Is Nothing Then
+            For Each n In colNodes
+                arrNodes.Add(n)
+            Next n
+        End If
+        For Each strItem In Split(strCombo, "|")
+            strName = Mid(strItem, InStr(strItem, ";") + 1)
+            If Not colPicked.ContainsKey(strName) Then
+                If Strings.Left(strItem, 1) = "#" And InStr(strItem, ";") > 2 And arrNodes.Count > 0 Then
+                    colPicked.Add(strName, arrNodes(CInt(Mid(strItem, 2, InStr(strItem, ";") - 2)) - 1))
+                ElseIf colNodes Is Nothing Or strName = "" Then
+                    colPicked.Add(strName, IIf(colNodes Is Nothing, strName, Nothing))
+                Else
+                    Continue For
+                End If
+                objCell.Items.Add(strName)
+            End If
+        Next strItem
+        If Not colPicked.ContainsKey(objProp.ValueText) Then
+            colPicked.Add(objProp.ValueText, If(colNodes Is Nothing, objProp.ValueText, objProp.Value))
+            objCell.Items.Add(objProp.ValueText)
+        End If
+        objCell.Tag = colPicked
+        objRow.Cells(enmPropColumns.colValue) = objCell
+        objCell.Value = objProp.ValueText
+    End Sub
+
+    ''' <summary>
+    ''' Fills the combo cell with the nodes' names and returns the nodes by name.
+    ''' </summary>
+    Private Function ComboItems(ByVal colNodes As NodeLib.INodes, ByVal objCell As System.Windows.Forms.DataGridViewComboBoxCell) As Dictionary(Of String, Object)
+        Dim n As NodeLib.INode
+        ComboItems = New Dictionary(Of String, Object)
+        For Each n In colNodes
+            If Not ComboItems.ContainsKey(n.Name(False)) Then
+                ComboItems.Add(n.Name(False), n)
+                objCell.Items.Add(n.Name(False))
+            End If
+        Next n
+    End Function
+
+    ''' <summary>
+    ''' An edit is written back to its property at once, so the entity's Save stores it; the cell
+    ''' then shows the value as the property keeps it.
+    ''' </summary>
+    Private Sub grdProps_CellValueChanged(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdProps.CellValueChanged
+        Dim objProp As Property_Renamed
+        Dim objCell As System.Windows.Forms.DataGridViewCell
+
+        If mInitMode Or eventArgs.RowIndex < 0 Then Exit Sub
+        objProp = mProperties.item(grdProps.Rows(eventArgs.RowIndex).Tag)
+        objCell = grdProps.Rows(eventArgs.RowIndex).Cells(eventArgs.ColumnIndex)
+        Select Case eventArgs.ColumnIndex
+            Case enmPropColumns.colValue
+                If TypeOf objCell Is System.Windows.Forms.DataGridViewComboBoxCell Then
+                    objProp.Value = CType(objCell.Tag, Dictionary(Of String, Object))(objCell.Value & "")
+                Else
+                    objProp.Value = objCell.Value & ""
+                End If
+                mInitMode = True
+                objCell.Value = objProp.ValueText
+                mInitMode = False
+            Case enmPropColumns.colCompare
+                objProp.CompareType = CType(objCell.Tag, Dictionary(Of String, Object))(objCell.Value & "")
+        End Select
+    End Sub
+
+    Private Sub grdProps_CurrentCellDirtyStateChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles grdProps.CurrentCellDirtyStateChanged
+        ' A pick is written back as soon as it is made, not when the cell is left.
+        If grdProps.IsCurrentCellDirty And TypeOf grdProps.CurrentCell Is System.Windows.Forms.DataGridViewComboBoxCell Then
+            grdProps.CommitEdit(System.Windows.Forms.DataGridViewDataErrorContexts.Commit)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A date is edited in dtCtrl laid over its cell; any other cell takes dtCtrl away.
+    ''' </summary>
+    Private Sub grdProps_CellEnter(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdProps.CellEnter
+        Dim objProp As Property_Renamed
+
+        If mInitMode Or eventArgs.RowIndex < 0 Then Exit Sub
+        mEditRow = eventArgs.RowIndex
+        mEditCol = eventArgs.ColumnIndex
+        objProp = mProperties.item(grdProps.Rows(mEditRow).Tag)
+        mEditMode = mEnabled And mEditCol = enmPropColumns.colValue And objProp.PropertyType.FieldType.Key = "FT_DATETIME" And Not grdProps.Rows(mEditRow).Cells(mEditCol).ReadOnly
+        If mEditMode Then
+            mInitMode = True
+            dtCtrl.Bounds = grdProps.RectangleToScreen(grdProps.GetCellDisplayRectangle(mEditCol, mEditRow, False))
+            dtCtrl.Bounds = RectangleToClient(dtCtrl.Bounds)
+            If IsDate(objProp.Value) Then dtCtrl.Value = CDate(objProp.Value) Else dtCtrl.Value = Today
+            mInitMode = False
+            dtCtrl.BringToFront()
+        End If
+        dtCtrl.Visible = mEditMode
+    End Sub
+
+    Private Sub grdProps_CellContentClick(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdProps.CellContentClick
+        Dim vData As Object
+
+        If Not mEnabled Or eventArgs.RowIndex < 0 Or eventArgs.ColumnIndex <> enmPropColumns.colValue Then Exit Sub
+        If TypeOf grdProps.Rows(eventArgs.RowIndex).Cells(eventArgs.ColumnIndex) Is System.Windows.Forms.DataGridViewButtonCell Then
+            vData = GetFileData("Alle filer (*.*)|*.*")
+            If Not vData Is Nothing Then mProperties.item(grdProps.Rows(eventArgs.RowIndex).Tag).Value = vData
+        End If
     End Sub
 
     ''' <summary>
@@ -151,10 +322,18 @@ Friend Class cltProperties
         SetProperties(mDatabase, mProperties, False)
     End Sub
 
+    ''' <summary>
+    ''' Writes dtCtrl's date to the property of the row it lies over, while it lies over one.
+    ''' </summary>
     Private Sub SetDateValue()
         Dim objProp As Property_Renamed
+        If mInitMode Or Not mEditMode Then Exit Sub
+        objProp = mProperties.item(grdProps.Rows(mEditRow).Tag)
         With objProp
             .Value = dtCtrl.Value
+            mInitMode = True
+            grdProps.Rows(mEditRow).Cells(enmPropColumns.colValue).Value = .ValueText
+            mInitMode = False
         End With
     End Sub
 
@@ -168,7 +347,11 @@ Friend Class cltProperties
         End If
     End Sub
 
+    ''' <summary>
+    ''' The values the language lists for the property ("a|b|c"), or "" when it lists none.
+    ''' </summary>
     Private Function BuildSpecialCombo(ByVal refProp As Property_Renamed) As String
+        BuildSpecialCombo = Database.CurrentLanguage.GetPropertyTypeValues(refProp.PropertyType) & ""
     End Function
 
     ''' <summary>
@@ -324,6 +507,7 @@ Friend Class cltProperties
 
         ' Half the control width, in twips.
         intValueColWidth = CInt(VB6.PixelsToTwipsX(Width) / 2)
+        grdProps.Columns(enmPropColumns.colValue).Width = VB6.TwipsToPixelsX(intValueColWidth)
 
     End Sub
 

@@ -59,7 +59,7 @@ Partial Friend Class ctlChildListlll
                     Case "RL_CHAPTER", "RL_PICTURE", "RL_WORKDESCR"
 
                     Case Else
-
+                        mRoleKey = pRootNode.Key
                 End Select
 
             Next

@@ -34,6 +34,7 @@ Partial Class ctlEditBuildingPart
         Me.TabPage4 = New System.Windows.Forms.TabPage
         Me.ctlEditDocument = New ObvaFen.ctlEditDocument
         Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.ctlChildList = New ObvaFen.ctlChildListlll
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.ctlProps = New ObvaFen.cltProperties
         Me.TabPage1 = New System.Windows.Forms.TabPage
@@ -173,12 +174,19 @@ Partial Class ctlEditBuildingPart
         'TabPage3
         '
         Me.TabPage3.BackColor = System.Drawing.SystemColors.Control
+        Me.TabPage3.Controls.Add(Me.ctlChildList)
         Me.TabPage3.Location = New System.Drawing.Point(4, 22)
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
         Me.TabPage3.Size = New System.Drawing.Size(1018, 458)
         Me.TabPage3.TabIndex = 2
         Me.TabPage3.Text = "TabPage3"
+        '
+        'ctlChildList: the child parts a detail binds together
+        '
+        Me.ctlChildList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ctlChildList.Name = "ctlChildList"
+        Me.ctlChildList.TabIndex = 0
         '
         'TabPage2
         '
@@ -629,6 +637,7 @@ Partial Class ctlEditBuildingPart
     Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
     Friend WithEvents ctlEditDocument As ObvaFen.ctlEditDocument
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents ctlChildList As ObvaFen.ctlChildListlll
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents ctlProps As ObvaFen.cltProperties
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage

@@ -22,6 +22,12 @@ Public Class ctlEditBuildingPart
         dwAction = e.dwAction
         RaiseEvent ItemAction(Me, New ItemActionEventArgs(refItem, dwAction))
     End Sub
+    ''' <summary>
+    ''' Passes the child list's action on, with this control as Sender.
+    ''' </summary>
+    Private Sub ctlChildList_ItemAction(ByVal Sender As Object, ByVal e As ObvaFen.ctlChildListlll.ItemActionEventArgs) Handles ctlChildList.ItemAction
+        RaiseEvent ItemAction(Me, New ItemActionEventArgs(e.refItem, e.dwAction))
+    End Sub
 #End Region
     ''' <summary>
     ''' Event data for ItemAction. dwAction is passed through as a plain Integer.
@@ -509,6 +515,8 @@ Public Class ctlEditBuildingPart
                 Case 1 'TabPage2                   
                     Me.ctlProps.SetEntity(mEntity)
                 Case 2 'TabPage3
+                    Me.ctlChildList.ControlEnabled = ControlEnabled
+                    Me.ctlChildList.SetEntity(mEntity)
                 Case 3 'TabPage4
                     Me.ctlEditDocument.SetEntity(mEntity, "RL_CHAPTER", True)
                 Case 5

@@ -178,9 +178,16 @@ Partial Friend Class ctlHtmlEditor
 #Region "InitializeComponent"
     ''' <summary>
     ''' LockWindowUpdate can lock only one window at a time across the whole system, and a call with
-    ''' IntPtr.Zero unlocks it, so every lock must be paired with that unlock.
+    ''' IntPtr.Zero unlocks it, so every lock must be paired with that unlock. Done through Windows
+    ''' Forms: the locked window's layout is suspended until it is unlocked.
     ''' </summary>
-    Private Declare Function LockWindowUpdate Lib "user32.dll" (ByVal hwnd As IntPtr) As Long
+    Private Shared mLockedWindow As Control
+    Private Function LockWindowUpdate(ByVal hwnd As IntPtr) As Long
+        If Not mLockedWindow Is Nothing Then mLockedWindow.ResumeLayout()
+        mLockedWindow = Control.FromHandle(hwnd)
+        If Not mLockedWindow Is Nothing Then mLockedWindow.SuspendLayout()
+        LockWindowUpdate = 1
+    End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()

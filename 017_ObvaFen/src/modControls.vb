@@ -6,7 +6,19 @@ Module modControls
     Private mGraphicInitialized As Boolean
     Public Const WM_PAINT As Short = 15
     Public Declare Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
-    Public Declare Function GetKeyState Lib "user32" (ByVal nVirtkey As Integer) As Integer
+    ''' <summary>
+    ''' A key's state as user32's GetKeyState gives it, through Windows Forms: the high bits set
+    ''' while Shift, Ctrl or Alt is down, bit 0 while Caps, Num or Scroll Lock is on. Windows Forms
+    ''' tells the state of no other key, so any other key reads as up.
+    ''' </summary>
+    Public Function GetKeyState(ByVal nVirtkey As Integer) As Integer
+        Select Case nVirtkey
+            Case 16, 17, 18
+                If (System.Windows.Forms.Control.ModifierKeys And CType(Choose(nVirtkey - 15, System.Windows.Forms.Keys.Shift, System.Windows.Forms.Keys.Control, System.Windows.Forms.Keys.Alt), System.Windows.Forms.Keys)) <> 0 Then GetKeyState = &HFFFF8000
+            Case 20, 144, 145
+                If System.Windows.Forms.Control.IsKeyLocked(nVirtkey) Then GetKeyState = 1
+        End Select
+    End Function
     Public Const VK_TAB As Short = &H9S
     Public Const WM_SETREDRAW As Short = &HBS
 
