@@ -221,6 +221,8 @@ Friend Class ctlChildEntities
 
                     frmAdvancedSearch.Initialize(mEntity, mEntity.Project, refQuery)
                     frmAdvancedSearch.ShowDialog()
+                    ' The parts added in the dialog are listed at once.
+                    ctlChilds.SetListData(mEntity, mRoleType, Nothing, Nothing)
                     ctlChilds_ItemSelected(ctlChilds, New ctlList.ItemSelectedEventArgs(ctlChilds.SelectedItem))
                 Else
                     refLink = mEntity.CreateChild(mRoleType, Nothing)

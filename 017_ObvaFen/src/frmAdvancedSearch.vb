@@ -6,7 +6,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 Friend Class frmAdvancedSearch
 	Inherits System.Windows.Forms.Form
 	Private mCancel As Boolean
-	Private mRoot As Entity
+	Private mRoot As IEntity
 
     Public ReadOnly Property CancelError() As Boolean
         Get
@@ -134,7 +134,7 @@ Friend Class frmAdvancedSearch
 		SetVisibilty(Me, False)
 	End Sub
 
-	Public Sub Initialize(ByVal refRoot As Entity, ByRef refProject As Project, ByVal refQry As Query)
+	Public Sub Initialize(ByVal refRoot As IEntity, ByRef refProject As Project, ByVal refQry As Query)
 
 
         btnAdd.Enabled = False
