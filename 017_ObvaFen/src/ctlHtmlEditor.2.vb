@@ -296,8 +296,17 @@ Partial Friend Class ctlHtmlEditor
         Dim RangeStart As Integer
         Dim FontDialog As Object
 
-        ' Each call starts a separate hidden Word instance, which is quit at the end.
+        ' Each call starts a separate hidden Word instance, which is quit at the end. Where Word
+        ' can't be had, the program's own symbol page (frmSpecial) leaves the chosen symbol on the
+        ' clipboard instead, and it is pasted the same way.
+        FontSize = textControls(Me.ActiveTextControlId).TextControl1.Selection.FontSize
+        On Error Resume Next
         WinWord = CreateObject("Word.Application")
+        On Error GoTo 0
+        If WinWord Is Nothing Then
+            frmSpecial.ShowDialog(Me)
+            GoTo PasteSymbol
+        End If
 
         WinWord.Visible = False
 
@@ -379,6 +388,7 @@ Partial Friend Class ctlHtmlEditor
         ' character to the clipboard.
         WordDocument.range(0, 1).Copy()
 
+PasteSymbol:
         If textControls(Me.ActiveTextControlId).TextControl1.CanPaste Then
 
             textControls(Me.ActiveTextControlId).TextControl1.Focus()
@@ -395,6 +405,7 @@ Partial Friend Class ctlHtmlEditor
 
         End If
 
+        If WinWord Is Nothing Then Exit Sub
         ' Closing without saving and quitting ends the hidden Word process on the normal path.
         WordDocument.Close(SaveChanges:=False)
         WordDocument = Nothing
