@@ -86,9 +86,9 @@ Friend Class CSubItem
         m.Alignment = initAlignment
         ' Negative widths are stored as positive, so -500 becomes 500.
         m.Width = Math.Abs(initWidth)
-        ' FromOle reads the OLE colour value. With the high bit set, as in the default, it names a
-        ' system colour instead of an RGB value.
-        m.ForeColor = ColorTranslator.FromOle(initForeColor)
+        ' FromOle reads the OLE colour value. The default, with the high bit set, names the system
+        ' window text colour, which Mono's FromOle does not map.
+        m.ForeColor = If(initForeColor = &H80000008, SystemColors.WindowText, ColorTranslator.FromOle(initForeColor))
         m.Bold = initFontBold
     End Sub
 
@@ -100,7 +100,7 @@ Friend Class CSubItem
         m.Caption = "<empty>"
         m.Width = 1000
         m.Alignment = System.Drawing.ContentAlignment.MiddleLeft
-        m.ForeColor = ColorTranslator.FromOle(&H80000008)
+        m.ForeColor = SystemColors.WindowText
     End Sub
     Public Sub New()
         MyBase.New()

@@ -120,9 +120,9 @@ Friend Class ctlProjectPanel
             lblInfo.Visible = False
             TabMain.Visible = True
             ctlHeader.Visible = True
-            ' OLE system colour codes: the control face colour while a project is shown, and the
-            ' dark shadow colour from the designer when none is shown.
-            Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            ' The system colours (Mono's FromOle does not map them): the control face colour while
+            ' a project is shown, and the dark shadow colour from the designer when none is shown.
+            Me.BackColor = System.Drawing.SystemColors.Control
 
             ' Reports the project's last active query, so the host opens the same view as the
             ' selected tab.
@@ -137,7 +137,7 @@ Friend Class ctlProjectPanel
             Me.CtlTreeWorks.RootItem = Nothing
             Me.CtlTreeFiles.RootItem = Nothing
 
-            Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000010)
+            Me.BackColor = System.Drawing.SystemColors.ControlDark
             ctlHeader.Visible = False
             TabMain.Visible = False
             lblInfo.Visible = True

@@ -61,9 +61,9 @@ Partial Friend Class ctlSplitterHor
 		'Set Drag constants
         If Button And 1 Then
 			mInDrag = True
-			' The high bit makes FromOle return a system colour, so the pressed look follows the
-			' Windows colour scheme.
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000010)
+			' The system colour (Mono's FromOle does not map it), so the pressed look follows the
+			' colour scheme.
+			Me.BackColor = System.Drawing.SystemColors.ControlDark
 			'Capture the mouse
 			SetCapture(Me.Handle.ToInt32)
 
@@ -105,7 +105,7 @@ Partial Friend Class ctlSplitterHor
 		If X < 0 Or Y < 0 Or X > VB6.PixelsToTwipsX(Me.Width) Or Y > VB6.PixelsToTwipsY(Me.Height) Then
 			SetCapture(0)
 			mInDrag = False
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			Me.BackColor = System.Drawing.SystemColors.Control
 			Me.Refresh()
 		End If
 	End Sub

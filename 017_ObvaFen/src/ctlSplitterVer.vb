@@ -59,9 +59,9 @@ Partial Friend Class ctlSplitterVer
 
 		'Set Drag constants
         If Button And 1 Then
-            ' The high bit makes FromOle return a system colour, so the pressed look follows the
-            ' Windows colour scheme.
-            Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000010)
+            ' The system colour (Mono's FromOle does not map it), so the pressed look follows the
+            ' colour scheme.
+            Me.BackColor = System.Drawing.SystemColors.ControlDark
             'Capture the mouse
             SetCapture(Me.Handle.ToInt32)
 
@@ -104,7 +104,7 @@ Partial Friend Class ctlSplitterVer
 		If X < 0 Or Y < 0 Or X > VB6.PixelsToTwipsX(Me.Width) Or Y > VB6.PixelsToTwipsY(Me.Height) Then
 			SetCapture(0)
 			mInDrag = False
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+			Me.BackColor = System.Drawing.SystemColors.Control
 			Me.Refresh()
 		End If
 	End Sub

@@ -464,9 +464,8 @@ End Sub
 			.Margin(PrinoDex.LDBar.MarginPositions.TOP_MARGIN) = 1
 			.Margin(PrinoDex.LDBar.MarginPositions.BOTTOM_MARGIN) = 1
 			.Margin(PrinoDex.LDBar.MarginPositions.RIGHT_MARGIN) = 1
-			' FromOle reads values with the high bit set as Windows system colour indexes, so the
-			' border follows the system theme.
-			.BorderColor = System.Drawing.ColorTranslator.FromOle(&H80000010)
+			' The system colour (Mono's FromOle does not map it), so the border follows the theme.
+			.BorderColor = System.Drawing.SystemColors.ControlDark
 			.NewPanel("Klar", System.Drawing.ContentAlignment.MiddleLeft, True, 200, 200)
 			.NewPanel("", System.Drawing.ContentAlignment.MiddleLeft, True, 200, 200)
 			' Today has no time part, so the panel shows the start-up date. Nothing here refreshes

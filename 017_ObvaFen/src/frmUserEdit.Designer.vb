@@ -250,7 +250,7 @@ Partial Class frmUserEdit
 		Me.lblTarget.TabIndex = 18
 		Me.lblTarget.UseMnemonic = False
 		Me.lblTarget.TextAlign = System.Drawing.ContentAlignment.TopLeft
-		Me.lblTarget.BackColor = System.Drawing.Color.Transparent
+		Me.lblTarget.BackColor = System.Drawing.SystemColors.ControlDark
 		Me.lblTarget.Enabled = True
 		Me.lblTarget.Cursor = System.Windows.Forms.Cursors.Default
 		Me.lblTarget.RightToLeft = System.Windows.Forms.RightToLeft.No

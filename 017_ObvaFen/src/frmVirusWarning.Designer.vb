@@ -147,7 +147,7 @@ Partial Class frmVirusWarning
         Me.lblWarning.Location = New System.Drawing.Point(24, 16)
         Me.lblWarning.TabIndex = 4
         Me.lblWarning.TextAlign = System.Drawing.ContentAlignment.TopLeft
-        Me.lblWarning.BackColor = System.Drawing.Color.Transparent
+        Me.lblWarning.BackColor = System.Drawing.SystemColors.ControlDark
         Me.lblWarning.Enabled = True
         Me.lblWarning.Cursor = System.Windows.Forms.Cursors.Default
         Me.lblWarning.RightToLeft = System.Windows.Forms.RightToLeft.No
