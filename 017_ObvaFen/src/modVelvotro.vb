@@ -65,7 +65,7 @@ Module modVelvotro
     Public Function GetLogFile() As String
         ' The file name is fixed in the per-user temp folder, so every client run by the same user
         ' writes to the same file.
-        Return My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "_VelvotroLog.txt"
+        Return My.Computer.FileSystem.SpecialDirectories.Temp & IO.Path.DirectorySeparatorChar & "_VelvotroLog.txt"
     End Function
     <Diagnostics.Conditional("DEBUG")> Public Sub WriteDebugLog(ByVal logText As String)
         WriteLog(logText, Enums.enmLogGroup.LG_DEBUG)
