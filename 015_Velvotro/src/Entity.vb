@@ -806,8 +806,12 @@ Public Class Entity
         If TypeOf refTop Is Project AndAlso Not TypeOf refTop Is Folder Then refProject = CType(refTop, Project)
         ' The root's own data goes with the package, so the data layer indexes the saved texts under it.
         Dim rootDocData As New IndexDocData(MACRO_PROJECTGUID(refProject), m.EntityGUID, m.EntityTypeKey, vData(1)(3), EntityName, EntityDescription, CreatedBy, CreatedDate, ChangedBy, ChangedDate, GuarantyStamp, m.EntityTypeKey, m.EntityGUID, "", If(refProject Is Nothing, "", refProject.ProjectName))
+        Dim fNew As Boolean = m.IsNew
         Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
         x_AcceptSaved(dtChanged)
+        ' A new root joins its project's main list; the lists showing it draw its name anew.
+        If fNew AndAlso Not refProject Is Nothing AndAlso Not refProject Is refTop Then refProject.x_NewEntityAdded(refTop)
+        If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
         Return True
     End Function
 
@@ -891,7 +895,17 @@ Public Class Entity
     Public Function Delete() As Object Implements IEntity.Delete
         Dim refTop As IEntity = p_Top()
         Dim fResult As Boolean = True
+        Dim fInTrash As Boolean = (m.StatusTypeKey = "STATUS_DELETED")
         If Not m.IsNew AndAlso Not Location Is Nothing Then fResult = Location.DeleteEntity(refTop)
+        ' The first delete puts a root in the trash (its status), the second removes it from the lists.
+        If fResult AndAlso m.IsRoot AndAlso Not m.IsNew AndAlso Not m.Project Is Nothing AndAlso Not TypeOf refTop Is Project Then
+            If fInTrash Then
+                CType(m.Project, _IQueryObject).EntityDeleted(refTop)
+            Else
+                SetStatusTypeRaw = m.DataBase.RegistryNodes("STATUS_DELETED")
+                If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
+            End If
+        End If
         Dim colLinks As New Collection
         For Each refLink As Link In m.ParentLinks
             colLinks.Add(refLink)

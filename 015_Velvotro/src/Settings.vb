@@ -711,9 +711,8 @@ Public Class Settings
         reg.SaveOption("Velvotro", "DBVersion", m.FirstDate, True, "\settings", False)
         With m
             .MessageAgentInterval = reg.ReadOption("Velvotro", "MessageAgentInterval", True, "\settings", Nothing)
-            ' A missing interval writes 5000 to the registry, but m keeps 0 until the next
-            ' Settings instance is built.
-            If .MessageAgentInterval = 0 Then reg.SaveOption("Velvotro", "MessageAgentInterval", 5000, True, "\settings", False)
+            ' A missing interval is 5000, also written to the registry.
+            If .MessageAgentInterval = 0 Then .MessageAgentInterval = 5000 : reg.SaveOption("Velvotro", "MessageAgentInterval", 5000, True, "\settings", False)
             .PreviewDriver = reg.ReadOption("Velvotro", "HurtigVisningDriver", True, "\Settings", "LDPDF")
             .PreviewTemplate = reg.ReadOption("Velvotro", "HurtigVisningTemplate", True, "\Settings", "")
             .UseVelvotroFontFormat = reg.ReadOption("Velvotro", "UseVelvotroFontFormat", True, "\settings", False)

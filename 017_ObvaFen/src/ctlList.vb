@@ -166,9 +166,10 @@ Friend Class ctlList
 	''' transformer, if given, draws the columns and rows. Nothing empties the list.
 	''' </summary>
 	Public Sub SetListData(ByVal refRoot As INode, ByVal strRoleKey As String, Optional ByVal transformer As IEntityToListViewTransformer = Nothing, Optional ByVal filter As ctlFolders.ShowNodeFilter = Nothing)
+		' The same root listed again without a transformer (a reload) keeps the one it was drawn with.
+		If Not (transformer Is Nothing And refRoot Is mRoot) Then mTransformer = transformer
 		mRoot = refRoot
 		mRoleKey = strRoleKey
-		mTransformer = transformer
 		mFilter = filter
 		mAdded.Clear()
 		If mAutoUpdate And mDesktop Is Nothing Then mDesktop = Velvotro.Desktop.DefaultInstance

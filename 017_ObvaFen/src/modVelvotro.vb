@@ -762,8 +762,9 @@ Module modVelvotro
                         Dim refEntity As Velvotro.IEntity = refItem
 
                         If MessageBox.Show(My.Resources.RES_UNDELETE_ENTITY & refEntity.EntityName & "?", My.Resources.RES_UNDELETE_ENTITY_TITEL, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK Then
-                            ' Undeleting means setting the status back to STATUS_DRAFT.
+                            ' Undeleting means setting the status back to STATUS_DRAFT, stored at once.
                             refEntity.StatusType = refEntity.DataBase.RegistryNodes("STATUS_DRAFT")
+                            refEntity.Save()
                         End If
 
                     Case Velvotro.Enums.enmVelvotroFunctions.LFID_STATUS

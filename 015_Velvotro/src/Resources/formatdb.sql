@@ -613,3 +613,5 @@ INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrd
 INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrder) VALUES ('FT_LONG','NROL_COMPARETYPES','CP_EMPTY',NULL,49);
 INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrder) VALUES ('FT_FLOAT','NROL_COMPARETYPES','CP_EMPTY',NULL,50);
 INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrder) VALUES ('FT_DATETIME','NROL_COMPARETYPES','CP_EMPTY',NULL,51);
+INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrder) VALUES ('ET_BUILDINGPART','NROL_CHILDROLES','RL_CHAPTER',NULL,52);
+INSERT INTO NodeInfoList (NodeKey, TypeKey, ValueKey, InfoExtraData, InfoSortOrder) VALUES ('ET_DETAIL','NROL_CHILDROLES','RL_CHAPTER',NULL,53);
