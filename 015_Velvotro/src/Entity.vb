@@ -315,12 +315,14 @@ Public Class Entity
     End Sub
 
     ''' <summary>
-    ''' The entity one level up: the root of the first link that holds this entity.
+    ''' The entity the first link that holds this entity hangs under: the root of its tree (the
+    ''' document of a chapter, also of a subchapter), for a work description's chapters the entity
+    ''' that holds the description, as the windows and the revision marks know it.
     ''' </summary>
     Public Function GetParent() As IEntity
         For Each refLink As Link In m.ParentLinks
-            If refLink.ParentLink Is Nothing Then Return refLink.RootEntity
-            Return refLink.ParentLink.ChildEntity
+            If TypeOf refLink.RootEntity Is WorkDescr Then Return refLink.RootEntity.BaseEntity.GetParent
+            Return refLink.RootEntity
         Next
         Return Nothing
     End Function
@@ -810,7 +812,7 @@ Public Class Entity
         Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
         x_AcceptSaved(dtChanged)
         ' A new root joins its project's main list; the lists showing it draw its name anew.
-        If fNew AndAlso Not refProject Is Nothing AndAlso Not refProject Is refTop Then refProject.x_NewEntityAdded(refTop)
+        If fNew AndAlso Not refProject Is Nothing AndAlso Not refProject Is refTop AndAlso Not m.StatusTypeKey Like "STATUS_REVISION*" Then refProject.x_NewEntityAdded(refTop)
         If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
         Return True
     End Function
@@ -931,7 +933,9 @@ Public Class Entity
     Public Function MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = Nothing, Optional ByVal refSegmentEntityKeys As ICollection(Of String) = Nothing) As IEntity Implements IEntity.MakeRevision
         Dim refRevision As New Revision(mEventManager)
         refRevision.Initialize(p_Top(), m.Project, revisionName, revisionDate, refSegmentEntityKeys)
-        ' The revision is stored at once: the revision list reads it from the database.
+        ' The revision is stored at once, in the revision status: the revision list reads it from
+        ' the database, the project's lists (drafts and finished ones) leave it out.
+        refRevision.ClonedEntity.SetStatusTypeRaw = m.DataBase.RegistryNodes("STATUS_REVISION")
         refRevision.ClonedEntity.Save()
         Return refRevision.ClonedEntity
     End Function

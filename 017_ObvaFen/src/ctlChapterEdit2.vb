@@ -252,6 +252,9 @@ Friend Class ctlChapterEdit2
                 ' Link.
                 RaiseEvent ItemAction(Me, New ItemActionEventArgs(refItem, dwAction))
                 RaiseEvent UpdateVisuals(Me, New UpdateVisualsEventArgs(CType(refItem, Velvotro.Link)))
+            Case Velvotro.Enums.enmVelvotroFunctions.LF_CONTEXTMENU
+                ' A chapter's context menu is shown by the window the editor lies in.
+                RaiseEvent ItemAction(Me, New ItemActionEventArgs(refItem, dwAction))
         End Select
     End Sub
 
