@@ -808,11 +808,9 @@ Public Class Entity
         If TypeOf refTop Is Project AndAlso Not TypeOf refTop Is Folder Then refProject = CType(refTop, Project)
         ' The root's own data goes with the package, so the data layer indexes the saved texts under it.
         Dim rootDocData As New IndexDocData(MACRO_PROJECTGUID(refProject), m.EntityGUID, m.EntityTypeKey, vData(1)(3), EntityName, EntityDescription, CreatedBy, CreatedDate, ChangedBy, ChangedDate, GuarantyStamp, m.EntityTypeKey, m.EntityGUID, "", If(refProject Is Nothing, "", refProject.ProjectName))
-        Dim fNew As Boolean = m.IsNew
         Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
         x_AcceptSaved(dtChanged)
-        ' A new root joins its project's main list; the lists showing it draw its name anew.
-        If fNew AndAlso Not refProject Is Nothing AndAlso Not refProject Is refTop AndAlso Not m.StatusTypeKey Like "STATUS_REVISION*" Then refProject.x_NewEntityAdded(refTop)
+        ' The lists showing the entity draw its name anew.
         If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
         Return True
     End Function

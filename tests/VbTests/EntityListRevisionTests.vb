@@ -1,0 +1,78 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports Velvotro
+
+''' <summary>
+''' What a user meets around an entity's trash, chapters and revisions: undelete is stored,
+''' building parts and details hold chapters of their own, a revision stays off the project's
+''' lists, and a chapter's marks belong to the entity whose window registers them.
+''' </summary>
+<Collection("VelvotroDatabase")>
+Public Class EntityListRevisionTests
+    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+    Private ReadOnly f As VelvotroDatabase
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    ''' <summary>A deleted entity offers undelete; the client's undelete, answered OK, is stored.</summary>
+    <Fact>
+    Public Sub el_DeletedEntityIsUndeletedAndStored()
+        Dim p As Project = f.NewProject(0, "el skraldespand")
+        Dim e As IEntity = p.CreateRootEntity("ET_CONTACT")
+        e.EntityName = "el kontakt"
+        Assert.True(e.Save())
+        e.Delete()
+        Assert.Equal(NodeLib.Enums.enmButtonStatus.bsEnabled, CType(e, NodeLib.INode).QueryFunctionality(Velvotro.Enums.enmVelvotroFunctions.lfUndelete))
+        Dim pressOk As New Timer With {.Interval = 100}
+        AddHandler pressOk.Tick, Sub()
+                                     Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                                     If box IsNot Nothing Then
+                                         pressOk.Stop()
+                                         box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                     End If
+                                 End Sub
+        Try
+            pressOk.Start()
+            Client.GetType("ObvaFen.modVelvotro").GetMethod("GlobalAction").Invoke(Nothing, New Object() {e, CInt(Velvotro.Enums.enmVelvotroFunctions.LFID_UNDELETE)})
+        Finally
+            pressOk.Dispose()
+        End Try
+        f.Reconnect()
+        Assert.Equal(1, VelvotroDatabase.Find(f.FindProject("el skraldespand"), "el kontakt").Count)
+    End Sub
+
+    ''' <summary>The building part's and the detail's "Drift og vedligehold" page adds chapters to the entity itself.</summary>
+    <Fact>
+    Public Sub el_BuildingPartsAndDetailsHoldChaptersOfTheirOwn()
+        Dim p As Project = f.NewProject(0, "el kapitler")
+        Assert.NotNull(p.CreateRootEntity("ET_BUILDINGPART").CreateChild("RL_CHAPTER"))
+        Assert.NotNull(p.CreateRootEntity("ET_DETAIL").CreateChild("RL_CHAPTER"))
+    End Sub
+
+    ''' <summary>A revision is stored in the revision status, which the project's lists leave out.</summary>
+    <Fact>
+    Public Sub el_RevisionStaysOffTheProjectList()
+        Dim p As Project = f.NewProject(0, "el revision")
+        Dim e As IEntity = p.CreateRootEntity("ET_DOCUMENT")
+        e.EntityName = "el dokument"
+        Assert.True(e.Save())
+        Assert.Equal("STATUS_REVISION", e.MakeRevision("A", Date.Today).StatusType.Key)
+        Assert.Equal(1, VelvotroDatabase.Find(p, "el dokument").Count)
+    End Sub
+
+    ''' <summary>
+    ''' A chapter's marks for revision are kept under the entity its window was opened for: the
+    ''' building part for a chapter of its work description, the document also for a subchapter.
+    ''' </summary>
+    <Fact>
+    Public Sub el_ChapterParentIsTheEntityOfItsWindow()
+        Dim p As Project = f.NewProject(0, "el markering")
+        Dim part As IEntity = p.CreateRootEntity("ET_BUILDINGPART")
+        Dim chapter As Link = part.Children("RL_WORKDESCR").Item(1).ChildEntity.CreateChild("RL_CHAPTER")
+        Assert.Same(part, chapter.ChildEntity.BaseEntity.GetParent)
+        Dim doc As IEntity = p.CreateRootEntity("ET_DOCUMENT")
+        Dim subChapter As Link = CType(doc.CreateChild("RL_DOCCHAPTER"), IEntity).CreateChild("RL_DOCCHAPTER")
+        Assert.Same(doc, subChapter.ChildEntity.BaseEntity.GetParent)
+    End Sub
+End Class
