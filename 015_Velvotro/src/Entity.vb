@@ -315,12 +315,14 @@ Public Class Entity
     End Sub
 
     ''' <summary>
-    ''' The entity one level up: the root of the first link that holds this entity.
+    ''' The entity the first link that holds this entity hangs under: the root of its tree (the
+    ''' document of a chapter, also of a subchapter), for a work description's chapters the entity
+    ''' that holds the description, as the windows and the revision marks know it.
     ''' </summary>
     Public Function GetParent() As IEntity
         For Each refLink As Link In m.ParentLinks
-            If refLink.ParentLink Is Nothing Then Return refLink.RootEntity
-            Return refLink.ParentLink.ChildEntity
+            If TypeOf refLink.RootEntity Is WorkDescr Then Return refLink.RootEntity.BaseEntity.GetParent
+            Return refLink.RootEntity
         Next
         Return Nothing
     End Function
@@ -808,6 +810,8 @@ Public Class Entity
         Dim rootDocData As New IndexDocData(MACRO_PROJECTGUID(refProject), m.EntityGUID, m.EntityTypeKey, vData(1)(3), EntityName, EntityDescription, CreatedBy, CreatedDate, ChangedBy, ChangedDate, GuarantyStamp, m.EntityTypeKey, m.EntityGUID, "", If(refProject Is Nothing, "", refProject.ProjectName))
         Dim dtChanged As Date = m.DataBase.x_SaveRootEntity(refProject, vData, fFullSave, rootDocData)
         x_AcceptSaved(dtChanged)
+        ' The lists showing the entity draw its name anew.
+        If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
         Return True
     End Function
 
@@ -891,7 +895,17 @@ Public Class Entity
     Public Function Delete() As Object Implements IEntity.Delete
         Dim refTop As IEntity = p_Top()
         Dim fResult As Boolean = True
+        Dim fInTrash As Boolean = (m.StatusTypeKey = "STATUS_DELETED")
         If Not m.IsNew AndAlso Not Location Is Nothing Then fResult = Location.DeleteEntity(refTop)
+        ' The first delete puts a root in the trash (its status), the second removes it from the lists.
+        If fResult AndAlso m.IsRoot AndAlso Not m.IsNew AndAlso Not m.Project Is Nothing AndAlso Not TypeOf refTop Is Project Then
+            If fInTrash Then
+                CType(m.Project, _IQueryObject).EntityDeleted(refTop)
+            Else
+                SetStatusTypeRaw = m.DataBase.RegistryNodes("STATUS_DELETED")
+                If Not Desktop Is Nothing Then Desktop.RedrawItem_Renamed(refTop, False, True, True, True, False, "")
+            End If
+        End If
         Dim colLinks As New Collection
         For Each refLink As Link In m.ParentLinks
             colLinks.Add(refLink)
@@ -917,7 +931,9 @@ Public Class Entity
     Public Function MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = Nothing, Optional ByVal refSegmentEntityKeys As ICollection(Of String) = Nothing) As IEntity Implements IEntity.MakeRevision
         Dim refRevision As New Revision(mEventManager)
         refRevision.Initialize(p_Top(), m.Project, revisionName, revisionDate, refSegmentEntityKeys)
-        ' The revision is stored at once: the revision list reads it from the database.
+        ' The revision is stored at once, in the revision status: the revision list reads it from
+        ' the database, the project's lists (drafts and finished ones) leave it out.
+        refRevision.ClonedEntity.SetStatusTypeRaw = m.DataBase.RegistryNodes("STATUS_REVISION")
         refRevision.ClonedEntity.Save()
         Return refRevision.ClonedEntity
     End Function
