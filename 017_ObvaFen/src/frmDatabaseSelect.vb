@@ -184,10 +184,12 @@ Friend Class frmDatabaseSelect
 			
 		Catch ex As Exception
 			' On failure the user-info dialog is closed and this dialog is shown again, because it
-			' may have been hidden before the error.
+			' may have been hidden before the error; it stays on the tab the user was on.
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 			frmUserInfo.Close()
+			Dim tabIndex As Integer = Me.vsIndexTab1.SelectedIndex
 			Me.Visible = True
+			Me.vsIndexTab1.SelectedIndex = tabIndex
 			SHOWALERT(ex)
 		End Try
 		

@@ -10,6 +10,11 @@ Friend Class frmMessage
         Me.Refresh()
     End Sub
 
+    Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
+        mLastAction = modErrorHandler.enmErrorHandling.ehOK
+        Me.Close()
+    End Sub
+
     Private Sub btnIgnore_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnIgnore.Click
         mLastAction = modErrorHandler.enmErrorHandling.ehIgnore
         Me.Hide()

@@ -193,9 +193,14 @@ Module modControls
                 frmObject = DirectCast(refObject, Form)
                 hWnd = frmObject.Handle.ToInt32
                 frmObject.Visible = fVisible
-                ' A modal dialog ended by hiding gives its owner back, as Windows does (Mono only
-                ' does so when the dialog is closed).
-                If Not fVisible And frmObject.Modal And Not frmObject.Owner Is Nothing Then frmObject.Owner.Enabled = True
+                ' A modal dialog ended by hiding gives back the forms it disabled (its owner and the
+                ' main window), as Windows does; Mono keeps them in the dialog and only gives them
+                ' back when it is closed.
+                If Not fVisible And frmObject.Modal Then
+                    For Each frmDisabled As Form In If(GetType(Form).GetField("disabled_by_showdialog", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance)?.GetValue(frmObject), New ArrayList)
+                        frmDisabled.Enabled = True
+                    Next
+                End If
                 frmObject.Refresh()
             Case TypeOf refObject Is UserControl
                 udcObject = DirectCast(refObject, UserControl)

@@ -34,6 +34,7 @@ Public Class EditorTests
     <Fact>
     Public Sub DialogEndedByHidingGivesItsOwnerBack()
         Dim owner As New Form
+        Dim mainWindow As New Form
         Dim dialog = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmUserInfo"), True), Form)
         ' Presses the dialog's Gem once it is up (it hides the dialog, so the caller can read it).
         Dim pressSave As New Timer With {.Interval = 100}
@@ -44,14 +45,17 @@ Public Class EditorTests
                                          End If
                                      End Sub
         Try
+            mainWindow.Show()
             owner.Show()
             pressSave.Start()
             dialog.ShowDialog(owner)
             Assert.True(owner.Enabled)
+            Assert.True(mainWindow.Enabled)
         Finally
             pressSave.Dispose()
             dialog.Dispose()
             owner.Dispose()
+            mainWindow.Dispose()
         End Try
     End Sub
 End Class
