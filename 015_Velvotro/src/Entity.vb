@@ -356,7 +356,8 @@ Public Class Entity
 
     Public ReadOnly Property EntityType() As EntityType Implements IEntity.EntityType
         Get
-            If m.DataBase Is Nothing Then Return Nothing
+            ' A database that is not connected has read no entity types.
+            If m.DataBase Is Nothing OrElse m.DataBase.EntityTypes Is Nothing Then Return Nothing
             Return m.DataBase.EntityTypes.Item(m.EntityTypeKey)
         End Get
     End Property
