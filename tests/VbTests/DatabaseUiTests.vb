@@ -111,4 +111,53 @@ Public Class DatabaseUiTests
             Velvotro.Desktop.DefaultInstance = savedDesktop
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A database not yet connected offers in its popup to be taken off the list; disconnecting
+    ''' on the main form (CONNECT on a connected database, the log-on that follows cancelled) keeps
+    ''' the database the current item, turns its menus off and takes its projects off the tree.
+    ''' </summary>
+    <Fact>
+    Public Sub ui_PopupUnregistersAndDisconnectRefreshesMenusAndTree()
+        Dim p As Project = f.NewProject(0, "ui projekt")
+        Velvotro.modVelvotro.Main()
+        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
+        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Velvotro.Desktop.DefaultInstance = Nothing
+        Dim main As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True)
+        Dim t As Timer = Nothing
+        Dim logOns As Integer = 0
+        Try
+            Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
+            ' The first log-on is answered, the one that follows the disconnect is cancelled.
+            t = Answer("frmConnect", Sub(c)
+                                         logOns += 1
+                                         If logOns > 1 Then CType(Ctl(c, "btnCancel"), Button).PerformClick() : Return
+                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
+                                         Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
+                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
+                                     End Sub)
+            ' The popup (frmNewPopup.ShowPopup) asks the node for each of its functions.
+            For i As Integer = 0 To 60
+                db.QueryFunctionality(i)
+            Next
+            Assert.Equal(NodeLib.Enums.enmButtonStatus.btnEnabled, db.QueryFunctionality(Velvotro.Enums.enmVelvotroFunctions.LFID_DBUNREGISTER))
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.INTERNET_START_8)
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.OFFLINE_WORK_10)
+            Assert.False(CType(db, Database).Connected)
+            Assert.Same(db, main.tlbMain.CurrentItem)
+            Assert.False(main._mnuDatabaseNew_0.Enabled)
+            Dim tree As TreeView = Ctl(Ctl(main, "ctlFoldersControl"), "ctlTree_Renamed")
+            Assert.Equal(0, tree.Nodes.Find(db.Key, True)(0).Nodes.Count)
+        Finally
+            If t IsNot Nothing Then t.Dispose()
+            For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                frm.Dispose()
+            Next
+            main.Dispose()
+            ZennoLio.EventManager.DefaultInstance = savedEvents
+            Velvotro.Desktop.DefaultInstance = savedDesktop
+        End Try
+    End Sub
 End Class
