@@ -76,6 +76,37 @@ Public Class DatabaseUiTests
         End Try
     End Sub
 
+    ''' <summary>Mismatched passwords in frmUserInfo are refused; the dialog stays on its MySQL tab.</summary>
+    <Fact>
+    Public Sub ui_MySqlTabRefusesMismatchedPasswords()
+        Dim name As String = f.Name & "_pw"
+        VelvotroDatabase.StartDesktop()
+        Dim frm As Form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmDatabaseSelect"), True), Form)
+        Dim t As Timer = Answer("frmUserInfo", Sub(info)
+                                                    Ctl(info, "txtPassword").Text = "pw1"
+                                                    Ctl(info, "txtRepeatPassword").Text = "pw2"
+                                                    CType(Ctl(info, "btnSave"), Button).PerformClick()
+                                                End Sub)
+        Try
+            frm.Show()
+            CType(Ctl(frm, "vsIndexTab1"), TabControl).SelectedIndex = 2
+            Ctl(frm, "CtlTextBox1").Text = "127.0.0.1"
+            CType(Ctl(frm, "RadioButton2"), RadioButton).Checked = True
+            Ctl(frm, "CtlTextBox2").Text = "velvotro"
+            Ctl(frm, "CtlTextBox3").Text = "velvotro"
+            CType(Ctl(frm, "Button1"), Button).PerformClick()
+            Ctl(frm, "TextBox2").Text = name
+            CType(Ctl(frm, "btnCreate"), Button).PerformClick()
+            Assert.True(frm.Visible)
+            Assert.Equal(2, CType(Ctl(frm, "vsIndexTab1"), TabControl).SelectedIndex)
+            Assert.DoesNotContain(name, VelvotroDatabase.StartDesktop().MyComputer.Databases.Cast(Of Database)().Select(Function(d) d.DatabaseName))
+        Finally
+            t.Dispose()
+            frm.Dispose()
+            VelvotroDatabase.Drop(name)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' CONNECT on the main form, on a desktop of its own: the menus follow the new state and the
     ''' projects show under the database's node.
