@@ -76,6 +76,37 @@ Public Class DatabaseUiTests
         End Try
     End Sub
 
+    ''' <summary>Mismatched passwords in frmUserInfo are refused; the dialog stays on its MySQL tab.</summary>
+    <Fact>
+    Public Sub ui_MySqlTabRefusesMismatchedPasswords()
+        Dim name As String = f.Name & "_pw"
+        VelvotroDatabase.StartDesktop()
+        Dim frm As Form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmDatabaseSelect"), True), Form)
+        Dim t As Timer = Answer("frmUserInfo", Sub(info)
+                                                    Ctl(info, "txtPassword").Text = "pw1"
+                                                    Ctl(info, "txtRepeatPassword").Text = "pw2"
+                                                    CType(Ctl(info, "btnSave"), Button).PerformClick()
+                                                End Sub)
+        Try
+            frm.Show()
+            CType(Ctl(frm, "vsIndexTab1"), TabControl).SelectedIndex = 2
+            Ctl(frm, "CtlTextBox1").Text = "127.0.0.1"
+            CType(Ctl(frm, "RadioButton2"), RadioButton).Checked = True
+            Ctl(frm, "CtlTextBox2").Text = "velvotro"
+            Ctl(frm, "CtlTextBox3").Text = "velvotro"
+            CType(Ctl(frm, "Button1"), Button).PerformClick()
+            Ctl(frm, "TextBox2").Text = name
+            CType(Ctl(frm, "btnCreate"), Button).PerformClick()
+            Assert.True(frm.Visible)
+            Assert.Equal(2, CType(Ctl(frm, "vsIndexTab1"), TabControl).SelectedIndex)
+            Assert.DoesNotContain(name, VelvotroDatabase.StartDesktop().MyComputer.Databases.Cast(Of Database)().Select(Function(d) d.DatabaseName))
+        Finally
+            t.Dispose()
+            frm.Dispose()
+            VelvotroDatabase.Drop(name)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' CONNECT on the main form, on a desktop of its own: the menus follow the new state and the
     ''' projects show under the database's node.
@@ -101,6 +132,55 @@ Public Class DatabaseUiTests
             Assert.True(main._mnuDatabaseNew_0.Enabled)
             Dim tree As TreeView = Ctl(Ctl(main, "ctlFoldersControl"), "ctlTree_Renamed")
             Assert.True(tree.Nodes.Find(db.Key, True)(0).Nodes.ContainsKey(CType(p, NodeLib.INode).Key))
+        Finally
+            If t IsNot Nothing Then t.Dispose()
+            For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                frm.Dispose()
+            Next
+            main.Dispose()
+            ZennoLio.EventManager.DefaultInstance = savedEvents
+            Velvotro.Desktop.DefaultInstance = savedDesktop
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A database not yet connected offers in its popup to be taken off the list; disconnecting
+    ''' on the main form (CONNECT on a connected database, the log-on that follows cancelled) keeps
+    ''' the database the current item, turns its menus off and takes its projects off the tree.
+    ''' </summary>
+    <Fact>
+    Public Sub ui_PopupUnregistersAndDisconnectRefreshesMenusAndTree()
+        Dim p As Project = f.NewProject(0, "ui projekt")
+        Velvotro.modVelvotro.Main()
+        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
+        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Velvotro.Desktop.DefaultInstance = Nothing
+        Dim main As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True)
+        Dim t As Timer = Nothing
+        Dim logOns As Integer = 0
+        Try
+            Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
+            ' The first log-on is answered, the one that follows the disconnect is cancelled.
+            t = Answer("frmConnect", Sub(c)
+                                         logOns += 1
+                                         If logOns > 1 Then CType(Ctl(c, "btnCancel"), Button).PerformClick() : Return
+                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
+                                         Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
+                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
+                                     End Sub)
+            ' The popup (frmNewPopup.ShowPopup) asks the node for each of its functions.
+            For i As Integer = 0 To 60
+                db.QueryFunctionality(i)
+            Next
+            Assert.Equal(NodeLib.Enums.enmButtonStatus.btnEnabled, db.QueryFunctionality(Velvotro.Enums.enmVelvotroFunctions.LFID_DBUNREGISTER))
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.INTERNET_START_8)
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.OFFLINE_WORK_10)
+            Assert.False(CType(db, Database).Connected)
+            Assert.Same(db, main.tlbMain.CurrentItem)
+            Assert.False(main._mnuDatabaseNew_0.Enabled)
+            Dim tree As TreeView = Ctl(Ctl(main, "ctlFoldersControl"), "ctlTree_Renamed")
+            Assert.Equal(0, tree.Nodes.Find(db.Key, True)(0).Nodes.Count)
         Finally
             If t IsNot Nothing Then t.Dispose()
             For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
