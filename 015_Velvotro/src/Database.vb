@@ -230,8 +230,9 @@ Partial Public Class Database
     End Property
     Public Property InternetShared() As Boolean
         Get
-            ' A remote database always reports True. A local one reports True when the registry
-            ' holds a non-empty DatabaseType option under Databases\<DatabaseGUID>.
+            ' A remote database always reports True. A local one reports True when the
+            ' machine-wide registry holds a non-empty DatabaseType option under
+            ' Databases\<DatabaseGUID>, which sharing writes and unsharing deletes.
             If Not Entity_Location Is Nothing AndAlso Entity_Location.IsRemote Then
                 Return True
             Else
@@ -239,7 +240,7 @@ Partial Public Class Database
                 Dim strType As String
                 strType = Trim(objReg.ReadOption(Me.Desktop.Settings.ApplicationName, _
                                                  "DatabaseType", _
-                                                 , _
+                                                 False, _
                                                  "Databases\" & DatabaseGUID, ""))
                 Return Len(strType) > 0
             End If

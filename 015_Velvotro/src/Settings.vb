@@ -582,11 +582,11 @@ Public Class Settings
     End Property
     Public Function DomainAdd(ByVal strDomain As String) As String
         Dim reg As RegistryServices = New RegistryServices
-        reg.SaveOption("Velvotro", strDomain, strDomain, False, "\Domains", False)
+        reg.SaveOption("Velvotro", strDomain, strDomain, True, "\Domains", False)
     End Function
     Public Function DomainDelete(ByVal strDomain As String)
         Dim reg As RegistryServices = New RegistryServices
-        reg.DeleteOption("Velvotro", strDomain, False, "\Domains")
+        reg.DeleteOption("Velvotro", strDomain, True, "\Domains")
     End Function
     Public Function GetIEversion(ByRef nMajor As Short, ByRef nMinor As Short, ByRef nVersion As Short) As String
         Dim reg As KernelRegistry.RegistryServices = New KernelRegistry.RegistryServices

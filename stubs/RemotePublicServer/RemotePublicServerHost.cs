@@ -1,0 +1,55 @@
+// Stand-in for the server behind the remote public services, written for this project. It serves
+// the project's own KernelData.RemotePublicServices as a client-activated type over a
+// GenuineTcpChannel (the channel Utility.Remoting uses) on this machine, with the binary
+// formatter at full type filter level as the client sets it. The services read the databases
+// shared on this machine (the machine-wide registry tree that sharing writes) and reach them
+// on the local MariaDB. Run as a program it listens at the address given as its first argument,
+// or at the default below, until it is stopped.
+using System;
+using System.Collections;
+using System.Runtime.Remoting;
+using System.Runtime.Remoting.Channels;
+using System.Runtime.Serialization.Formatters;
+using System.Threading;
+using Belikov.GenuineChannels.GenuineTcp;
+using KernelData;
+
+namespace RemotePublicServer {
+
+    public sealed class RemotePublicServerHost : IDisposable {
+
+        public const string DefaultAddress = "tcp://127.0.0.1:2148/";
+
+        private readonly GenuineTcpChannel mChannel;
+
+        public RemotePublicServerHost(string address) {
+            var uri = new Uri(address);
+            Address = address;
+            var properties = new Hashtable();
+            properties["name"] = "RemotePublicServer" + uri.Port;
+            properties["port"] = uri.Port;
+            properties["bindTo"] = uri.Host;
+            // Objects handed back (the readers) are reached at the same host, not the machine's name.
+            properties["machineName"] = uri.Host;
+            var serverProvider = new BinaryServerFormatterSinkProvider();
+            serverProvider.TypeFilterLevel = TypeFilterLevel.Full;
+            mChannel = new GenuineTcpChannel(properties, new BinaryClientFormatterSinkProvider(), serverProvider);
+            ChannelServices.RegisterChannel(mChannel, false);
+            RemotingConfiguration.RegisterActivatedServiceType(typeof(RemotePublicServices));
+        }
+
+        public string Address { get; private set; }
+
+        public void Dispose() {
+            mChannel.StopListening(null);
+            ChannelServices.UnregisterChannel(mChannel);
+        }
+
+        public static void Main(string[] args) {
+            using (var host = new RemotePublicServerHost(args.Length > 0 ? args[0] : DefaultAddress)) {
+                Console.WriteLine("Remote public services stand-in at " + host.Address);
+                Thread.Sleep(Timeout.Infinite);
+            }
+        }
+    }
+}
