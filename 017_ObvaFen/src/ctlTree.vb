@@ -798,7 +798,7 @@ Partial Friend Class ctlTree
             ' Removes depth first, always from the first child, until none remain.
             Do While refTreeNode.GetNodeCount(False) > 0
                 p_RemoveSubNodes(refTreeNode.FirstNode)
-                Me.ctlTree_Renamed.Nodes.Remove(refTreeNode.FirstNode)
+                refTreeNode.Nodes.Remove(refTreeNode.FirstNode)
             Loop
         End If
     End Sub

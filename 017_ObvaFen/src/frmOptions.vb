@@ -91,7 +91,7 @@ Friend Class frmOptions
     End Sub
 
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btnHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnHelp.Click
@@ -140,8 +140,9 @@ Friend Class frmOptions
                 .PreviewTemplate = PreviewTemplate
                 .Save()
             End With
-            ' Hide rather than Close keeps DefaultInstance reusable.
-            Me.Hide()
+            ' Ending the dialog by its DialogResult hides it rather than closing it, which keeps
+            ' DefaultInstance reusable and enables the owner again.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Catch ex As Exception
             ERRORHANDLER(ex)
         End Try

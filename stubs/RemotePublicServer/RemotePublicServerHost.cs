@@ -23,6 +23,11 @@ namespace RemotePublicServer {
         private readonly GenuineTcpChannel mChannel;
 
         public RemotePublicServerHost(string address) {
+            // What the data layer needs before its first call, as the client's start sets it up.
+            if (ZennoLio.EventManager.DefaultInstance == null)
+                ZennoLio.EventManager.DefaultInstance = new ZennoLio.EventManager();
+            if (modRegistryServices.DatabaseInfoInstance == null)
+                modRegistryServices.DatabaseInfoInstance = new modRegistryServices.DatabaseInfoImpl();
             var uri = new Uri(address);
             Address = address;
             var properties = new Hashtable();
