@@ -4,7 +4,8 @@
 // formatter at full type filter level as the client sets it. The services read the databases
 // shared on this machine (the machine-wide registry tree that sharing writes) and reach them
 // on the local MariaDB. Run as a program it listens at the address given as its first argument,
-// or at the default below, until it is stopped.
+// or at the default below, until it is stopped. A test runs it in an application domain of its
+// own, as a client's proxies must not reach the server's own instances.
 using System;
 using System.Collections;
 using System.Runtime.Remoting;
@@ -16,7 +17,7 @@ using KernelData;
 
 namespace RemotePublicServer {
 
-    public sealed class RemotePublicServerHost : IDisposable {
+    public sealed class RemotePublicServerHost : MarshalByRefObject, IDisposable {
 
         public const string DefaultAddress = "tcp://127.0.0.1:2148/";
 
@@ -53,7 +54,14 @@ namespace RemotePublicServer {
         public static void Main(string[] args) {
             using (var host = new RemotePublicServerHost(args.Length > 0 ? args[0] : DefaultAddress)) {
                 Console.WriteLine("Remote public services stand-in at " + host.Address);
-                Thread.Sleep(Timeout.Infinite);
+                // Mono's registry keeps a key's values cached while an unclosed key object for it
+                // lives, and the data layer's reads leave them to the finalizer; collecting now
+                // and then lets the server see what clients share or unshare after its first read.
+                while (true) {
+                    Thread.Sleep(2000);
+                    GC.Collect();
+                    GC.WaitForPendingFinalizers();
+                }
             }
         }
     }
