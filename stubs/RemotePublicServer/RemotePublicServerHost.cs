@@ -9,7 +9,10 @@
 using System;
 using System.Collections;
 using System.Runtime.Remoting;
+using System.IO;
+using System.Reflection;
 using System.Runtime.Remoting.Channels;
+using System.Runtime.Remoting.Messaging;
 using System.Runtime.Serialization.Formatters;
 using System.Threading;
 using Belikov.GenuineChannels.GenuineTcp;
@@ -39,7 +42,7 @@ namespace RemotePublicServer {
             properties["machineName"] = uri.Host;
             var serverProvider = new BinaryServerFormatterSinkProvider();
             serverProvider.TypeFilterLevel = TypeFilterLevel.Full;
-            mChannel = new GenuineTcpChannel(properties, new BinaryClientFormatterSinkProvider(), serverProvider);
+            mChannel = new GenuineTcpChannel(properties, new BinaryClientFormatterSinkProvider(), new FreshRegistrySinkProvider(serverProvider));
             ChannelServices.RegisterChannel(mChannel, false);
             RemotingConfiguration.RegisterActivatedServiceType(typeof(RemotePublicServices));
         }
@@ -54,15 +57,64 @@ namespace RemotePublicServer {
         public static void Main(string[] args) {
             using (var host = new RemotePublicServerHost(args.Length > 0 ? args[0] : DefaultAddress)) {
                 Console.WriteLine("Remote public services stand-in at " + host.Address);
-                // Mono's registry keeps a key's values cached while an unclosed key object for it
-                // lives, and the data layer's reads leave them to the finalizer; collecting now
-                // and then lets the server see what clients share or unshare after its first read.
-                while (true) {
-                    Thread.Sleep(2000);
-                    GC.Collect();
-                    GC.WaitForPendingFinalizers();
+                Thread.Sleep(Timeout.Infinite);
+            }
+        }
+    }
+
+    // Mono keeps a registry key's values in memory once this process has read them (its
+    // KeyHandler caches, which the data layer's unclosed keys never release), so what clients
+    // share, unshare or change on this machine after the server's first read would stay unseen.
+    // This sink empties those caches before each call is handled, so each call reads the
+    // registry's files as they are; elsewhere than Mono it does nothing.
+    internal sealed class FreshRegistrySinkProvider : IServerChannelSinkProvider {
+        private readonly IServerChannelSinkProvider mNext;
+
+        public FreshRegistrySinkProvider(IServerChannelSinkProvider next) { mNext = next; }
+
+        public IServerChannelSinkProvider Next { get { return mNext; } set { } }
+
+        public void GetChannelData(IChannelDataStore channelData) { }
+
+        public IServerChannelSink CreateSink(IChannelReceiver channel) {
+            return new FreshRegistrySink(mNext.CreateSink(channel));
+        }
+    }
+
+    internal sealed class FreshRegistrySink : IServerChannelSink {
+        private static readonly Type KeyHandler = typeof(Microsoft.Win32.RegistryKey).Assembly.GetType("Microsoft.Win32.KeyHandler");
+        private readonly IServerChannelSink mNext;
+
+        public FreshRegistrySink(IServerChannelSink next) { mNext = next; }
+
+        public IServerChannelSink NextChannelSink { get { return mNext; } }
+
+        public IDictionary Properties { get { return null; } }
+
+        private static void ForgetRegistry() {
+            if (KeyHandler == null)
+                return;
+            lock (KeyHandler) {
+                foreach (string name in new[] { "dir_to_handler", "key_to_handler" }) {
+                    FieldInfo field = KeyHandler.GetField(name, BindingFlags.Static | BindingFlags.NonPublic);
+                    if (field != null)
+                        ((Hashtable)field.GetValue(null)).Clear();
                 }
             }
+        }
+
+        public ServerProcessing ProcessMessage(IServerChannelSinkStack sinkStack, IMessage requestMsg, ITransportHeaders requestHeaders, Stream requestStream,
+                                               out IMessage responseMsg, out ITransportHeaders responseHeaders, out Stream responseStream) {
+            ForgetRegistry();
+            return mNext.ProcessMessage(sinkStack, requestMsg, requestHeaders, requestStream, out responseMsg, out responseHeaders, out responseStream);
+        }
+
+        public void AsyncProcessResponse(IServerResponseChannelSinkStack sinkStack, object state, IMessage msg, ITransportHeaders headers, Stream stream) {
+            throw new NotSupportedException();
+        }
+
+        public Stream GetResponseStream(IServerResponseChannelSinkStack sinkStack, object state, IMessage msg, ITransportHeaders headers) {
+            return null;
         }
     }
 }
