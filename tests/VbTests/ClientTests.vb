@@ -18,25 +18,10 @@ Public Class ClientTests
 
     <Fact>
     Public Sub MainFormShowsMyComputerInTheDesktopTree()
-        ' As at a program start, the client gets a desktop and an event manager of its own (not the
-        ' ones that other tests' databases and handlers are left in); the shared ones come back after.
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Velvotro.Desktop.DefaultInstance = Nothing
-        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
-        Try
+        Using client As New ClientMain
             Dim myComputerKey As String = CType(Velvotro.Desktop.DefaultInstance.MyComputer, NodeLib.INode).Key
-            Assert.Contains(AllControls(main).OfType(Of TreeView)(), Function(t) t.Nodes.Find(myComputerKey, True).Length = 1)
-        Finally
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                f.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Velvotro.Desktop.DefaultInstance = savedDesktop
-        End Try
+            Assert.Contains(AllControls(client.Form).OfType(Of TreeView)(), Function(t) t.Nodes.Find(myComputerKey, True).Length = 1)
+        End Using
     End Sub
 
     <Fact>
@@ -63,5 +48,36 @@ Public Class ClientTests
             pressCancel.Dispose()
             CType(licenceForm, Form).Dispose()
         End Try
+    End Sub
+End Class
+
+''' <summary>
+''' The main form as My.Application starts it (frmMain, whose constructor runs MainStart), on a
+''' desktop and an event manager of its own, not the ones other tests' databases and handlers are
+''' left in; disposing it disposes every open form and gives the shared ones back.
+''' </summary>
+Public Class ClientMain
+    Implements IDisposable
+
+    Public ReadOnly Form As Form
+    Private ReadOnly mSavedDesktop As Velvotro.Desktop
+    Private ReadOnly mSavedEvents As ZennoLio.EventManager
+
+    Public Sub New()
+        Velvotro.modVelvotro.Main()
+        mSavedDesktop = Velvotro.Desktop.DefaultInstance
+        mSavedEvents = ZennoLio.EventManager.DefaultInstance
+        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
+        Velvotro.Desktop.DefaultInstance = Nothing
+        Form = CType(Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.frmMain"), True), Form)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Form.Dispose()
+        ZennoLio.EventManager.DefaultInstance = mSavedEvents
+        Velvotro.Desktop.DefaultInstance = mSavedDesktop
     End Sub
 End Class

@@ -114,12 +114,8 @@ Public Class DatabaseUiTests
     <Fact>
     Public Sub ui_ConnectRefreshesMenusAndTree()
         Dim p As Project = f.NewProject(0, "ui projekt")
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Velvotro.Desktop.DefaultInstance = Nothing
-        Dim main As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True)
+        Dim app As New ClientMain
+        Dim main As Object = app.Form
         Dim t As Timer = Nothing
         Try
             Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
@@ -134,12 +130,7 @@ Public Class DatabaseUiTests
             Assert.True(tree.Nodes.Find(db.Key, True)(0).Nodes.ContainsKey(CType(p, NodeLib.INode).Key))
         Finally
             If t IsNot Nothing Then t.Dispose()
-            For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                frm.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Velvotro.Desktop.DefaultInstance = savedDesktop
+            app.Dispose()
         End Try
     End Sub
 
@@ -151,12 +142,8 @@ Public Class DatabaseUiTests
     <Fact>
     Public Sub ui_PopupUnregistersAndDisconnectRefreshesMenusAndTree()
         Dim p As Project = f.NewProject(0, "ui projekt")
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Velvotro.Desktop.DefaultInstance = Nothing
-        Dim main As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True)
+        Dim app As New ClientMain
+        Dim main As Object = app.Form
         Dim t As Timer = Nothing
         Dim logOns As Integer = 0
         Try
@@ -183,12 +170,7 @@ Public Class DatabaseUiTests
             Assert.Equal(0, tree.Nodes.Find(db.Key, True)(0).Nodes.Count)
         Finally
             If t IsNot Nothing Then t.Dispose()
-            For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                frm.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Velvotro.Desktop.DefaultInstance = savedDesktop
+            app.Dispose()
         End Try
     End Sub
 End Class

@@ -24,13 +24,8 @@ Public Class FileTests
         Dim p As Project = f.NewProject(0, "files")
         Dim file As String = Path.Combine(Path.GetTempPath(), "drop_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".txt")
         IO.File.WriteAllText(file, "tegning")
-        ' The main form as the client starts it, on a desktop and event manager of its own.
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Desktop.DefaultInstance = Nothing
-        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
+        Dim app As New ClientMain
+        Dim main As Form = app.Form
         Try
             ' The project is the current item, as selecting it in the tree makes it.
             CType(Member(Member(main, "tlbMain"), "GUIObject"), GUI).CurrentItem = p
@@ -38,12 +33,7 @@ Public Class FileTests
             Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {file}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
             list.GetType().GetMethod("lvList_DragDrop", All).Invoke(list, New Object() {Member(list, "lvList"), drop})
         Finally
-            For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                form.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Desktop.DefaultInstance = savedDesktop
+            app.Dispose()
             IO.File.Delete(file)
         End Try
         Dim found As Entities = VelvotroDatabase.Find(p, Path.GetFileName(file))

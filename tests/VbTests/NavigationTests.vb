@@ -6,17 +6,11 @@ Imports Xunit
 ''' history events reach frmMain through ctlBrowserWindow and ctlView.
 ''' </summary>
 Public Class NavigationTests
-    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
 
     <Fact>
     Public Sub HistoryChangeSetsBackAndForward()
-        ' A desktop and an event manager of its own, as ClientTests gives frmMain.
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Velvotro.Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Velvotro.Desktop.DefaultInstance = Nothing
-        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
+        Dim app As New ClientMain
+        Dim main As Form = app.Form
         Try
             Dim browser = CType(main.Controls.Find("ctlMainView", True)(0).Controls.Find("ctlBrowser", True).OfType(Of WebBrowser)().Single(), WebBrowser)
             Dim toolbar = CType(main.Controls.Find("tlbMain", True).OfType(Of ToolStrip)().Single(), ToolStrip)
@@ -27,12 +21,7 @@ Public Class NavigationTests
             Assert.False(toolbar.Items("PREVIOUS").Enabled)
             Assert.False(toolbar.Items("NEXT").Enabled)
         Finally
-            For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                form.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Velvotro.Desktop.DefaultInstance = savedDesktop
+            app.Dispose()
         End Try
     End Sub
 End Class

@@ -11,7 +11,6 @@ Imports Xunit
 
 <Collection("SearchTests")>
 Public Class SearchDuringSessionTests
-    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
 
     ''' <summary>The names of the entities found, once the search finds what is expected or 30 s have passed.</summary>
     Private Shared Function Found(search As SearchManager, words As String, expected As String()) As String()
@@ -27,12 +26,8 @@ Public Class SearchDuringSessionTests
     <Fact>
     Public Sub ChangedTextIsFoundByItsNewWordOnlyAndDeletedNotAtAll()
         Dim name As String = "ss_test_" & Guid.NewGuid().ToString("N").Substring(0, 12)
-        Velvotro.modVelvotro.Main()
-        Dim savedDesktop = Desktop.DefaultInstance
-        Dim savedEvents = ZennoLio.EventManager.DefaultInstance
-        ZennoLio.EventManager.DefaultInstance = New ZennoLio.EventManager
-        Desktop.DefaultInstance = Nothing
-        Dim main = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmMain"), True), Form)
+        Dim app As New ClientMain
+        Dim main As Form = app.Form
         Dim database As Database = Nothing
         Try
             Dim search = CType(CallByName(main, "SearchManager", CallType.Get), SearchManager)
@@ -56,12 +51,7 @@ Public Class SearchDuringSessionTests
             roof.Delete()
             Assert.Empty(Found(search, "tegl", {}))
         Finally
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                f.Dispose()
-            Next
-            main.Dispose()
-            ZennoLio.EventManager.DefaultInstance = savedEvents
-            Desktop.DefaultInstance = savedDesktop
+            app.Dispose()
             VelvotroDatabase.Drop(name)
             If database IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & database.DatabaseGUID, False)
         End Try
