@@ -7,7 +7,7 @@ Imports Xunit
 Public Class ClientTests
     Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
 
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+    Friend Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
         Dim found As New List(Of Control)
         For Each c As Control In parent.Controls
             found.Add(c)
@@ -18,9 +18,9 @@ Public Class ClientTests
 
     <Fact>
     Public Sub MainFormShowsMyComputerInTheDesktopTree()
-        Using client As New ClientMain
+        Using app As New ClientMain
             Dim myComputerKey As String = CType(Velvotro.Desktop.DefaultInstance.MyComputer, NodeLib.INode).Key
-            Assert.Contains(AllControls(client.Form).OfType(Of TreeView)(), Function(t) t.Nodes.Find(myComputerKey, True).Length = 1)
+            Assert.Contains(AllControls(app.Form).OfType(Of TreeView)(), Function(t) t.Nodes.Find(myComputerKey, True).Length = 1)
         End Using
     End Sub
 

@@ -68,7 +68,7 @@ Public Class EditorPropertiesTests
             editor.ControlEnabled = True
             editor.SetEntity(chapter)
             Application.DoEvents()
-            Dim text As Control = AllControls(host).First(Function(c) c.Name.StartsWith("Projektspecifik beskrivelse;") AndAlso c.GetType().Name = "TextControl" AndAlso c.Visible)
+            Dim text As Control = ClientTests.AllControls(host).First(Function(c) c.Name.StartsWith("Projektspecifik beskrivelse;") AndAlso c.GetType().Name = "TextControl" AndAlso c.Visible)
             host.Activate()
             Assert.True(text.Focus())
             Application.DoEvents()
@@ -84,13 +84,4 @@ Public Class EditorPropertiesTests
             host.Dispose()
         End Try
     End Sub
-
-    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        Dim found As New List(Of Control)
-        For Each c As Control In parent.Controls
-            found.Add(c)
-            found.AddRange(AllControls(c))
-        Next
-        Return found
-    End Function
 End Class
