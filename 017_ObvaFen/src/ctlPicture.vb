@@ -129,6 +129,12 @@ Partial  Friend Class ctlPicture
             PictureDWG = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PictureDWG)
         End Get
         Set(ByVal Value As Object)
+            ' Stored as the thumbnail's setter stores it.
+            If Value Is Nothing Or IsDBNull(Value) Then
+                m.PictureDWG = Nothing
+            Else
+                m.PictureDWG = CType(Value, Byte()).Clone
+            End If
         End Set
     End Property
 
