@@ -138,8 +138,8 @@ Friend Class frmShowEntity
     End Sub
 
     ''' <summary>
-    ''' Undo and the context menu act in this window (sender is the control the menu was asked
-    ''' from); every other action goes to the main window's LocalAction.
+    ''' Undo, close and the context menu act in this window (sender is the control the menu was
+    ''' asked from); every other action goes to the main window's LocalAction.
     ''' </summary>
     Public Sub LocalAction(ByVal refItem As NodeLib.INode, ByVal dwAction As Velvotro.Enums.enmVelvotroFunctions, ByVal sender As Object)
         Select Case dwAction
@@ -147,6 +147,9 @@ Friend Class frmShowEntity
                 mItem.Reset_Renamed()
                 extCtl.SetItem(mItem)
                 ctlEdit_NameChanged(mItem.EntityName)
+            Case Velvotro.Enums.enmVelvotroFunctions.lfCloseWindow
+                ' The toolbar's Luk closes this window through the same prompt as its close box.
+                Me.Close()
             Case Velvotro.Enums.enmVelvotroFunctions.LF_CONTEXTMENU
                 frmNewPopup.DefaultInstance.ShowPopup(refItem, AddressOf frmMain.DefaultInstance.LocalAction, Me, sender)
             Case Else
