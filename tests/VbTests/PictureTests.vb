@@ -34,3 +34,25 @@ Public Class PictureTests
         End Try
     End Sub
 End Class
+
+''' <summary>The drawing a building part's picture button takes in, kept when the part is saved.</summary>
+<Collection("VelvotroDatabase")>
+Public Class DrawingTests
+    Private ReadOnly f As VelvotroDatabase
+
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    <Fact>
+    Public Sub BuildingPartKeepsItsDrawing()
+        Dim p As Velvotro.Project = f.NewProject(0, "Tegningsprojekt")
+        Dim part As Velvotro.IEntity = p.CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "Tegnet del"
+        Dim drawing As Byte() = Text.Encoding.ASCII.GetBytes("AC1027 tegning")
+        part.Properties.Item("PROP_AUTOCADFILE").Value = drawing
+        Assert.True(part.Save())
+        Dim found As Velvotro.Entities = VelvotroDatabase.Find(p, "Tegnet del")
+        Assert.Equal(drawing, CType(found.Item(1).Properties.Item("PROP_AUTOCADFILE").Value, Byte()))
+    End Sub
+End Class
