@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Entity editors as the client opens them: frmShowEntity.SetItem hosts the entity's editor in
-''' ctlEdit; and a modal dialog that ends by hiding itself gives its owner back.
+''' ctlEdit and its toolbar's Luk closes it; and a modal dialog that ends by hiding itself gives its owner back.
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class EditorTests
@@ -15,19 +15,41 @@ Public Class EditorTests
         f = fixture
     End Sub
 
+    ''' <summary>A new building part in its window, as ShowEntityForm shows it.</summary>
+    Private Function OpenInItsWindow(ByVal part As IEntity) As Form
+        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
+        CallByName(form, "SetItem", CallType.Method, part)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
     <Fact>
     Public Sub BuildingPartOpensInItsEditor()
-        Dim part As IEntity = f.NewProject(0, "Editorprojekt").CreateRootEntity("ET_BUILDINGPART")
-        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
+        Dim form = OpenInItsWindow(f.NewProject(0, "Editorprojekt").CreateRootEntity("ET_BUILDINGPART"))
         Try
-            CallByName(form, "SetItem", CallType.Method, part)
-            form.Show()
-            Application.DoEvents()
             Assert.Single(form.Controls.Find("ctlEditBuildingPart", True))
             Assert.Equal("[Bygningsdel] - Bygningsdel (ny)", form.Text)
         Finally
             ' As the client closes it: the editor is taken off the form, then the form closes.
             CallByName(form, "FormHide", CallType.Method)
+        End Try
+    End Sub
+
+    ''' <summary>The entity's window closed by its toolbar's Luk, as the user presses it.</summary>
+    <Fact>
+    Public Sub ToolbarCloseClosesTheEntityWindow()
+        Dim part As IEntity = f.NewProject(0, "Lukprojekt").CreateRootEntity("ET_BUILDINGPART")
+        Dim form = OpenInItsWindow(part)
+        Try
+            ' Saved first, as with Gem, so closing asks nothing.
+            part.Save()
+            Dim toolbar As Object = form.Controls.Find("tlbMain", False)(0)
+            Dim strip As ToolStrip = toolbar.Controls.Find("tlbMain", False)(0)
+            toolbar.GetType().GetMethod("tlbMain_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(toolbar, New Object() {strip, New ToolStripItemClickedEventArgs(strip.Items("CLOSE"))})
+            Assert.False(form.Visible)
+        Finally
+            If Not form.IsDisposed Then CallByName(form, "FormHide", CallType.Method)
         End Try
     End Sub
 
