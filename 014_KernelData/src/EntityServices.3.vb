@@ -29,12 +29,17 @@ Partial Public Class EntityServices
                     While snWorkingSet = True
                         snWorkingSet = False
                         snSet = ExecuteSQL(cn, "SELECT LinkGUID FROM ChildLinks WHERE RootProjectGUID='" & strProjectGUID & "' AND RootEntityGUID='" & strEntityGUID & "'", True)
+                        ' The links are read first: the connection runs no other command while a reader is open.
+                        Dim colLinks As New Collection
                         Using snSet
                             While snSet.Read
-                                ExecuteSQL(cn, "DELETE FROM ChildLinks WHERE LinkGUID='" & snSet.Item("LinkGUID") & "' AND ProjectGUID='" & strProjectGUID & "'", False)
-                                snWorkingSet = True
+                                colLinks.Add(snSet.Item("LinkGUID"))
                             End While
                         End Using
+                        For Each vLinkGUID As Object In colLinks
+                            ExecuteSQL(cn, "DELETE FROM ChildLinks WHERE LinkGUID='" & vLinkGUID & "' AND ProjectGUID='" & strProjectGUID & "'", False)
+                            snWorkingSet = True
+                        Next
                     End While
 
                     snWorkingSet = True
@@ -42,12 +47,17 @@ Partial Public Class EntityServices
                         snWorkingSet = False
                         snSet1 = ExecuteSQL(cn, "SELECT LinkGUID FROM ChildLinks WHERE ChildProjectGUID='" & strProjectGUID & "' AND ChildEntityGUID='" & strEntityGUID & "'", True)
 
+                        ' The links are read first: the connection runs no other command while a reader is open.
+                        Dim colLinks As New Collection
                         Using snSet1
                             While snSet1.Read
-                                ExecuteSQL(cn, "DELETE FROM ChildLinks WHERE LinkGUID='" & snSet1.Item("LinkGUID") & "' AND ProjectGUID='" & strProjectGUID & "'", False)
-                                snWorkingSet = True
+                                colLinks.Add(snSet1.Item("LinkGUID"))
                             End While
                         End Using
+                        For Each vLinkGUID As Object In colLinks
+                            ExecuteSQL(cn, "DELETE FROM ChildLinks WHERE LinkGUID='" & vLinkGUID & "' AND ProjectGUID='" & strProjectGUID & "'", False)
+                            snWorkingSet = True
+                        Next
                     End While
 
                     strQuery = "DELETE FROM Entities WHERE ProjectGUID='" & strProjectGUID & "' AND EntityGUID='" & strEntityGUID & "'"

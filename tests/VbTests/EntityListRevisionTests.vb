@@ -42,6 +42,27 @@ Public Class EntityListRevisionTests
         Assert.Equal(1, VelvotroDatabase.Find(f.FindProject("el skraldespand"), "el kontakt").Count)
     End Sub
 
+    ''' <summary>Emptying the trash (a second delete) takes a building part and its links out of the database.</summary>
+    <Fact>
+    Public Sub el_SecondDeleteRemovesTheEntity()
+        Dim p As Project = f.NewProject(0, "el tøm")
+        Dim e As IEntity = p.CreateRootEntity("ET_BUILDINGPART")
+        e.EntityName = "el bygningsdel"
+        Assert.True(e.Save())
+        e.Delete()
+        e.Delete()
+        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", f.Name, , "velvotro", "velvotro", "MYSQL")
+            conn.Open()
+            Dim count As Data.Common.DbCommand = conn.CreateCommand()
+            count.CommandText = "SELECT COUNT(*) FROM ChildLinks WHERE RootEntityGUID=@guid"
+            Dim guid As Data.Common.DbParameter = count.CreateParameter()
+            guid.ParameterName = "@guid"
+            guid.Value = e.EntityGUID
+            count.Parameters.Add(guid)
+            Assert.Equal(0L, CLng(count.ExecuteScalar()))
+        End Using
+    End Sub
+
     ''' <summary>The building part's and the detail's "Drift og vedligehold" page adds chapters to the entity itself.</summary>
     <Fact>
     Public Sub el_BuildingPartsAndDetailsHoldChaptersOfTheirOwn()
