@@ -123,18 +123,21 @@ Partial  Friend Class ctlPicture
         End Set
     End Property
 
+    ''' <summary>
+    ''' A copy of a picture's bytes to store, as the thumbnail's setter stores them; Nothing for none.
+    ''' </summary>
+    Private Shared Function p_StoredBytes(ByVal Value As Object) As Byte()
+        If Value Is Nothing Or IsDBNull(Value) Then Return Nothing
+        Return CType(Value, Byte()).Clone
+    End Function
+
     Public Property PictureDWG() As Object
         Get
             ' Returns a copy, so callers cannot alter the stored bytes.
             PictureDWG = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PictureDWG)
         End Get
         Set(ByVal Value As Object)
-            ' Stored as the thumbnail's setter stores it.
-            If Value Is Nothing Or IsDBNull(Value) Then
-                m.PictureDWG = Nothing
-            Else
-                m.PictureDWG = CType(Value, Byte()).Clone
-            End If
+            m.PictureDWG = p_StoredBytes(Value)
         End Set
     End Property
 
@@ -143,12 +146,7 @@ Partial  Friend Class ctlPicture
             PicturePNGhRes = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PicturePNGhRes)
         End Get
         Set(ByVal Value As Object)
-            ' Stored as the thumbnail's setter stores it.
-            If Value Is Nothing Or IsDBNull(Value) Then
-                m.PicturePNGhRes = Nothing
-            Else
-                m.PicturePNGhRes = CType(Value, Byte()).Clone
-            End If
+            m.PicturePNGhRes = p_StoredBytes(Value)
         End Set
     End Property
 
@@ -157,12 +155,7 @@ Partial  Friend Class ctlPicture
             PicturePNGlRes = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PicturePNGlRes)
         End Get
         Set(ByVal Value As Object)
-            ' Stored as the thumbnail's setter stores it.
-            If Value Is Nothing Or IsDBNull(Value) Then
-                m.PicturePNGlRes = Nothing
-            Else
-                m.PicturePNGlRes = CType(Value, Byte()).Clone
-            End If
+            m.PicturePNGlRes = p_StoredBytes(Value)
         End Set
     End Property
 

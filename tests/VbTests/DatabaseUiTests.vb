@@ -32,6 +32,13 @@ Public Class DatabaseUiTests
         Return t
     End Function
 
+    ''' <summary>Answers frmConnect with the fixture's administrator.</summary>
+    Private Shared Sub LogOnAsAdmin(ByVal c As Form)
+        Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
+        Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
+        CType(Ctl(c, "btnOK"), Button).PerformClick()
+    End Sub
+
     <Fact>
     Public Sub ui_NewOnMyComputerOffersNewDatabases()
         Dim frm As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmNew"), True)
@@ -119,11 +126,7 @@ Public Class DatabaseUiTests
         Dim t As Timer = Nothing
         Try
             Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
-            t = Answer("frmConnect", Sub(c)
-                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
-                                         Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
-                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
-                                     End Sub)
+            t = Answer("frmConnect", AddressOf LogOnAsAdmin)
             main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.INTERNET_START_8)
             Assert.True(main._mnuDatabaseNew_0.Enabled)
             Dim tree As TreeView = Ctl(Ctl(main, "ctlFoldersControl"), "ctlTree_Renamed")
@@ -152,9 +155,7 @@ Public Class DatabaseUiTests
             t = Answer("frmConnect", Sub(c)
                                          logOns += 1
                                          If logOns > 1 Then CType(Ctl(c, "btnCancel"), Button).PerformClick() : Return
-                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
-                                         Ctl(c, "txtPassword").Text = VelvotroDatabase.Password
-                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
+                                         LogOnAsAdmin(c)
                                      End Sub)
             ' The popup (frmNewPopup.ShowPopup) asks the node for each of its functions.
             For i As Integer = 0 To 60
