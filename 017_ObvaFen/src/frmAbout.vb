@@ -12,4 +12,8 @@ Friend Class frmAbout
         End With
         picLogo.Image = My.Resources.ludoclogo
     End Sub
+
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        Me.Close()
+    End Sub
 End Class

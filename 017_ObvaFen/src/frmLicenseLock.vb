@@ -30,7 +30,7 @@ Friend Class frmLicenseLock
         Laas.Enabled = True
 
         If success Then
-            Me.Hide()
+            SetVisibilty(Me, False)
         Else
             MessageBox.Show(My.Resources.LicenseLockFailed)
         End If
@@ -38,13 +38,13 @@ Friend Class frmLicenseLock
     End Sub
 
     Private Sub Annuler_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Annuler.Click
-        Me.Hide()
+        SetVisibilty(Me, False)
     End Sub
 
     Private Sub LaasOp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LaasOp.Click
 
         If mBPasLicens.UnlockLicense() Then
-            Me.Hide()
+            SetVisibilty(Me, False)
         Else
             MessageBox.Show(My.Resources.LicenseUnLockFailed)
 

@@ -849,11 +849,11 @@ EH:
             End If
 
             ' refItem is ByRef, so the node returned by MACRO_GETITEM is also written back into
-            ' the caller's variable. When it is Nothing the action is dropped, and the Using block
-            ' still disposes the NodeTimer.
+            ' the caller's variable. When it is Nothing the action is dropped, but for back, forward
+            ' and help, which carry no item; the Using block still disposes the NodeTimer.
             refItem = MACRO_GETITEM(refItem)
 
-            If refItem Is Nothing Then Exit Sub
+            If refItem Is Nothing AndAlso dwAction <> enmVelvotroFunctions.BROWSE_BACK_18 AndAlso dwAction <> enmVelvotroFunctions.BROWSE_FORW_19 AndAlso dwAction <> enmVelvotroFunctions.HELP_SUPPORT_33 Then Exit Sub
 
             Select Case dwAction
                 Case enmVelvotroFunctions.GOTO_ITEM_47

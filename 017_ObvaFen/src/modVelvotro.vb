@@ -750,6 +750,8 @@ Module modVelvotro
 
                             Cursor.Current = System.Windows.Forms.Cursors.Default
 
+                        ElseIf TypeOf refItem Is Velvotro.IEntity Then
+                            ShowEntityForm(refItem)
                         End If
 
 
