@@ -98,11 +98,11 @@ Friend Class ctlEdit
 				Return GetType(ctlEditProject)
 			Case TypeOf refEntity Is Velvotro.BuildingPart, TypeOf refEntity Is Velvotro.Detail
 				Return GetType(ctlEditBuildingPart)
-			Case TypeOf refEntity Is Velvotro.Document
+			Case TypeOf refEntity Is Velvotro.Document, TypeOf refEntity Is Velvotro.Work
 				Return GetType(ctlEditDocumentInfo)
 			Case TypeOf refEntity Is Velvotro.FileObject
 				Return GetType(ctlEditFile)
-			Case TypeOf refEntity Is Velvotro.Work, TypeOf refEntity Is Velvotro.WorkDescr
+			Case TypeOf refEntity Is Velvotro.WorkDescr
 				Return GetType(ctlEditWorkDescr)
 			Case TypeOf refEntity Is Velvotro.TortalinDescription
 				Return GetType(ctlEditTortalinDescription)

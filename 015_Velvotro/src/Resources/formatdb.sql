@@ -443,6 +443,11 @@ INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUE
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_CREATEDDATE',46);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_CHANGEDBY',47);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_CHANGEDDATE',48);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_AUTOCADFILE',49);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_PNGLARGE',50);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_PNGSMALL',51);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_PNGTHUMB',52);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_DOCUMENT','PROP_COMMENT',53);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_NAME',49);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_DESCRIPTION',50);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_CREATEDBY',51);
@@ -450,6 +455,11 @@ INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUE
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_CHANGEDBY',53);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_CHANGEDDATE',54);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_ENTERPRISE',55);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_AUTOCADFILE',56);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_PNGLARGE',57);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_PNGSMALL',58);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_PNGTHUMB',59);
+INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_COMMENT',60);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_BUILDINGPART','PROP_NAME',56);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_BUILDINGPART','PROP_DESCRIPTION',57);
 INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_BUILDINGPART','PROP_CREATEDBY',58);
