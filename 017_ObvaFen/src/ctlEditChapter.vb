@@ -202,6 +202,10 @@ Friend Partial Class ctlEditChapter
 		UserControl_Terminate()
 	End Sub
 	
+	Public Sub DetachFromDeskTop()
+		mDesktop = Nothing
+	End Sub
+	
 	Private Sub SetLanguage()
 	End Sub
 	

@@ -94,6 +94,7 @@ Friend Class ctlEditDocument
 	Public Sub DetachFromDeskTop()
 
 		ctlChapterEdit.DetachFromDeskTop()
+		ctlEditChapter.DetachFromDeskTop()
 
 	End Sub
 

@@ -1,0 +1,50 @@
+Imports System.Windows.Forms
+Imports Velvotro
+Imports Xunit
+
+''' <summary>
+''' An entity's window as the client opens and closes it (frmShowEntity.SetItem, FormHide), and
+''' what its chapter editors leave behind or show.
+''' </summary>
+<Collection("VelvotroDatabase")>
+Public Class EntityWindowTests
+    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
+    Private ReadOnly f As VelvotroDatabase
+
+    Public Sub New(ByVal fixture As VelvotroDatabase)
+        f = fixture
+    End Sub
+
+    ''' <summary>A saved building part with one chapter of the given text.</summary>
+    Private Function SavedPart(ByVal projectName As String, ByVal chapterText As String) As IEntity
+        Dim part As IEntity = f.NewProject(0, projectName).CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = projectName & " del"
+        part.Children("RL_WORKDESCR").Item(1).ChildEntity.CreateChild("RL_CHAPTER").ChildEntity.Properties.Item("PROP_CHAPTERTEXT").Value = chapterText
+        Assert.True(part.Save())
+        Return part
+    End Function
+
+    Private Shared Function OpenInItsWindow(ByVal entity As IEntity) As Form
+        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
+        CallByName(form, "SetItem", CallType.Method, entity)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Closed windows leave no chapter editor on the desktop, so disconnecting the database
+    ''' afterwards runs to its end.
+    ''' </summary>
+    <Fact>
+    Public Sub DisconnectRunsToItsEndAfterEntityWindowsWereClosed()
+        For Each name As String In New String() {"ew luk 1", "ew luk 2"}
+            CallByName(OpenInItsWindow(SavedPart(name, "Kapiteltekst")), "FormHide", CallType.Method)
+        Next
+        Try
+            Assert.True(f.Database.Disconnect())
+        Finally
+            If Not f.Database.Connected Then f.Database.Connect(VelvotroDatabase.Admin, VelvotroDatabase.Password)
+        End Try
+    End Sub
+End Class
