@@ -25,9 +25,10 @@ Partial Friend Class ctlHtmlEditor
 
 
 	''' <summary>
-	''' This is Shared, so every editor instance reads and writes the same flag. It starts False.
+	''' This is Shared, so every editor instance reads and writes the same flag. It starts True, so
+	''' the first window of a run loads its texts as the later ones do.
 	''' </summary>
-	Private Shared mFocusChangeAllowed As Boolean
+	Private Shared mFocusChangeAllowed As Boolean = True
 
 	Private Sub tlbFormat_ButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _tlbFormat_Button2.Click, _tlbFormat_Button3.Click, _tlbFormat_Button4.Click, _tlbFormat_Button5.Click, _tlbFormat_Button6.Click, _tlbFormat_Button7.Click, _tlbFormat_Button8.Click, _tlbFormat_Button9.Click, _tlbFormat_Button10.Click, _tlbFormat_Button11.Click, _tlbFormat_Button12.Click, _tlbFormat_Button13.Click, _tlbFormat_Button14.Click, _tlbFormat_Button15.Click, _tblFormat_Button20.Click, _tlbFormat_Button17.Click, _tlbFormat_Button18.Click, _tlbFormat_Button19.Click, ToolStripBtnInsertTag.Click
 		If TypeOf eventSender Is ToolStripButton Then

@@ -47,4 +47,36 @@ Public Class EntityWindowTests
             If Not f.Database.Connected Then f.Database.Connect(VelvotroDatabase.Admin, VelvotroDatabase.Password)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The first entity window of a run shows its chapter's stored text: the client is started
+    ''' anew, as My.Application starts it, in an application domain of its own.
+    ''' </summary>
+    <Fact>
+    Public Sub FirstWindowOfARunShowsTheStoredChapterText()
+        SavedPart("ew første", "Gemt kapiteltekst")
+        ' The new run reads the registered database from the registry's files, as a restart does.
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Velvotro\Databases\" & f.Database.DatabaseGUID).Flush()
+        Dim run As AppDomain = AppDomain.CreateDomain("ew run", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            run.SetData("database", f.Database.DatabaseGUID)
+            run.DoCallBack(AddressOf OpenTheFirstWindow)
+            Assert.Equal("Gemt kapiteltekst", run.GetData("shown"))
+        Finally
+            AppDomain.Unload(run)
+        End Try
+    End Sub
+
+    ''' <summary>In the new run: logs on, opens the part and keeps the text its chapter pane shows.</summary>
+    Private Shared Sub OpenTheFirstWindow()
+        Using New ClientMain
+            Dim db As Database = Desktop.DefaultInstance.MyComputer.Databases(AppDomain.CurrentDomain.GetData("database"))
+            db.Connect(VelvotroDatabase.Admin, VelvotroDatabase.Password)
+            Dim p As Project = db.Projects.Cast(Of IEntity)().First(Function(e) e.EntityName = "ew første")
+            Dim form = OpenInItsWindow(VelvotroDatabase.Find(p, "ew første del").Item(1))
+            AppDomain.CurrentDomain.SetData("shown", ClientTests.AllControls(form).First(Function(c) c.GetType().Name = "TextControl" AndAlso c.Visible).Text)
+            CallByName(form, "FormHide", CallType.Method)
+            db.Disconnect()
+        End Using
+    End Sub
 End Class
