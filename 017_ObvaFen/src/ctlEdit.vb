@@ -81,7 +81,7 @@ Friend Class ctlEdit
 
 	Public Sub DetachFromDeskTop()
 		For Each refEditor As Object In mEditors.Values
-			If Not refEditor.GetType().GetMethod("DetachFromDeskTop") Is Nothing Then refEditor.DetachFromDeskTop()
+			If Not refEditor.GetType().GetMethod("DetachFromDeskTop", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.IgnoreCase) Is Nothing Then refEditor.DetachFromDeskTop()
 		Next
 	End Sub
 
