@@ -982,8 +982,11 @@ Public Class Entity
         Select Case dwActionCode
             Case Enums.enmVelvotroFunctions.lfSave
                 fOn = fWrite
-            Case Enums.enmVelvotroFunctions.lfOpen, Enums.enmVelvotroFunctions.lfProperties, Enums.enmVelvotroFunctions.lfPrint, Enums.enmVelvotroFunctions.lfShowPreview
+            Case Enums.enmVelvotroFunctions.lfOpen, Enums.enmVelvotroFunctions.lfProperties, Enums.enmVelvotroFunctions.lfPrint
                 fOn = True
+            Case Enums.enmVelvotroFunctions.lfShowPreview
+                ' As the toolbar's print (GUI.CanPrint): a project or a database is not printed.
+                fOn = Not TypeOf p_Top() Is Project AndAlso Not TypeOf p_Top() Is Database
             Case Enums.enmVelvotroFunctions.lfCopy
                 fOn = Not m.IsNew
             Case Enums.enmVelvotroFunctions.lfPaste

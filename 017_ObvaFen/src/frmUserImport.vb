@@ -168,7 +168,7 @@ Friend Class frmUserImport
 							.SubItems.Add(objUser.Fullname)
 							.SubItems.Add(objUser.SecurityLevelName)
 							' btnCopy_Click casts this Tag back to Velvotro.User.
-							.Tag = objUser.Key
+							.Tag = objUser
 						End With
 					Next 
 				End With
