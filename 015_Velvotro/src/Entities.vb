@@ -211,8 +211,9 @@ Public Class Entities
 
         ' Members are skipped once the collection has been released.
         If mCol Is Nothing Then Exit Sub
+        ' A member with unsaved changes (one open in its window) keeps them.
         For Each oEntity In Me
-            oEntity.Reset_Renamed()
+            If Not oEntity.IsDirty Then oEntity.Reset_Renamed()
         Next
     End Sub
     ''' <summary>

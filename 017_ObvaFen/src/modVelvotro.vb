@@ -776,6 +776,7 @@ Module modVelvotro
                         Else
                             refEntity.StatusType = refEntity.DataBase.RegistryNodes("STATUS_OK")
                         End If
+                        refEntity.Save()
 
                         ' The whole database node is redrawn so the changed status shows.
                         refEntity.Desktop.RedrawItem_Renamed(refEntity.DataBase, True, False, False, False, True, "")
