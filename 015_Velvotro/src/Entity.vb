@@ -286,6 +286,7 @@ Public Class Entity
     End Sub
 
     Friend Sub x_SetDirty(ByVal NewVal As Boolean, ByVal dtChanged As Date)
+        Dim fWasDirty As Boolean = IsDirty
         m.IsDirty = NewVal
         If dtChanged <> Date.MinValue Then m.ChangedDate = CStr(dtChanged)
         If NewVal And Not m.IsRoot Then
@@ -293,9 +294,16 @@ Public Class Entity
                 If Not refLink.RootEntity Is Nothing Then refLink.RootEntity.BaseEntity.x_SetLinksDirty()
             Next
         End If
+        ' A root that becomes dirty has its toolbars redrawn, so their Gem is enabled.
+        If NewVal And m.IsRoot And Not fWasDirty And x_EventsEnabled Then Desktop.RedrawItem_Renamed(p_Top(), False, False, False, True, False, "")
     End Sub
 
+    ''' <summary>
+    ''' A changed link or child makes the entity dirty, and through it the root it hangs under:
+    ''' a chapter of a work description makes the building part (or detail) dirty.
+    ''' </summary>
     Friend Sub x_SetLinksDirty()
+        x_SetDirty(True, Date.MinValue)
         m.LinksDirty = True
     End Sub
 
