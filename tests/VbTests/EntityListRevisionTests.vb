@@ -3,9 +3,10 @@ Imports Xunit
 Imports Velvotro
 
 ''' <summary>
-''' What a user meets around an entity's trash, chapters and revisions: undelete is stored,
-''' building parts and details hold chapters of their own, a revision stays off the project's
-''' lists, and a chapter's marks belong to the entity whose window registers them.
+''' What a user meets around an entity's trash, status, chapters and revisions: undelete and the
+''' list's status mark are stored, building parts and details hold chapters of their own, a
+''' revision stays off the project's lists, and a chapter's marks belong to the entity whose
+''' window registers them.
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class EntityListRevisionTests
@@ -95,5 +96,17 @@ Public Class EntityListRevisionTests
         Dim doc As IEntity = p.CreateRootEntity("ET_DOCUMENT")
         Dim subChapter As Link = CType(doc.CreateChild("RL_DOCCHAPTER"), IEntity).CreateChild("RL_DOCCHAPTER")
         Assert.Same(doc, subChapter.ChildEntity.BaseEntity.GetParent)
+    End Sub
+
+    ''' <summary>Markér som færdigbehandlet is stored at once.</summary>
+    <Fact>
+    Public Sub el_StatusMarkFromTheListPopupIsStored()
+        Dim p As Project = f.NewProject(0, "ue status")
+        Dim e As IEntity = p.CreateRootEntity("ET_ROOM")
+        e.EntityName = "ue rum"
+        Assert.True(e.Save())
+        Client.GetType("ObvaFen.modVelvotro").GetMethod("GlobalAction").Invoke(Nothing, New Object() {e, CInt(Velvotro.Enums.enmVelvotroFunctions.LFID_STATUS)})
+        f.Reconnect()
+        Assert.Equal("STATUS_OK", VelvotroDatabase.Find(f.FindProject("ue status"), "ue rum").Item(1).StatusType.Key)
     End Sub
 End Class

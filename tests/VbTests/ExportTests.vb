@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 Imports Xunit
 Imports Velvotro
 
@@ -98,8 +97,7 @@ Public Class ExportTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        VelvotroDatabase.Drop(mName)
-        If mDatabase IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & mDatabase.DatabaseGUID, False)
+        VelvotroDatabase.Drop(mName, mDatabase)
         If Directory.Exists(mFolder) Then Directory.Delete(mFolder, True)
     End Sub
 End Class

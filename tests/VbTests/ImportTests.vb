@@ -138,7 +138,6 @@ Public Class ImportTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(mFile)
-        VelvotroDatabase.Drop(mName)
-        If mDatabase IsNot Nothing Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & mDatabase.DatabaseGUID, False)
+        VelvotroDatabase.Drop(mName, mDatabase)
     End Sub
 End Class

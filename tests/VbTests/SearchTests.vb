@@ -5,7 +5,6 @@ Imports System.IO
 Imports System.Linq
 Imports System.Threading
 Imports Indexing
-Imports Microsoft.Win32
 Imports Velvotro
 Imports VelvotroIndexer
 Imports Xunit
@@ -107,9 +106,8 @@ Public Class SearchTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        VelvotroDatabase.Drop(mName)
+        VelvotroDatabase.Drop(mName, mDatabase)
         If mDatabase IsNot Nothing Then
-            Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & mDatabase.DatabaseGUID, False)
             If Directory.Exists(QueueFolder()) Then Directory.Delete(QueueFolder(), True)
         End If
         If Directory.Exists(mIndexPath) Then Directory.Delete(mIndexPath, True)

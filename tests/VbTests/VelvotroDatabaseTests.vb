@@ -60,15 +60,15 @@ Public Class VelvotroDatabase
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Drop(Name)
-        Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & Database.DatabaseGUID, False)
+        Drop(Name, Database)
     End Sub
 
-    Public Shared Sub Drop(ByVal databaseName As String)
+    Public Shared Sub Drop(ByVal databaseName As String, Optional ByVal registered As Database = Nothing)
         Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", "", , "velvotro", "velvotro", "MYSQL")
             conn.Open()
             modVelvotroMACROS.MACRO_EXECUTESQL(conn, "DROP DATABASE IF EXISTS " & databaseName)
         End Using
+        If registered IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\Velvotro\Databases\" & registered.DatabaseGUID, False)
     End Sub
 End Class
 
