@@ -190,6 +190,10 @@ Friend Class ctlEditDocumentInfo
 
     End Sub
 
+    Public Sub DetachFromDeskTop()
+        Me.ctlEditDocument.DetachFromDeskTop()
+    End Sub
+
     Private Sub SetTabProperties(ByVal Newtab As Integer)
         ''' # 设置页面内容
         If mIsInitializing Then Return

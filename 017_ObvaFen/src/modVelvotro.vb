@@ -808,6 +808,8 @@ Module modVelvotro
                         ' The same node is passed as item and root, so ChangeStatusBranch toggles
                         ' this entity and pushes the new status to its whole subtree.
                         ChangeStatusBranch(refItem, refItem)
+                        refEntity.Save()
+                        refEntity.Desktop.RedrawItem_Renamed(refEntity.DataBase, True, False, False, False, True, "")
 
                     Case Velvotro.Enums.enmVelvotroFunctions.LFID_SHOWREVISIONS
                         Dim refEntity As Velvotro.IEntity = refItem
@@ -969,6 +971,8 @@ Module modVelvotro
             For lngLoop = 1 To refItem.SubNodes("").Count
                 ChangeStatusBranch(refItem.SubNodes("").Item(lngLoop), , refRootStatus)
             Next lngLoop
+            ' A work description holds its chapters as links of its own; they copy the status too.
+            If TypeOf refItem Is Velvotro.Link AndAlso TypeOf CType(refItem, Velvotro.Link).ChildEntity Is Velvotro.WorkDescr Then ChangeStatusBranch(CType(refItem, Velvotro.Link).ChildEntity, , refRootStatus)
         End If
 
     End Sub
