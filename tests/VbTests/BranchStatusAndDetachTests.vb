@@ -45,7 +45,7 @@ Public Class BranchStatusAndDetachTests
     End Sub
 
     ''' <summary>
-    ''' A saved document with a chapter and a saved work, each opened in its window and closed:
+    ''' A saved document and a saved work, each with a chapter and opened in its window and closed:
     ''' disconnecting the database afterwards runs to its end.
     ''' </summary>
     <Fact>
@@ -54,7 +54,7 @@ Public Class BranchStatusAndDetachTests
         For Each type As String In New String() {"ET_DOCUMENT", "ET_WORK"}
             Dim entity As IEntity = p.CreateRootEntity(type)
             entity.EntityName = "bs " & type
-            If type = "ET_DOCUMENT" Then entity.CreateChild("RL_DOCCHAPTER")
+            entity.CreateChild("RL_DOCCHAPTER")
             Assert.True(entity.Save())
             Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
             CallByName(form, "SetItem", CallType.Method, entity)

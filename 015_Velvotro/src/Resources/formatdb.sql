@@ -240,6 +240,7 @@ INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDe
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('DESC_ORGMAP','DK','Organisationsdiagram',NULL,'Opretter en illustration i dokumentet som viser projektets organitationsdiagram');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('DESC_BUILDINGPART','REG_DESCRIPTIONS',NULL,NULL,0,0,NULL,122);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('DESC_BUILDINGPART','DK','Bygningsdelsbeskrivelser',NULL,'Opretter bygningsdelsbeskrivelser i arbejdsdokumenter, som tilhører samme arbejde');
+INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('DESC_BP_LIST','DK','Bygningsdelsliste',NULL,'');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('DESC_ROOM','REG_DESCRIPTIONS',NULL,NULL,0,0,NULL,123);
 INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText, NodeShortText, NodeDescription) VALUES ('DESC_ROOM','DK','Rumbeskrivelser',NULL,'Opretter rumbeskrivelser af alle rum i projektet');
 INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('DESC_PRODUCTINFO','REG_DESCRIPTIONS',NULL,NULL,0,0,NULL,124);
