@@ -432,6 +432,8 @@ Partial Friend Class ctlHtmlEditor
 		If mForceUpdate Or Not mFocusChangeAllowed Then Exit Sub
 
 		mUpdateNeeded = True
+		' A pane that has the focus already gets no GotFocus from Focus, so it is reloaded here.
+		If textControls(ActiveTextControlId).TextControl1.Focused Then TXTextControl_FocusGained(textControls(ActiveTextControlId).TextControl1, EventArgs.Empty)
 		textControls(ActiveTextControlId).TextControl1.Focus()
 		mUpdateNeeded = False
 	End Sub
