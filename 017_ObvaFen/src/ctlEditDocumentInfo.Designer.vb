@@ -29,6 +29,8 @@ Partial Class ctlEditDocumentInfo
         Me.lblGodkendt = New System.Windows.Forms.Label()
         Me.lblKontrolleret = New System.Windows.Forms.Label()
         Me.lblUdarbejdet = New System.Windows.Forms.Label()
+        Me.lblEnterprise = New System.Windows.Forms.Label()
+        Me.cmbEnterprise = New ObvaFen.ctlCombo()
         Me.Line4 = New System.Windows.Forms.Label()
         Me.Shape1 = New System.Windows.Forms.Label()
         Me.Line1 = New System.Windows.Forms.Label()
@@ -73,6 +75,8 @@ Partial Class ctlEditDocumentInfo
         Me.TabPage1.Controls.Add(Me.lblGodkendt)
         Me.TabPage1.Controls.Add(Me.lblKontrolleret)
         Me.TabPage1.Controls.Add(Me.lblUdarbejdet)
+        Me.TabPage1.Controls.Add(Me.lblEnterprise)
+        Me.TabPage1.Controls.Add(Me.cmbEnterprise)
         Me.TabPage1.Controls.Add(Me.Line4)
         Me.TabPage1.Controls.Add(Me.Line1)
         Me.TabPage1.Controls.Add(Me.ctlPicture1)
@@ -161,6 +165,27 @@ Partial Class ctlEditDocumentInfo
         Me.lblUdarbejdet.Size = New System.Drawing.Size(59, 14)
         Me.lblUdarbejdet.TabIndex = 22
         Me.lblUdarbejdet.Text = "Udarbejdet"
+        '
+        'lblEnterprise
+        '
+        Me.lblEnterprise.AutoSize = True
+        Me.lblEnterprise.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblEnterprise.Location = New System.Drawing.Point(12, 469)
+        Me.lblEnterprise.Name = "lblEnterprise"
+        Me.lblEnterprise.Size = New System.Drawing.Size(56, 14)
+        Me.lblEnterprise.TabIndex = 28
+        Me.lblEnterprise.Text = "Entreprise"
+        Me.lblEnterprise.Visible = False
+        '
+        'cmbEnterprise
+        '
+        Me.cmbEnterprise.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmbEnterprise.Location = New System.Drawing.Point(94, 466)
+        Me.cmbEnterprise.Name = "cmbEnterprise"
+        Me.cmbEnterprise.SelectedItem = Nothing
+        Me.cmbEnterprise.Size = New System.Drawing.Size(170, 20)
+        Me.cmbEnterprise.TabIndex = 29
+        Me.cmbEnterprise.Visible = False
         '
         'Line4
         '
@@ -470,4 +495,6 @@ Partial Class ctlEditDocumentInfo
     Friend WithEvents lblGodkendt As System.Windows.Forms.Label
     Friend WithEvents lblKontrolleret As System.Windows.Forms.Label
     Friend WithEvents lblUdarbejdet As System.Windows.Forms.Label
+    Friend WithEvents lblEnterprise As System.Windows.Forms.Label
+    Friend WithEvents cmbEnterprise As ObvaFen.ctlCombo
 End Class

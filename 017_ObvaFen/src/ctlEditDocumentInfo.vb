@@ -135,6 +135,10 @@ Friend Class ctlEditDocumentInfo
         If Not mInit Then mEntity.Properties.Item("PROP_EXTRAB").Value = Me.txtExtra2.Text
     End Sub
 
+    Private Sub cmbEnterprise_ItemSelected(ByVal Sender As System.Object, ByVal e As ObvaFen.ctlCombo.ItemSelectedEventArgs) Handles cmbEnterprise.ItemSelected
+        If Not mInit Then mEntity.Properties.Item("PROP_ENTERPRISE").Value = e.refItem
+    End Sub
+
     Private Sub tabMain_Switch(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TabMain.SelectedIndexChanged
         ''' # 标签页变化
         SetTabProperties(Me.TabMain.SelectedIndex)
@@ -263,6 +267,15 @@ Friend Class ctlEditDocumentInfo
                     Me.tbKontroleret.Enabled = Me.ControlEnabled
                 Else
                     Me.tbKontroleret.Text = ""
+                End If
+
+                ' The blank first entry stands for no enterprise, so opening a work without one
+                ' stores none, and the work stays out of the project's enterprises.
+                Me.lblEnterprise.Visible = Me.mEntity.Properties.Contains("PROP_ENTERPRISE")
+                Me.cmbEnterprise.Visible = Me.mEntity.Properties.Contains("PROP_ENTERPRISE")
+                If Me.mEntity.Properties.Contains("PROP_ENTERPRISE") Then
+                    Me.cmbEnterprise.SetRootItem(Me.mEntity.DataBase.RegistryNodes("REG_ENTERPRISETYPES").SortedNode, Me.mEntity.Properties.Item("PROP_ENTERPRISE").Value, True)
+                    Me.cmbEnterprise.Enabled = Me.ControlEnabled
                 End If
 
                 If Me.ControlEnabled Then
