@@ -4,7 +4,8 @@ Imports Velvotro
 
 ''' <summary>
 ''' Edits of a saved entity in its window reach the database: a chapter's text makes the building
-''' part dirty, so its Gem stores it, and a change of the entity enables Gem in the window's toolbar.
+''' part dirty, so its Gem stores it, each chapter keeps only its own text, a change of the entity
+''' enables Gem in the window's toolbar, and a work's enterprise picked in its window is stored.
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class ChapterSaveTests
@@ -35,6 +36,20 @@ Public Class ChapterSaveTests
         toolbar.GetType().GetMethod("tlbMain_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(toolbar, New Object() {GemButton(form).Owner, New ToolStripItemClickedEventArgs(GemButton(form))})
     End Sub
 
+    ''' <summary>The stored chapter text of an entity.</summary>
+    Private Function StoredText(ByVal entityGuid As String) As String
+        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", f.Name, , "velvotro", "velvotro", "MYSQL")
+            conn.Open()
+            Dim read As Data.Common.DbCommand = conn.CreateCommand()
+            read.CommandText = "SELECT ValueTextBlob FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_CHAPTERTEXT'"
+            Dim guid As Data.Common.DbParameter = read.CreateParameter()
+            guid.ParameterName = "@guid"
+            guid.Value = entityGuid
+            read.Parameters.Add(guid)
+            Return CStr(read.ExecuteScalar())
+        End Using
+    End Function
+
     ''' <summary>
     ''' A building part named and saved in its window: text typed in a chapter of its work
     ''' description makes the part dirty, and its Gem stores the text.
@@ -60,16 +75,7 @@ Public Class ChapterSaveTests
             CallByName(form, "FormHide", CallType.Method)
             app.Dispose()
         End Try
-        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", f.Name, , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            Dim read As Data.Common.DbCommand = conn.CreateCommand()
-            read.CommandText = "SELECT ValueTextBlob FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_CHAPTERTEXT'"
-            Dim guid As Data.Common.DbParameter = read.CreateParameter()
-            guid.ParameterName = "@guid"
-            guid.Value = chapter.ChildEntity.EntityGUID
-            read.Parameters.Add(guid)
-            Assert.Contains("cs kapiteltekst", CStr(read.ExecuteScalar()))
-        End Using
+        Assert.Contains("cs kapiteltekst", StoredText(chapter.ChildEntity.EntityGUID))
     End Sub
 
     ''' <summary>A saved entity renamed in its window's name box: Gem is enabled at once.</summary>
@@ -86,5 +92,72 @@ Public Class ChapterSaveTests
         Finally
             CallByName(form, "FormHide", CallType.Method)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Text typed in chapter 1, then a new chapter made with the toolbar while the pane keeps the
+    ''' focus and text typed in it: Gem stores each chapter with only its own text.
+    ''' </summary>
+    <Fact>
+    Public Sub cs_NewChapterPaneHoldsOnlyItsOwnText()
+        Dim part As IEntity = f.NewProject(0, "nc kapitler").CreateRootEntity("ET_BUILDINGPART")
+        Dim workDescr As IEntity = part.Children("RL_WORKDESCR").Item(1).ChildEntity
+        Dim first As Link = workDescr.CreateChild("RL_CHAPTER")
+        Dim form = OpenInItsWindow(part)
+        ' The main window comes after the part's window, whose chapter tree hears the part's desktop.
+        Dim app As New ClientMain
+        Dim second As Link = Nothing
+        Try
+            form.Controls.Find("ctlEntityName", True)(0).Text = "nc bygningsdel"
+            PressGem(form)
+            Dim text = CType(ClientTests.AllControls(form).First(Function(c) c.Name = "Projektspecifik beskrivelse;" & first.Key AndAlso c.Visible), TextBoxBase)
+            form.Activate()
+            Assert.True(text.Focus())
+            Application.DoEvents()
+            text.SelectedText = "nc tekst et"
+            Dim chapters = CType(form.Controls.Find("tlbChapters", True)(0), ToolStrip)
+            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chapters, New Object() {New ToolStripItemClickedEventArgs(chapters.Items("NEWCHAPTER"))})
+            Application.DoEvents()
+            For Each l As Link In workDescr.Children("RL_CHAPTER")
+                If l.Key <> first.Key Then second = l
+            Next
+            text = CType(ClientTests.AllControls(form).First(Function(c) c.Name = "Projektspecifik beskrivelse;" & second.Key AndAlso c.Visible), TextBoxBase)
+            text.SelectedText = "nc tekst to"
+            PressGem(form)
+        Finally
+            CallByName(form, "FormHide", CallType.Method)
+            app.Dispose()
+        End Try
+        Assert.Contains("nc tekst et", StoredText(first.ChildEntity.EntityGUID))
+        Assert.DoesNotContain("nc tekst to", StoredText(first.ChildEntity.EntityGUID))
+        Assert.Contains("nc tekst to", StoredText(second.ChildEntity.EntityGUID))
+        Assert.DoesNotContain("nc tekst et", StoredText(second.ChildEntity.EntityGUID))
+    End Sub
+
+    ''' <summary>
+    ''' A new work named in its window, its enterprise picked in the combo of its first tab, then
+    ''' Gem as the window's toolbar raises it.
+    ''' </summary>
+    <Fact>
+    Public Sub cs_EnterprisePickedInAWorksWindowListsTheWorkUnderIt()
+        Dim enterprise As RegistryNode = CType(f.Database.RegistryNodes("REG_ENTERPRISETYPES").ChildNodes.Item(1), RegistryNode)
+        Dim work As IEntity = f.NewProject(0, "we entrepriser").CreateRootEntity("ET_WORK")
+        Dim app As New ClientMain
+        Dim form = OpenInItsWindow(work)
+        Try
+            form.Controls.Find("ctlEntityName", True)(0).Text = "we arbejde"
+            CType(form.Controls.Find("TabMain", True)(0), TabControl).SelectedIndex = 0
+            Dim combo As Control = form.Controls.Find("cmbEnterprise", True)(0)
+            Assert.True(combo.Visible)
+            CallByName(combo, "SelectedItem", CallType.Let, enterprise)
+            PressGem(form)
+        Finally
+            CallByName(form, "FormHide", CallType.Method)
+            app.Dispose()
+        End Try
+        f.Reconnect()
+        Dim listed As NodeLib.INode = f.FindProject("we entrepriser").EnterprisesAndWorksAndTenderlists().Item(1)
+        Assert.Equal(enterprise.Key, listed.Key)
+        Assert.Equal("we arbejde", CType(listed.SubNodes("").Item(1), IEntity).EntityName)
     End Sub
 End Class

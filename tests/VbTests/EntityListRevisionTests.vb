@@ -4,7 +4,7 @@ Imports Velvotro
 
 ''' <summary>
 ''' What a user meets around an entity's trash, status, chapters and revisions: undelete and the
-''' list's status mark are stored, building parts and details hold chapters of their own, a
+''' list's status marks are stored, building parts and details hold chapters of their own, a
 ''' revision stays off the project's lists, and a chapter's marks belong to the entity whose
 ''' window registers them.
 ''' </summary>
@@ -108,5 +108,22 @@ Public Class EntityListRevisionTests
         Client.GetType("ObvaFen.modVelvotro").GetMethod("GlobalAction").Invoke(Nothing, New Object() {e, CInt(Velvotro.Enums.enmVelvotroFunctions.LFID_STATUS)})
         f.Reconnect()
         Assert.Equal("STATUS_OK", VelvotroDatabase.Find(f.FindProject("ue status"), "ue rum").Item(1).StatusType.Key)
+    End Sub
+
+    ''' <summary>
+    ''' Markér som færdigbehandlet, samt underpunkter is stored at once for the building part and
+    ''' the chapter of its work description.
+    ''' </summary>
+    <Fact>
+    Public Sub el_BranchStatusMarkFromTheListPopupIsStored()
+        Dim part As IEntity = f.NewProject(0, "el gren").CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "el del"
+        part.Children("RL_WORKDESCR").Item(1).ChildEntity.CreateChild("RL_CHAPTER")
+        Assert.True(part.Save())
+        Client.GetType("ObvaFen.modVelvotro").GetMethod("GlobalAction").Invoke(Nothing, New Object() {part, CInt(Velvotro.Enums.enmVelvotroFunctions.LFID_BRANCHSTATUS)})
+        f.Reconnect()
+        part = VelvotroDatabase.Find(f.FindProject("el gren"), "el del").Item(1)
+        Assert.Equal("STATUS_OK", part.StatusType.Key)
+        Assert.Equal("STATUS_OK", part.Children("RL_WORKDESCR").Item(1).ChildEntity.Children("RL_CHAPTER").Item(1).ChildEntity.StatusType.Key)
     End Sub
 End Class

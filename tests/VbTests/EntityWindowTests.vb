@@ -41,6 +41,14 @@ Public Class EntityWindowTests
         For Each name As String In New String() {"ew luk 1", "ew luk 2"}
             CallByName(OpenInItsWindow(SavedPart(name, "Kapiteltekst")), "FormHide", CallType.Method)
         Next
+        ' A document's and a work's chapters are edited in the document editor's second tab.
+        For Each type As String In New String() {"ET_DOCUMENT", "ET_WORK"}
+            Dim entity As IEntity = f.NewProject(0, "ew luk " & type).CreateRootEntity(type)
+            entity.EntityName = "ew " & type
+            entity.CreateChild("RL_DOCCHAPTER")
+            Assert.True(entity.Save())
+            CallByName(OpenInItsWindow(entity), "FormHide", CallType.Method)
+        Next
         Try
             Assert.True(f.Database.Disconnect())
         Finally
