@@ -124,9 +124,12 @@ Partial  Friend Class ctlPicture
     End Property
 
     ''' <summary>
-    ''' A copy of a picture's bytes to store, as the thumbnail's setter stores them; Nothing for none.
+    ''' A copy of a picture's bytes to store, so later changes to the caller's array do not reach
+    ''' the control; Nothing for none.
     ''' </summary>
     Private Shared Function p_StoredBytes(ByVal Value As Object) As Byte()
+        ' Or evaluates both sides, and IsDBNull(Nothing) is False, so Nothing is handled by the
+        ' first test.
         If Value Is Nothing Or IsDBNull(Value) Then Return Nothing
         Return CType(Value, Byte()).Clone
     End Function
@@ -164,14 +167,7 @@ Partial  Friend Class ctlPicture
             PicturePNGthumb = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(m.PicturePNGthumb)
         End Get
         Set(ByVal Value As Object)
-            ' Or evaluates both sides, and IsDBNull(Nothing) is False, so Nothing is handled by
-            ' the first test.
-            If Value Is Nothing Or IsDBNull(Value) Then
-                m.PicturePNGthumb = Nothing
-            Else
-                ' Stores a copy, so later changes to the caller's array do not reach the control.
-                m.PicturePNGthumb = CType(Value, Byte()).Clone
-            End If
+            m.PicturePNGthumb = p_StoredBytes(Value)
             Show()
         End Set
     End Property
