@@ -9,21 +9,11 @@ Imports Velvotro
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class ChapterSaveTests
-    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
     Private ReadOnly f As VelvotroDatabase
 
     Public Sub New(ByVal fixture As VelvotroDatabase)
         f = fixture
     End Sub
-
-    ''' <summary>The entity in its window, as ShowEntityForm shows it.</summary>
-    Private Function OpenInItsWindow(ByVal entity As IEntity) As Form
-        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
-        CallByName(form, "SetItem", CallType.Method, entity)
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
 
     ''' <summary>The window's Gem in its toolbar.</summary>
     Private Shared Function GemButton(ByVal form As Form) As ToolStripItem
@@ -38,16 +28,7 @@ Public Class ChapterSaveTests
 
     ''' <summary>The stored chapter text of an entity.</summary>
     Private Function StoredText(ByVal entityGuid As String) As String
-        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", f.Name, , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            Dim read As Data.Common.DbCommand = conn.CreateCommand()
-            read.CommandText = "SELECT ValueTextBlob FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_CHAPTERTEXT'"
-            Dim guid As Data.Common.DbParameter = read.CreateParameter()
-            guid.ParameterName = "@guid"
-            guid.Value = entityGuid
-            read.Parameters.Add(guid)
-            Return CStr(read.ExecuteScalar())
-        End Using
+        Return CStr(f.ReadForEntity("SELECT ValueTextBlob FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_CHAPTERTEXT'", entityGuid))
     End Function
 
     ''' <summary>
@@ -59,7 +40,7 @@ Public Class ChapterSaveTests
         Dim part As IEntity = f.NewProject(0, "cs kapitler").CreateRootEntity("ET_BUILDINGPART")
         Dim chapter As Link = part.Children("RL_WORKDESCR").Item(1).ChildEntity.CreateChild("RL_CHAPTER")
         Dim app As New ClientMain
-        Dim form = OpenInItsWindow(part)
+        Dim form = ClientTests.OpenInItsWindow(part)
         Try
             form.Controls.Find("ctlEntityName", True)(0).Text = "cs bygningsdel"
             PressGem(form)
@@ -84,7 +65,7 @@ Public Class ChapterSaveTests
         Dim room As IEntity = f.NewProject(0, "cs navn").CreateRootEntity("ET_ROOM")
         room.EntityName = "cs rum"
         Assert.True(room.Save())
-        Dim form = OpenInItsWindow(room)
+        Dim form = ClientTests.OpenInItsWindow(room)
         Try
             Assert.False(GemButton(form).Enabled)
             form.Controls.Find("ctlEntityName", True)(0).Text = "cs rum omdøbt"
@@ -103,7 +84,7 @@ Public Class ChapterSaveTests
         Dim part As IEntity = f.NewProject(0, "nc kapitler").CreateRootEntity("ET_BUILDINGPART")
         Dim workDescr As IEntity = part.Children("RL_WORKDESCR").Item(1).ChildEntity
         Dim first As Link = workDescr.CreateChild("RL_CHAPTER")
-        Dim form = OpenInItsWindow(part)
+        Dim form = ClientTests.OpenInItsWindow(part)
         ' The main window comes after the part's window, whose chapter tree hears the part's desktop.
         Dim app As New ClientMain
         Dim second As Link = Nothing
@@ -143,7 +124,7 @@ Public Class ChapterSaveTests
         Dim enterprise As RegistryNode = CType(f.Database.RegistryNodes("REG_ENTERPRISETYPES").ChildNodes.Item(1), RegistryNode)
         Dim work As IEntity = f.NewProject(0, "we entrepriser").CreateRootEntity("ET_WORK")
         Dim app As New ClientMain
-        Dim form = OpenInItsWindow(work)
+        Dim form = ClientTests.OpenInItsWindow(work)
         Try
             form.Controls.Find("ctlEntityName", True)(0).Text = "we arbejde"
             CType(form.Controls.Find("TabMain", True)(0), TabControl).SelectedIndex = 0

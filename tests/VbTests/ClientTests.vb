@@ -16,6 +16,15 @@ Public Class ClientTests
         Return found
     End Function
 
+    ''' <summary>The entity in its window, as ShowEntityForm shows it.</summary>
+    Friend Shared Function OpenInItsWindow(ByVal entity As Velvotro.IEntity) As Form
+        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
+        CallByName(form, "SetItem", CallType.Method, entity)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
     <Fact>
     Public Sub MainFormShowsMyComputerInTheDesktopTree()
         Using app As New ClientMain

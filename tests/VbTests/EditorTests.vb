@@ -15,18 +15,9 @@ Public Class EditorTests
         f = fixture
     End Sub
 
-    ''' <summary>A new building part in its window, as ShowEntityForm shows it.</summary>
-    Private Function OpenInItsWindow(ByVal part As IEntity) As Form
-        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
-        CallByName(form, "SetItem", CallType.Method, part)
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     <Fact>
     Public Sub BuildingPartOpensInItsEditor()
-        Dim form = OpenInItsWindow(f.NewProject(0, "Editorprojekt").CreateRootEntity("ET_BUILDINGPART"))
+        Dim form = ClientTests.OpenInItsWindow(f.NewProject(0, "Editorprojekt").CreateRootEntity("ET_BUILDINGPART"))
         Try
             Assert.Single(form.Controls.Find("ctlEditBuildingPart", True))
             Assert.Equal("[Bygningsdel] - Bygningsdel (ny)", form.Text)
@@ -40,7 +31,7 @@ Public Class EditorTests
     <Fact>
     Public Sub ToolbarCloseClosesTheEntityWindow()
         Dim part As IEntity = f.NewProject(0, "Lukprojekt").CreateRootEntity("ET_BUILDINGPART")
-        Dim form = OpenInItsWindow(part)
+        Dim form = ClientTests.OpenInItsWindow(part)
         Try
             ' Saved first, as with Gem, so closing asks nothing.
             part.Save()

@@ -15,15 +15,6 @@ Public Class EditorTypeTests
         f = fixture
     End Sub
 
-    ''' <summary>A new entity in its window, as ShowEntityForm shows it.</summary>
-    Private Function OpenInItsWindow(ByVal item As IEntity) As Form
-        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
-        CallByName(form, "SetItem", CallType.Method, item)
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     ''' <summary>The name typed in the window's header, then Gem as the toolbar hands it on.</summary>
     Private Shared Sub NameAndSave(ByVal form As Form, ByVal item As IEntity, ByVal name As String)
         form.Controls.Find("ctlEntityName", True)(0).Text = name
@@ -57,7 +48,7 @@ Public Class EditorTypeTests
     Public Sub NewWorkOpensInItsEditorAndIsSavedWithItsName()
         Dim p As Project = f.NewProject(0, "et arbejder")
         Dim work As IEntity = p.CreateRootEntity("ET_WORK")
-        Dim form = OpenInItsWindow(work)
+        Dim form = ClientTests.OpenInItsWindow(work)
         Try
             Assert.Single(form.Controls.Find("ctlEditDocumentInfo", True))
             NameAndSave(form, work, "et arbejde")
@@ -75,7 +66,7 @@ Public Class EditorTypeTests
         End Using
         Dim p As Project = f.NewProject(0, "et dokumenter")
         Dim doc As IEntity = p.CreateRootEntity("ET_DOCUMENT")
-        Dim form = OpenInItsWindow(doc)
+        Dim form = ClientTests.OpenInItsWindow(doc)
         Try
             Dim editor As Control = form.Controls.Find("ctlEditDocumentInfo", True)(0)
             CType(editor.Controls.Find("TabMain", True)(0), TabControl).SelectedIndex = 0

@@ -52,16 +52,7 @@ Public Class EntityListRevisionTests
         Assert.True(e.Save())
         e.Delete()
         e.Delete()
-        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", f.Name, , "velvotro", "velvotro", "MYSQL")
-            conn.Open()
-            Dim count As Data.Common.DbCommand = conn.CreateCommand()
-            count.CommandText = "SELECT COUNT(*) FROM ChildLinks WHERE RootEntityGUID=@guid"
-            Dim guid As Data.Common.DbParameter = count.CreateParameter()
-            guid.ParameterName = "@guid"
-            guid.Value = e.EntityGUID
-            count.Parameters.Add(guid)
-            Assert.Equal(0L, CLng(count.ExecuteScalar()))
-        End Using
+        Assert.Equal(0L, CLng(f.ReadForEntity("SELECT COUNT(*) FROM ChildLinks WHERE RootEntityGUID=@guid", e.EntityGUID)))
     End Sub
 
     ''' <summary>The building part's and the detail's "Drift og vedligehold" page adds chapters to the entity itself.</summary>

@@ -8,7 +8,6 @@ Imports Xunit
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class EntityWindowTests
-    Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
     Private ReadOnly f As VelvotroDatabase
 
     Public Sub New(ByVal fixture As VelvotroDatabase)
@@ -24,14 +23,6 @@ Public Class EntityWindowTests
         Return part
     End Function
 
-    Private Shared Function OpenInItsWindow(ByVal entity As IEntity) As Form
-        Dim form = CType(Activator.CreateInstance(Client.GetType("ObvaFen.frmShowEntity"), True), Form)
-        CallByName(form, "SetItem", CallType.Method, entity)
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     ''' <summary>
     ''' Closed windows leave no chapter editor on the desktop, so disconnecting the database
     ''' afterwards runs to its end.
@@ -39,7 +30,7 @@ Public Class EntityWindowTests
     <Fact>
     Public Sub DisconnectRunsToItsEndAfterEntityWindowsWereClosed()
         For Each name As String In New String() {"ew luk 1", "ew luk 2"}
-            CallByName(OpenInItsWindow(SavedPart(name, "Kapiteltekst")), "FormHide", CallType.Method)
+            CallByName(ClientTests.OpenInItsWindow(SavedPart(name, "Kapiteltekst")), "FormHide", CallType.Method)
         Next
         ' A document's and a work's chapters are edited in the document editor's second tab.
         For Each type As String In New String() {"ET_DOCUMENT", "ET_WORK"}
@@ -47,7 +38,7 @@ Public Class EntityWindowTests
             entity.EntityName = "ew " & type
             entity.CreateChild("RL_DOCCHAPTER")
             Assert.True(entity.Save())
-            CallByName(OpenInItsWindow(entity), "FormHide", CallType.Method)
+            CallByName(ClientTests.OpenInItsWindow(entity), "FormHide", CallType.Method)
         Next
         Try
             Assert.True(f.Database.Disconnect())
@@ -81,7 +72,7 @@ Public Class EntityWindowTests
             Dim db As Database = Desktop.DefaultInstance.MyComputer.Databases(AppDomain.CurrentDomain.GetData("database"))
             db.Connect(VelvotroDatabase.Admin, VelvotroDatabase.Password)
             Dim p As Project = db.Projects.Cast(Of IEntity)().First(Function(e) e.EntityName = "ew første")
-            Dim form = OpenInItsWindow(VelvotroDatabase.Find(p, "ew første del").Item(1))
+            Dim form = ClientTests.OpenInItsWindow(VelvotroDatabase.Find(p, "ew første del").Item(1))
             AppDomain.CurrentDomain.SetData("shown", ClientTests.AllControls(form).First(Function(c) c.GetType().Name = "TextControl" AndAlso c.Visible).Text)
             CallByName(form, "FormHide", CallType.Method)
             db.Disconnect()

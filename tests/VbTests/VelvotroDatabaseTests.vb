@@ -59,6 +59,20 @@ Public Class VelvotroDatabase
         Return q.ResultEntities
     End Function
 
+    ''' <summary>What the query reads first from this database, its @guid the given entity's.</summary>
+    Public Function ReadForEntity(ByVal sql As String, ByVal entityGuid As String) As Object
+        Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", Name, , "velvotro", "velvotro", "MYSQL")
+            conn.Open()
+            Dim read As Data.Common.DbCommand = conn.CreateCommand()
+            read.CommandText = sql
+            Dim guid As Data.Common.DbParameter = read.CreateParameter()
+            guid.ParameterName = "@guid"
+            guid.Value = entityGuid
+            read.Parameters.Add(guid)
+            Return read.ExecuteScalar()
+        End Using
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Drop(Name, Database)
     End Sub
