@@ -524,10 +524,12 @@ Public Class Entity
 
     Public Property AutoNumbered() As Boolean Implements IEntity.AutoNumbered
         Get
+            If Properties("PROP_AUTONUMBERED") Then Return Val(m.Properties.item("PROP_AUTONUMBERED").ValueText) <> 0
             Return m.AutoNumbered
         End Get
         Set(ByVal Value As Boolean)
             m.AutoNumbered = Value
+            If Properties("PROP_AUTONUMBERED") Then m.Properties.item("PROP_AUTONUMBERED").Value = IIf(Value, 1, 0)
         End Set
     End Property
 
@@ -1012,7 +1014,7 @@ Public Class Entity
                 If fOn AndAlso m.StatusTypeKey = "STATUS_OK" Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsChecked
             Case Enums.enmVelvotroFunctions.lfToggleMarkAutoNum
                 fOn = fWrite AndAlso (m.EntityTypeKey = "ET_CHAPTER" Or m.EntityTypeKey = "ET_STATICCHAPTER")
-                If fOn AndAlso m.AutoNumbered Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsChecked
+                If fOn AndAlso AutoNumbered Then Return NodeLib.Enums.enmButtonStatus.bsEnabled Or NodeLib.Enums.enmButtonStatus.bsChecked
             Case Enums.enmVelvotroFunctions.lfDeleteLink
                 fOn = m.EditMode
             Case Enums.enmVelvotroFunctions.lfShowRevisions

@@ -5,7 +5,8 @@ Imports Velvotro
 ''' <summary>
 ''' Edits of a saved entity in its window reach the database: a chapter's text makes the building
 ''' part dirty, so its Gem stores it, each chapter keeps only its own text, a change of the entity
-''' enables Gem in the window's toolbar, and a work's enterprise picked in its window is stored.
+''' enables Gem in the window's toolbar, a work's enterprise picked in its window is stored, and a
+''' chapter's auto-numbering mark is kept with it.
 ''' </summary>
 <Collection("VelvotroDatabase")>
 Public Class ChapterSaveTests
@@ -29,6 +30,20 @@ Public Class ChapterSaveTests
     ''' <summary>The stored chapter text of an entity.</summary>
     Private Function StoredText(ByVal entityGuid As String) As String
         Return CStr(f.ReadForEntity("SELECT ValueTextBlob FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_CHAPTERTEXT'", entityGuid))
+    End Function
+
+    ''' <summary>The chapter toolbar's button pressed, as the toolbar raises it.</summary>
+    Private Shared Sub PressChapterButton(ByVal form As Form, ByVal name As String)
+        Dim chapters = CType(form.Controls.Find("tlbChapters", True)(0), ToolStrip)
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chapters, New Object() {New ToolStripItemClickedEventArgs(chapters.Items(name))})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A chapter picked in the window's chapter tree: the box of its pane.</summary>
+    Private Shared Function AutoNumBox(ByVal form As Form, ByVal chapter As Link) As CheckBox
+        CallByName(form.Controls.Find("ctlTree", True)(0), "SelectedItem", CallType.Let, chapter)
+        Application.DoEvents()
+        Return CType(form.Controls.Find("chkAutoNum", True)(0), CheckBox)
     End Function
 
     ''' <summary>
@@ -96,9 +111,7 @@ Public Class ChapterSaveTests
             Assert.True(text.Focus())
             Application.DoEvents()
             text.SelectedText = "nc tekst et"
-            Dim chapters = CType(form.Controls.Find("tlbChapters", True)(0), ToolStrip)
-            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chapters, New Object() {New ToolStripItemClickedEventArgs(chapters.Items("NEWCHAPTER"))})
-            Application.DoEvents()
+            PressChapterButton(form, "NEWCHAPTER")
             For Each l As Link In workDescr.Children("RL_CHAPTER")
                 If l.Key <> first.Key Then second = l
             Next
@@ -140,5 +153,44 @@ Public Class ChapterSaveTests
         Dim listed As NodeLib.INode = f.FindProject("we entrepriser").EnterprisesAndWorksAndTenderlists().Item(1)
         Assert.Equal(enterprise.Key, listed.Key)
         Assert.Equal("we arbejde", CType(listed.SubNodes("").Item(1), IEntity).EntityName)
+    End Sub
+
+    ''' <summary>
+    ''' Three chapters of a saved part, two ticked 'Autonummerer' in the window, numbered from the
+    ''' chapter toolbar and saved: after a reconnect the reopened window shows the boxes as stored,
+    ''' and numbering again gives the same names.
+    ''' </summary>
+    <Fact>
+    Public Sub cs_AutoNumberMarkIsKeptWithTheChapter()
+        Dim part As IEntity = f.NewProject(0, "an kapitler").CreateRootEntity("ET_BUILDINGPART")
+        Dim workDescr As IEntity = part.Children("RL_WORKDESCR").Item(1).ChildEntity
+        For Each name As String In {"a", "b", "c"}
+            workDescr.CreateChild("RL_CHAPTER").ChildEntity.EntityName = name
+        Next
+        part.EntityName = "an del"
+        Assert.True(part.Save())
+        Dim app As New ClientMain
+        For Each ticked As Boolean In {True, False}
+            If Not ticked Then
+                f.Reconnect()
+                part = VelvotroDatabase.Find(f.FindProject("an kapitler"), "an del").Item(1)
+            End If
+            Dim chapters As Links = part.Children("RL_WORKDESCR").Item(1).ChildEntity.Children("RL_CHAPTER")
+            Dim form = ClientTests.OpenInItsWindow(part)
+            Try
+                For i As Integer = 1 To 3
+                    ' Set as CheckState: Mono's Checked setter does not raise CheckStateChanged, a click does.
+                    If ticked Then AutoNumBox(form, chapters.Item(i)).CheckState = If(i < 3, CheckState.Checked, CheckState.Unchecked)
+                    Assert.Equal(i < 3, AutoNumBox(form, chapters.Item(i)).Checked)
+                Next
+                PressChapterButton(form, "STARTAUTONUM")
+                PressGem(form)
+            Finally
+                CallByName(form, "FormHide", CallType.Method)
+            End Try
+            Assert.Equal({"1. a", "2. b", "c"}, (From l As Link In chapters Select l.ChildEntity.EntityName).ToArray())
+        Next
+        app.Dispose()
+        Assert.Equal("1", f.ReadForEntity("SELECT ValueLong FROM EntityProperties WHERE EntityGUID=@guid AND PropertyTagCode='PROP_AUTONUMBERED'", part.Children("RL_WORKDESCR").Item(1).ChildEntity.Children("RL_CHAPTER").Item(2).ChildEntity.EntityGUID) & "")
     End Sub
 End Class
