@@ -308,9 +308,9 @@ namespace AlvaLor
                 // A table marked FJERN has already been merged into the one before it, so this
                 // table joins that earlier table instead. This relies on tables carrying a
                 // rowcount attribute; a missing one throws.
-                if (genericNode.PreviousSibling.Attributes.GetNamedItem("FJERN") != null)
+                while (previousTable.Attributes.GetNamedItem("FJERN") != null)
                 {
-                    previousTable = genericNode.PreviousSibling.PreviousSibling;
+                    previousTable = previousTable.PreviousSibling;
                 }
                 string previosTableRowCount = previousTable.Attributes.GetNamedItem("rowcount").Value;
                 string currentTableRowCount = genericNode.Attributes.GetNamedItem("rowcount").Value;
