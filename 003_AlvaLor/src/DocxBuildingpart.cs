@@ -27,9 +27,9 @@ namespace AlvaLor
             {
                 string[] sa = SplitChapterName(s);
                 string number = sa[0];
-                // Unlike the other writers this expects a name after the number and throws when
-                // SplitChapterName returns one element.
-                string name = sa[1];
+                // Like the other writers this leaves the name empty when SplitChapterName
+                // returns one element.
+                string name = sa.Length > 1 ? sa[1] : "";
                 string chapter_number = number.Contains(".") ? number.Substring(0, number.IndexOf(".")) : number;
                 if (firstTime_)
                 {
