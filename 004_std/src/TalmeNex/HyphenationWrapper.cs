@@ -29,6 +29,7 @@ namespace TalmeNex
             // Null means no native object, so nothing is released.
             if (tmp != null)
             {
+                mUnmanagedWrapper = null;
                 t=ModTorvaTraHyphenationLib.destructUnmanagedHyphenationWrapper(tmp,1);
             }
         }
