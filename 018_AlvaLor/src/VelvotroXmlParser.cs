@@ -288,8 +288,7 @@ namespace AlvaLor
                 fontfamily = genericNode.Attributes.GetNamedItem("fontfamily").Value;
             }
             // Each child node that is neither a line break, a link nor a non-breaking space writes
-            // the whole element's InnerText. An element with several such children therefore
-            // repeats its text once per child.
+            // its own InnerText, so text around line breaks and links is written once and in order.
             foreach (XmlNode node in genericNode.ChildNodes)
             {
                 if (node.Name == "nylinje")
@@ -332,7 +331,7 @@ namespace AlvaLor
                         ut = UnderlineType.Double;
                     }
                     
-                    writingVisitor.AddTextFragment(genericNode.InnerText, fontfamily, fontsize, foregroundcolor, fontbackgroundcolor, bold, italic, ut, subscript, superscript, strike);
+                    writingVisitor.AddTextFragment(node.InnerText, fontfamily, fontsize, foregroundcolor, fontbackgroundcolor, bold, italic, ut, subscript, superscript, strike);
                 }
             }
             return current;
