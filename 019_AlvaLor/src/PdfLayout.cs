@@ -233,13 +233,17 @@ namespace AlvaLor
             exportNode = parentExportNode;
 
             // The same NonPublic-only filter as the import is used, so export and import cover the
-            // same set of fields. Unlike the import, this export does not make a separate pass for
-            // the base type's private fields.
-            FieldInfo[] fields = layoutType.GetFields(BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.FlattenHierarchy);
+            // same set of fields. Like the import, a separate pass adds the direct base type's
+            // private fields.
+            List<FieldInfo> fieldList = new List<FieldInfo>(layoutType.GetFields(BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.FlattenHierarchy));
+            if (layoutType.BaseType.IsSubclassOf(typeof(PdfLayoutParser)))
+                fieldList.AddRange(layoutType.BaseType.GetFields(BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.FlattenHierarchy));
+            FieldInfo[] fields = fieldList.ToArray();
             for (int i = 0; i < fields.Length; i++)
             {
                 string fieldName = fields[i].Name;
                 Type fieldType = fields[i].FieldType;
+                layoutType = fields[i].DeclaringType;
                 // Nested layouts become child elements named after their runtime class, which is
                 // exactly the shape the import looks for.
                 if (fieldType.IsSubclassOf(typeof(PdfLayoutParser)))
