@@ -119,9 +119,9 @@ namespace AlvaLor
                 {
                     HyphenatedWord hWord = HyphenateWord(stack.Pop(), font, fontSize, columnWidth - GetWidth(row, font, fontSize, italic) - OffSet - textIndent - localFirstLineIndent, italic);
                     // The word has no split point that fits on this line, and its remainder is
-                    // still wider than a whole column, so the user is asked to choose where to
+                    // still wider than a whole indented line, so the user is asked to choose where to
                     // split it.
-                    if (GetWidth(hWord.WordPartRemainder, font, fontSize, italic) > columnWidth && hWord.WordPart.Length == 0)
+                    if (GetWidth(hWord.WordPartRemainder, font, fontSize, italic) > columnWidth - textIndent && hWord.WordPart.Length == 0)
                     {
                         HyphenationForm form = new HyphenationForm();
 
