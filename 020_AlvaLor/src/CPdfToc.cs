@@ -118,9 +118,9 @@ namespace AlvaLor
 
         internal static string ExtractSectionNumber(string sectionHeading)
         {
-            // Matches a leading number such as "3.1.2 " that must begin with a digit and a dot and
+            // Matches a leading number such as "3.1.2 " that must begin with digits and a dot and
             // end in a space; the match has to start at index 0.
-            Regex header = new Regex("\\d[.]([\\d.]|[\\d\\d.])*([\\d]|[\\d\\d])* ");
+            Regex header = new Regex("\\d+[.]([\\d.]|[\\d\\d.])*([\\d]|[\\d\\d])* ");
             if (header.IsMatch(sectionHeading) && header.Match(sectionHeading).Index == 0)
                 return sectionHeading.Substring(0, header.Match(sectionHeading).Length - 1);
             return "";
