@@ -52,9 +52,9 @@ namespace AlvaLor
 
                 ColumnsArray[otherColId].Paragraphs = cell1.Paragraphs;
                 ColumnsArray[otherColId].ColumnWidthCorrection = new Unit(4, UnitType.Millimeter); // Marge mellem afsnit i bygningsdel eller bilag, i 4 mm - svarer til en spalte i spalten
-                // The column width is increased by 120 mm on every call, so it keeps growing with
-                // each row added.
-                ColumnsArray[otherColId].ColumnWidth = new Unit(120, UnitType.Millimeter) + ColumnsArray[otherColId].ColumnWidth; // I disse to dokumenttyper er der ikke kun en 120 mm kolonne til vejlednings teksten, den fylder helt til højre og der er plads til begge kolonner
+                // The column width is 120 mm plus the basistekst column's width, so it spans both
+                // columns.
+                ColumnsArray[otherColId].ColumnWidth = new Unit(120, UnitType.Millimeter) + ColumnsArray[actColId].ColumnWidth; // I disse to dokumenttyper er der ikke kun en 120 mm kolonne til vejlednings teksten, den fylder helt til højre og der er plads til begge kolonner
 
                 cell1.PreferredWidth = ColumnsArray[otherColId].ColumnWidth;
 
