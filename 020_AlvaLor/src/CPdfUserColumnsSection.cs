@@ -46,9 +46,10 @@ namespace AlvaLor
 
 			#endregion
 
-			// Runs after the table is built, so the section page size and margins are set after
-			// line 36 has already read them.
+			// Runs after the table is built, so the table width is set again from the section
+			// page size and margins.
 			SetSectionLayout();
+			columnsTable.PreferredWidth = PageSize.Width - Margin.Left - Margin.Right;
 		}
 
 		internal void AddSingleColumnRow()
@@ -62,7 +63,7 @@ namespace AlvaLor
 			columnCell.FitToContent = false;
 			// Spans both column cells plus the spacer position of a two-column row, so the single
 			// column gets the full table width.
-			columnCell.ColSpan = 2;
+			columnCell.ColSpan = 3;
 			// Re-pointing column 0 at the new cell means later text for this column lands in the
 			// newest row, and earlier rows keep what was already written to them.
 			ColumnsArray[0].Paragraphs = columnCell.Paragraphs;
