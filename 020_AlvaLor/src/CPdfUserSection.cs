@@ -35,9 +35,9 @@ namespace AlvaLor
             foreach (string columnName in pdfDocument.parser.ColumnNames)
             {
                 columnParagraph = new CPdfParagraphs(this, columnName, Paragraphs);
-                // PageSize and Margin are read here, before SetSectionLayout assigns them at the
-                // end of this constructor.
-                columnParagraph.ColumnWidth = PageSize.Width - Margin.Left - Margin.Right;
+                // The width is taken from the layout settings, since SetSectionLayout assigns
+                // PageSize and Margin only at the end of this constructor.
+                columnParagraph.ColumnWidth = pdfDocument.layout.Document.PageSize.Width - pdfDocument.layout.Document.Margin.Left_mm - pdfDocument.layout.Document.Margin.Right_mm;
                 ColumnsArray.Add(columnParagraph);
             }
 
