@@ -47,11 +47,14 @@ namespace AlvaLor
             Table table = crossRef.Paragraphs[1] as Table;
             string number = ExtractSectionNumber(heading.Caption);
             string cap = ExtractSectionCaption(heading.Caption);
-            // With no dot in the number, kapitel keeps the value from the previous heading. The
-            // chapter column then repeats the last chapter number.
+            // With no dot in the number, a level 0 heading takes its whole number as the chapter.
             if (number.Contains("."))
             {
                 kapitel = number.Substring(0, number.IndexOf("."));
+            }
+            else if (heading.Level == 0)
+            {
+                kapitel = number;
             }
 
             // For levels -1 and 0 this first row stays empty and becomes a 10 pt spacer above the
