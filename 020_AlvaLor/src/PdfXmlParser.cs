@@ -98,6 +98,9 @@ namespace AlvaLor
 				width += cellwidth;
 			}
 		
+			// The original always keeps the heading column plus at least one more column.
+			column = Math.Max(column, 2);
+
 			// When columns are left over, the table is cloned. The original keeps columns
 			// 0..column-1. The clone keeps column 0 plus column-1 onward, so the first column
 			// repeats as a row heading. The clone is then split again recursively.
@@ -1101,7 +1104,7 @@ namespace AlvaLor
 							}
 							
 							//Merge a line break in between
-							if (previousFragment!=null && previousFragment.KeepWithNext && frags[0].Text.Contains(" "))
+							if (previousFragment!=null && previousFragment.KeepWithNext && frags.Count > 0 && frags[0].Text.Contains(" "))
 							{
 								Fragment fragThe = new Fragment();
 								int spacepos = frags[0].Text.IndexOf(" ");
