@@ -270,9 +270,10 @@ namespace Privelia.Rtf.Core
             const string doubleClickHint = "(Dobbeltklik for at fjerne markeringen)";
 
             int i = 0;
+            int scan = 0;
             do
             {
-                int beginning = text.IndexOf(forestiage, i, StringComparison.Ordinal);
+                int beginning = text.IndexOf(forestiage, scan, StringComparison.Ordinal);
                 if (beginning < 0) break;
 
                 if (BinaryConstructorsTags.IsTag(text, beginning, verticalExportTag))
@@ -293,7 +294,7 @@ namespace Privelia.Rtf.Core
                 {
                     // A "##" that starts no known tag is left in the text; the scan resumes after
                     // it.
-                    i = beginning + forestiage.Length;
+                    scan = beginning + forestiage.Length;
                 }
 
                 if (lastTagFound != string.Empty)
@@ -307,6 +308,7 @@ namespace Privelia.Rtf.Core
 
                     if (string.CompareOrdinal(text, i, doubleClickHint, 0, doubleClickHint.Length) == 0)
                         i += doubleClickHint.Length;
+                    scan = i;
                 }
 
             } while (i < text.Length);
