@@ -119,6 +119,10 @@ namespace Privelia.Rtf.Core
 
 			public int NextCounterValue()
 			{
+				if (counter == null)
+				{
+					return 0;
+				}
 				if (LevelOverrideStartAt != null && !counterOverridePerformed)
 				{
 					counter.Override(LevelOverrideStartAt.Value);
