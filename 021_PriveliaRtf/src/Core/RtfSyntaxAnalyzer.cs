@@ -65,9 +65,9 @@ namespace Privelia.Rtf.Core {
 				// tokens.
 				if(string.CompareOrdinal(token.Name, binControlWord)==0 && token.Parameter > 0) {
 					if( rtf.CanSeek ) {
-						rtf.Seek(token.Parameter ?? 0, SeekOrigin.Current);
+						rtf.Seek((token.Parameter ?? 0) - 1, SeekOrigin.Current);
 					} else {
-						for( int i=0; i<token.Parameter && c != EOS; ++i ) {
+						for( int i=1; i<token.Parameter && c != EOS; ++i ) {
 							c = ReadNextByte();
 						}
 					}
