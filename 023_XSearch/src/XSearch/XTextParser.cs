@@ -193,14 +193,14 @@ namespace XSearch
                                 infixChar   = check_infix(infixChar);
                             }
 
-                            if (infixChar == '\0')
+                            if (infixChar == '\0' || !char.IsLetterOrDigit(text, next))
                             {
                                 break;
                             }
 
                             termBuilder.Append(infixChar);
-                            // Parsing resumes after the infix; if the next character is not a word
-                            // character the loop appends it anyway, e.g. "a''" keeps going.
+                            // Parsing resumes after the infix, which is only kept when a word
+                            // character follows it.
                             termEnd         = next;
                         }
                     }
@@ -224,9 +224,9 @@ namespace XSearch
                 loopControl         = termProcessor(termBuilder, termStart, termEnd - termStart, termIndex, param);
                 termIndex++;
 
-                // Skips one character after the term; that character is never a word start, since
-                // the term ended on a non-word character or a suffix limit.
-                i                   = termEnd + 1;
+                // Resumes at the character after the term; the skip loop above passes over any
+                // non-word characters.
+                i                   = termEnd;
             }
         }
     }
