@@ -98,6 +98,11 @@ namespace Xapian
                 index++;
         }
 
+        public uint GetDocId()
+        {
+            return ((Document)items[index]).DocId;
+        }
+
         public PositionIterator PositionListBegin()
         {
             return new PositionIterator(((Document)items[index]).Positions(term), 0);

@@ -97,8 +97,14 @@ namespace XSearch
                 {
 
                     // SkipTo moves to the first posting at or after documentId; if this document
-                    // lacks the term, positions of a later document are read.
+                    // lacks the term, the term is skipped but still consumes a query position.
                     docList.SkipTo(documentId);
+
+                    if (docList == db.PostListEnd(term) || docList.GetDocId() != documentId)
+                    {
+                        posInQuery++;
+                        continue;
+                    }
 
                     bool isStemm            = IsStemm(term);
 
