@@ -282,6 +282,8 @@ namespace XapianDemo
                 }
                 else
                 {
+                    memDatabase.Dispose();
+                    memDatabase = null;
                     database = new Database(DatabaseName);
                 }
             }
@@ -392,6 +394,8 @@ namespace XapianDemo
                 }
                 else
                 {
+                    memDatabase.Dispose();
+                    memDatabase = null;
                     database = new Database(DatabaseName);
                 }
             }
