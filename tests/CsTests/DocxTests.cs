@@ -56,12 +56,14 @@ namespace CsTests
         [Fact]
         public void BuildingPartBecomesDocxWithHeadingAndText()
         {
-            string xml = Document("BuildingPart", Section("21 Ydervægge", "Murværket udføres i blank mur."));
+            // A heading of a number alone has no name after it.
+            string xml = Document("BuildingPart", Section("21 Ydervægge", "Murværket udføres i blank mur.") + Section("22", "Fuger udkradses."));
             using (WordprocessingDocument word = Export(xml, false))
             {
                 string body = word.MainDocumentPart.Document.Body.InnerText;
                 Assert.Contains("21 Ydervægge", body);
                 Assert.Contains("Murværket udføres i blank mur.", body);
+                Assert.Contains("Fuger udkradses.", body);
                 Assert.Contains("Kommunen", word.MainDocumentPart.HeaderParts.Single().Header.InnerText);
                 Assert.Empty(new OpenXmlValidator().Validate(word));
             }

@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Xml;
 using Xunit;
 
@@ -20,6 +21,20 @@ namespace CsTests
         private static string Text(string text)
         {
             return "<tekst fontfamily=\"Verdana\" fontsize=\"9\" fontbackground=\"FFFFFF\" fontforeground=\"000000\" bold=\"false\" italic=\"false\" underline=\"false\" doubleunderline=\"false\" superscript=\"false\" subscript=\"false\" strike=\"false\">" + text + "</tekst>";
+        }
+
+        /// <summary>A table for vertical export (landscape) with cells of equal width, each holding its row and column and many lines of text.</summary>
+        private static string VerticalTable(int rows, int columns)
+        {
+            string table = "<table vertikaleksport=\"true\" rowcount=\"" + rows + "\">";
+            for (int row = 1; row <= rows; row++)
+            {
+                table += "<row>";
+                for (int column = 1; column <= columns; column++)
+                    table += "<col width=\"100\"><paragraf textIndent=\"0\" marginLeft=\"0\" align=\"left\">" + Text("Celle " + row + "." + column + string.Concat(Enumerable.Repeat(" murværk", 150))) + "</paragraf></col>";
+                table += "</row>";
+            }
+            return table + "</table>";
         }
 
         private static string PdfText(Stream pdf)
@@ -53,6 +68,7 @@ namespace CsTests
                 + "<brugerstamdata><bygherre>Kommunen</bygherre><byggesag>Skolen</byggesag></brugerstamdata></stamdata>"
                 + "<afsnit overskrift=\"4.1 Tagdækning\" revisionsid=\"A\" revisionsdato=\"2024-03-01\" bygningsdel=\"true\"><beskrivelser><projekttekst>"
                 + "<paragraf textIndent=\"0\" marginLeft=\"0\" align=\"left\">" + Text("Tagpap lægges i to lag.") + "</paragraf>"
+                + VerticalTable(3, 2)
                 + "</projekttekst></beskrivelser></afsnit></bipsdocument>";
 
             // As PdfViewStreamTransformer.Create: the parser takes the inverse of chapterizedPageNumbering.
@@ -69,6 +85,7 @@ namespace CsTests
             Assert.Contains("Tagdækning", text);
             Assert.Contains("Tagpap lægges i to lag.", text);
             Assert.Contains("Kommunen", text);
+            Assert.Contains("Celle 2.1", text);
         }
     }
 }

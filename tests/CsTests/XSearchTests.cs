@@ -37,6 +37,7 @@ public class XSearchTests
         {
             @"{\rtf1\ansi Huset ved s\'f8en er r\'f8dt.\par}",
             @"{\rtf1\ansi Bilerne k\'f8rer hurtigt p\'e5 vejen.\par}",
+            @"{\rtf1\ansi Jens' cykel st\'e5r i g\'e5rden.\par}",
         };
         using (WritableDatabase db = InMemory.Open())
         using (Stem stemmer = new Stem("danish"))
@@ -61,6 +62,8 @@ public class XSearchTests
             Assert.Equal(new[] { "text1" }, Find(db, "bil"));
             Assert.Equal(new[] { "text0" }, Find(db, "husene"));
             Assert.Empty(Find(db, "toget"));
+            // A word that ends in an apostrophe stays apart from the next word.
+            Assert.Equal(new[] { "text2" }, Find(db, "cykel"));
         }
     }
 }

@@ -27,6 +27,7 @@ Public Class ImportTests
                        <beskrivelser>
                            <projekttekst>
                                <paragraf textIndent="0" marginLeft="0" align="left"><tekst bold="true">Blank mur i gule sten</tekst></paragraf>
+                               <paragraf textIndent="0" marginLeft="0" align="left"><tekst>Fugerne<nylinje/>udkradses</tekst></paragraf>
                                <liste type="1" start="1">
                                    <listepunkt textIndent="0" marginLeft="0" align="left"><tekst>Formur</tekst></listepunkt>
                                    <listepunkt textIndent="0" marginLeft="0" align="left"><tekst>Bagmur</tekst></listepunkt>
@@ -81,6 +82,7 @@ Public Class ImportTests
         Dim text As String = ChapterText(project, "Ydervæg")
         Assert.StartsWith("{\rtf1", text)
         Assert.Contains("\b Blank mur i gule sten\par", text)
+        Assert.Contains("Fugerne\line udkradses\par", text)
         Assert.Contains("Formur{\listtext", text)
         Assert.Contains("Stentype\cell Bl\'f8dstr\'f8gen\cell", text)
     End Sub
