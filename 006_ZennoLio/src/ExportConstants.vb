@@ -187,14 +187,13 @@ Public Class ExportConstants
     ''' Returnerer den kolonne som den givne properykey skal høre til i outputtet. 
     ''' Dette skal bruges i .Exportfilerne i wizarden.
     ''' </summary>
-    Public Shared Function ColTagFromPropKey(ByVal description As String) As String
-        ' Matches on the second field, the property key, not on the description, even though the
-        ' parameter is named description. With the line "Murværk;mur;basistekst", passing "mur"
-        ' returns "basistekst".
+    Public Shared Function ColTagFromPropKey(ByVal propKey As String) As String
+        ' Matches on the second field, the property key, not on the description. With the line
+        ' "Murværk;mur;basistekst", passing "mur" returns "basistekst".
         Dim colTag As String = ""
         For Each strLine As String In My.Settings.textTypes
             Dim lineParts As String() = strLine.Split(";"c)
-            If description = lineParts(1) Then
+            If propKey = lineParts(1) Then
                 colTag = lineParts(2)
                 Exit For
             End If

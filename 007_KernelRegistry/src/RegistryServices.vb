@@ -85,9 +85,9 @@ Imports Microsoft.Win32
 		RegCreateValueList = modRegistry.RegCreateValueList(regRootType, LeafKey, arrValues, ValueNamePrefix)
 	End Function
 
-	Shared Function RegReadKeys(ByVal regRootType As Enums.enmRegRoot, ByVal ParentLeayKey As String) As Object
+	Shared Function RegReadKeys(ByVal regRootType As Enums.enmRegRoot, ByVal ParentLeafKey As String) As Object
 		'entrypoint to RegReadKeys
-		RegReadKeys = modRegistry.RegReadKeys(regRootType, ParentLeayKey)
+		RegReadKeys = modRegistry.RegReadKeys(regRootType, ParentLeafKey)
 	End Function
 
 	Shared Function RegReadValueList(ByVal regRootType As Enums.enmRegRoot, ByVal LeafKey As String) As Object

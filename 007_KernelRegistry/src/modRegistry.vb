@@ -382,10 +382,10 @@ Module modRegistry
 	''' present returns Nothing
 	''' </summary>
 	''' <param name="regRootType">One of the Enums_NET HKEY_ values</param>
-	''' <param name="ParentLeayKey">The path specifying the parent key</param>
+	''' <param name="ParentLeafKey">The path specifying the parent key</param>
 	''' <returns>Array of key names</returns>
 	Public Function RegReadKeys(ByVal regRootType As Enums.enmRegRoot, _
-			ByVal ParentLeayKey As String) As Object
+			ByVal ParentLeafKey As String) As Object
 		Dim dwKeyCtr As Integer
 		
 		' Errors jump to NORMAL_RETURN. A missing parent makes objParent Nothing and For Each
@@ -395,7 +395,7 @@ Module modRegistry
 		Dim objKey As RegObj.RegKey 'RegObj.RegKey
 		Dim arrKeys() As Object
 		
-		objParent = RegGetKey(regRootType, ParentLeayKey)
+		objParent = RegGetKey(regRootType, ParentLeafKey)
 		For Each objKey In objParent.SubKeys
 			
 			ReDim Preserve arrKeys(dwKeyCtr)

@@ -98,9 +98,9 @@ Public Class EntityXMLGenerator
     Public Sub VisitSection(ByVal sectionName As String, ByVal headingLevel As Integer, ByVal revisionID As String, ByVal revisionDate As Date, ByVal buildingPart As Boolean) Implements Visitors.DocumentVisitor.VisitSection
         ' Only the heading text is stored. Because the element is pushed, a nested section becomes
         ' a child afsnit.
-        Dim newFolder = <afsnit overskrift=<%= sectionName %>></afsnit>
-        mCurrentElement.Peek().Add(newFolder)
-        mCurrentElement.Push(newFolder)
+        Dim newSection = <afsnit overskrift=<%= sectionName %>></afsnit>
+        mCurrentElement.Peek().Add(newSection)
+        mCurrentElement.Push(newSection)
     End Sub
 
     Public Sub VisitCell(ByVal cellWidthTwips As Integer?) Implements Visitors.DocumentVisitor.VisitCell

@@ -48,9 +48,9 @@ Public Class IndexBuilder
     Public Sub UpdateIndex(index As Indexer, maxRowsPrChunk As Integer)
         mWriteLog("IndexTable:UpdateIndex()")
 
-        Using th As DbConnection = ForLinq(mConnectionPRovider.Invoke(mDatabaseGuid))
+        Using connection As DbConnection = ForLinq(mConnectionPRovider.Invoke(mDatabaseGuid))
 
-            Using db As New DataContext(th)
+            Using db As New DataContext(connection)
 
                 Dim lastIndexedId As Integer
 
@@ -67,7 +67,7 @@ Public Class IndexBuilder
 
                     ' OleDb and MySQL connections read a window bounded by lastIndexedId instead
                     ' of using Take, which LINQ to SQL writes as TOP.
-                    If th.ConnectionString.ToUpper.Contains("OLEDB") OrElse IsMySql(th) Then
+                    If connection.ConnectionString.ToUpper.Contains("OLEDB") OrElse IsMySql(connection) Then
                         ' The window starts at the lowest pending id and grows by
                         ' maxRowsPrChunk each pass.
                         rowsAfterLastIndexedId = (From r In db.GetTable(Of BufferTable)() Where r.id > index.IndexVersion And r.id < lastIndexedId Select r Order By r.id)

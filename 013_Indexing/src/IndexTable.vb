@@ -53,9 +53,9 @@ Public Class IndexTable
     End Function
 
 
-    Public Sub StartSaveEntity(connection As EntityStartSaveEvent)
+    Public Sub StartSaveEntity(entitySaveEvent As EntityStartSaveEvent)
         mWriteLog("IndexTable:StartSaveEntity()")
-        ChangeBuffer = connection
+        ChangeBuffer = entitySaveEvent
         ' The buffer is assigned before the shared committer is stopped.
         IndexFileStorageCommitter.Instance.StopProcess()
     End Sub

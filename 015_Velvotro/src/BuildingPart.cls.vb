@@ -445,8 +445,8 @@ Public Class BuildingPart
         'Hvis vi har organiseret en arbejdsbeskrivelse,
         'skal den flagges som sidende på bygningsdelen:
         'denne bliver brugt i formulartjekket....
-        Dim mytest As Links
-        mytest = mEntity.Children("RL_WORKDESCR")
+        Dim workDescrLinks As Links
+        workDescrLinks = mEntity.Children("RL_WORKDESCR")
 
         ' Reads the first work description straight from Children and bypasses the creation in
         ' SubEntity, so one must already exist. The flag follows whether its PROP_WORKTYPE is

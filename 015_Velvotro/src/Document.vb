@@ -230,17 +230,17 @@ Imports System.Xml.Linq
     ''' </summary>
     Public Function ImportChapters(strFilename As String) As Boolean Implements _Document.ImportChapters
         Dim l As Integer
-        Dim x, y As String
-        Dim z As Object
+        Dim strData As String
+        Dim vLine As Object
         strFilename = Trim$(strFilename)
 
         l = FreeFile()
         FileOpen(l, strFilename, OpenMode.Input)
         Do While Not EOF(l)
-            z = LineInput(1)
+            vLine = LineInput(1)
             ' Every line gets vbNewLine back, so the text ends with a line break, like an exported
             ' file.
-            y = y & z & vbNewLine
+            strData = strData & vLine & vbNewLine
         Loop
 
         FileClose(l)
@@ -248,7 +248,7 @@ Imports System.Xml.Linq
         ' Events are off while the chapter data is replaced and are switched back on afterwards.
         ' An exception from the assignment leaves them off, because there is no Finally.
         mEntity.x_DisableEvents()
-        mEntity.Children("RL_DOCCHAPTER").DispData = y
+        mEntity.Children("RL_DOCCHAPTER").DispData = strData
         mEntity.x_EnableEvents()
     End Function
 

@@ -227,10 +227,10 @@ Imports VB = Microsoft.VisualBasic
             CanSave = True
         ElseIf VB.Len(m.UserLogon) > 0 Then
             'If user re-saves a user for the second time, he/she should not dublicate.
-            Dim objTest As IUser = DataBase.Users(m.UserLogon)
+            Dim existingUser As IUser = DataBase.Users(m.UserLogon)
             'The current user is stored by the same ID as another
             'user's account ID already found in database.
-            CanSave = objTest Is Nothing
+            CanSave = existingUser Is Nothing
         End If
 
     End Function
