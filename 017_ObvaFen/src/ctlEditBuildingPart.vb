@@ -47,7 +47,7 @@ Public Class ctlEditBuildingPart
 
     Dim mEntity As Velvotro.IEntity
     Dim mLang As Velvotro.Language
-    Dim mDummy As Boolean
+    Dim mFillingControls As Boolean
 
     Private mTabsCollection As Collections.Generic.IList(Of TabPage) = New Collections.Generic.List(Of TabPage)
 
@@ -121,7 +121,7 @@ Public Class ctlEditBuildingPart
     ''' display-only here. The Contains checks allow entity types without these properties.
     ''' </summary>
     Private Sub ctlEditExternalCADReference_ExternalReferencesPriceDisplayChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ctlEditExternalCADReference.ExternalReferencesPriceDisplayChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             If mEntity.Properties.Contains("PROP_EXTERNALSTRINGKEY") Then mEntity.Properties.Item("PROP_EXTERNALSTRINGKEY").Value = Me.ctlEditExternalCADReference.ExternalStringKey
             If mEntity.Properties.Contains("PROP_EXTERNALDESCRIPTION") Then mEntity.Properties.Item("PROP_EXTERNALDESCRIPTION").Value = Me.ctlEditExternalCADReference.ExternalDescription
         End If
@@ -132,7 +132,7 @@ Public Class ctlEditBuildingPart
     ''' one that changed.
     ''' </summary>
     Private Sub ctlEditPrice_PriceDisplayChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ctlEditPrice.PriceDisplayChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_QTYUNIT").Value = Me.ctlEditPrice.Unit
             mEntity.Properties.Item("PROP_UNITQUANTITY").Value = Me.ctlEditPrice.Quantity
             mEntity.Properties.Item("PROP_UNITPRICE").Value = Me.ctlEditPrice.UnitPrice
@@ -234,8 +234,8 @@ Public Class ctlEditBuildingPart
 
 
     ''' <summary>
-    ''' Sets and clears mDummy itself around the txtID writes rather than restoring the previous
-    ''' value, so mDummy is False when this returns.
+    ''' Sets and clears mFillingControls itself around the txtID writes rather than restoring the previous
+    ''' value, so mFillingControls is False when this returns.
     ''' </summary>
     Private Sub p_SetSFBText2()
 
@@ -251,10 +251,10 @@ Public Class ctlEditBuildingPart
         End If
         If Not mEntity.Properties.Item("PROP_SFBREVISIONNO") Is Nothing Then
 
-            mDummy = True
+            mFillingControls = True
             txtID.Text = mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText
             txtID.Enabled = ControlEnabled
-            mDummy = False
+            mFillingControls = False
 
 
             If refSfB Is Nothing OrElse refSfB.Key = "NULLREF" Then
@@ -267,9 +267,9 @@ Public Class ctlEditBuildingPart
             ' A DBNull revision shows the name only and clears the ID box.
             If IsDBNull(mEntity.Properties.Item("PROP_SFBREVISIONNO").Value) Then
                 txtIDogNavn.Text = mEntity.EntityName
-                mDummy = True
+                mFillingControls = True
                 txtID.Text = ""
-                mDummy = False
+                mFillingControls = False
             Else
                 ' Revision "000" with no usable class shows the name alone.
                 If (mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText = "000") And (strSfbNumber = "x") Then
@@ -279,9 +279,9 @@ Public Class ctlEditBuildingPart
                     ' Example: SfBNumber "21", revision "003", name "Wall" gives "21.003 Wall".
                     ' With no class or the NULLREF class the number part is "x".
                     txtIDogNavn.Text = strSfbNumber & "." & mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText & " " & mEntity.EntityName
-                    mDummy = True
+                    mFillingControls = True
                     txtID.Text = mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText
-                    mDummy = False
+                    mFillingControls = False
                 End If
             End If
         Else
@@ -297,21 +297,21 @@ Public Class ctlEditBuildingPart
     End Sub
 
     Private Sub txtID_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtID.Change
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_SFBREVISIONNO").Value = (txtID.Text)
         End If
     End Sub
 
 
     Private Sub txtProducentURL_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtProducentURL.Change
-        If Not mDummy Then mEntity.Properties.Item("PROP_CONTACTURL").Value = txtProducentURL.Text
-        ' The button state is updated even while mDummy suppresses the write to the entity.
+        If Not mFillingControls Then mEntity.Properties.Item("PROP_CONTACTURL").Value = txtProducentURL.Text
+        ' The button state is updated even while mFillingControls suppresses the write to the entity.
         Command2.Enabled = Len(txtProducentURL.Text) > 0
     End Sub
 
 
     Private Sub txtProductURL_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles txtProductURL.Change
-        If Not mDummy Then mEntity.Properties.Item("PROP_PRODUCTURL").Value = txtProductURL.Text
+        If Not mFillingControls Then mEntity.Properties.Item("PROP_PRODUCTURL").Value = txtProductURL.Text
         Command1.Enabled = Len(txtProductURL.Text) > 0
     End Sub
 
@@ -387,7 +387,7 @@ Public Class ctlEditBuildingPart
     ''' </summary>
     Public Sub SetEntity(ByVal refEntity As Velvotro.IEntity)
         mEntity = refEntity
-        mDummy = True
+        mFillingControls = True
         CtlPicture1.Loading(True)
         Me.Refresh()
         If Not refEntity Is Nothing Then
@@ -399,7 +399,7 @@ Public Class ctlEditBuildingPart
             TabMain.Visible = True
         End If
         SetTabProperties()
-        mDummy = False
+        mFillingControls = False
     End Sub
     Private Sub x_SetPictureData()
         CtlPicture1.Loading(False)
@@ -409,12 +409,12 @@ Public Class ctlEditBuildingPart
     End Sub
     ''' <summary>
     ''' Fills only the tab that is selected; other tabs are filled when chosen, through
-    ''' TabMain_SelectedIndexChanged. mDummy is held True throughout so the Change and
+    ''' TabMain_SelectedIndexChanged. mFillingControls is held True throughout so the Change and
     ''' PriceDisplayChanged handlers don't write the loaded values back to the entity.
     ''' </summary>
     Private Sub SetTabProperties()
 
-        mDummy = True
+        mFillingControls = True
         ' The wait cursor is reset at the end of this method.
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         If Not mEntity Is Nothing Then
@@ -464,7 +464,7 @@ Public Class ctlEditBuildingPart
                         Me.ctlEditPrice.SetUnit(mEntity.DataBase.RegistryNodes("REG_UNITTYPES").SortedNode, QtyUnit)
                     End If
 
-                    ' This writes to the entity even though mDummy is set, so just opening this
+                    ' This writes to the entity even though mFillingControls is set, so just opening this
                     ' tab can give an entity a unit. The value is whatever unit ctlEditPrice holds
                     ' after SetUnit.
                     If QtyUnit Is Nothing Then 'Writes default unit to this item.
@@ -531,7 +531,7 @@ Public Class ctlEditBuildingPart
         End If
 
         System.Windows.Forms.Cursor.Current = Cursors.Default
-        mDummy = False
+        mFillingControls = False
 
     End Sub
 

@@ -10,7 +10,7 @@ Friend Class ctlEditProject
     ''' change handlers write them straight back. It is a plain flag, not a count: whichever step
     ''' clears it first turns the handlers back on.
     ''' </summary>
-    Private mDummy As Boolean
+    Private mFillingControls As Boolean
     Private Property mEntity() As Velvotro.IEntity
         Get
             mEntity = mmEntity
@@ -95,9 +95,9 @@ Friend Class ctlEditProject
     End Sub
 
     Private Sub cmbPicturesTypes_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbPicturesTypes.SelectedIndexChanged
-        ' SetEntity changes SelectedIndex while mDummy is set, and loads the picture through
+        ' SetEntity changes SelectedIndex while mFillingControls is set, and loads the picture through
         ' SetTabProperties instead.
-        If Not mDummy Then
+        If Not mFillingControls Then
             SetPictureData()
         End If
     End Sub
@@ -138,7 +138,7 @@ Friend Class ctlEditProject
     Private Sub ctlEditExternalReferences_ExternalReferencesDisplayChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles ctlEditExternalReferences.ExternalReferencesDisplayChanged
         ' The event can fire before SetEntity, so the entity is checked as well. All five settings
         ' are written on every change.
-        If Not (mDummy Or IsNothing(mEntity)) Then
+        If Not (mFillingControls Or IsNothing(mEntity)) Then
             mEntity.Properties.Item("PROP_EXTERNALXMLLOCATION").value = Me.ctlEditExternalReferences.ExternalXMLLocation
             mEntity.Properties.Item("PROP_REPDATABASENAME").value = Me.ctlEditExternalReferences.RepDatabaseName
             mEntity.Properties.Item("PROP_REPSERVERNAME").value = Me.ctlEditExternalReferences.RepServerName
@@ -147,7 +147,7 @@ Friend Class ctlEditProject
         End If
     End Sub
     Private Sub dtProject_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles dtProject.ValueChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_PROJECTDATE").value = dtProject.Value
         End If
     End Sub
@@ -158,7 +158,7 @@ Friend Class ctlEditProject
     ''' </summary>
     Private Sub tabMain_ClickEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tabMain.SelectedIndexChanged
 
-        If Not mDummy Then
+        If Not mFillingControls Then
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             SetTabProperties()
             System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -166,102 +166,102 @@ Friend Class ctlEditProject
     End Sub
 
     ''' <summary>
-    ''' The mDummy guard lets UpdateGeneralTab fill the box without writing back. The handlers below
+    ''' The mFillingControls guard lets UpdateGeneralTab fill the box without writing back. The handlers below
     ''' follow the same rule.
     ''' </summary>
     Private Sub txtAddress_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAddress.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADDRESS").value = txtAddress.Text
         End If
 
     End Sub
 
     Private Sub txtAdviserAddress_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserAddress.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADVISERADDRESS").value = txtAdviserAddress.Text
         End If
     End Sub
 
     Private Sub txtAdviserCity_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserCity.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADVISERCITY").value = txtAdviserCity.Text
         End If
     End Sub
 
     Private Sub txtAdviserCountry_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserCountry.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADVISERCOUNTRY").value = txtAdviserCountry.Text
         End If
     End Sub
 
     Private Sub txtAdviserName_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserName.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADVISERNAME").value = txtAdviserName.Text
         End If
     End Sub
 
     Private Sub txtAdviserZip_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtAdviserZip.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ADVISERZIP").value = txtAdviserZip.Text
         End If
     End Sub
 
     Private Sub txtCaseNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCaseNo.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_CASENO").value = txtCaseNo.Text
         End If
     End Sub
 
     Private Sub txtCity_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCity.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_CITYNAME").value = txtCity.Text
         End If
     End Sub
 
     Private Sub txtComments_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtComments.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_COMMENT").value = txtComments.Text
         End If
     End Sub
     Private Sub txtCountry_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCountry.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_COUNTRY").value = txtCountry.Text
         End If
     End Sub
 
     Private Sub txtCustomerNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCustomerNo.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_CUSTOMERNO").value = txtCustomerNo.Text
         End If
     End Sub
     Private Sub txtCustomerName_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtCustomerName.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_CUSTOMERNAME").value = txtCustomerName.Text
         End If
     End Sub
 
     Private Sub txtMatricleNo_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtMatricleNo.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_MATRICLENO").value = txtMatricleNo.Text
         End If
     End Sub
 
     Private Sub txtReviewer_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtReviewer.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_REVIEWER").value = txtReviewer.Text
         End If
     End Sub
 
     Private Sub txtBuildingCase_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtBuildingCase.TextChanged
-        ' And does not short-circuit, so the property lookup runs even while mDummy is set. Unlike
+        ' And does not short-circuit, so the property lookup runs even while mFillingControls is set. Unlike
         ' the other handlers, this one writes only when the entity has the property.
-        If Not mDummy And Not mEntity.Properties.Item("PROP_BUILDINGCASE") Is Nothing Then
+        If Not mFillingControls And Not mEntity.Properties.Item("PROP_BUILDINGCASE") Is Nothing Then
             mEntity.Properties.Item("PROP_BUILDINGCASE").value = txtBuildingCase.Text
         End If
     End Sub
 
     Private Sub txtZip_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtZip.TextChanged
-        If Not mDummy Then
+        If Not mFillingControls Then
             mEntity.Properties.Item("PROP_ZIPCODE").value = txtZip.Text
         End If
     End Sub
@@ -304,7 +304,7 @@ Friend Class ctlEditProject
         If refEntity Is Nothing Then
             Me.ctlEditDocument.SetEntity(Nothing, "", True)
         Else
-            mDummy = True
+            mFillingControls = True
             tabMain.Visible = False
 
             Dim refProjectype As Velvotro.RegistryNode
@@ -328,10 +328,10 @@ Friend Class ctlEditProject
             ' The document chapters page is shown only for the two security levels tested here.
             TabVisible(2, MACRO_ITEMPROJECT(refEntity).ProjectUser.SecurityLevel = 4 Or MACRO_ITEMDATABASE(refEntity).UserSecurityLevel = 2)
             ' The tab must be chosen before this call, because SetTabProperties loads whichever
-            ' page SelectedIndex names. UpdateGeneralTab and the comments case clear mDummy
+            ' page SelectedIndex names. UpdateGeneralTab and the comments case clear mFillingControls
             ' themselves, so any step added after this call runs with the handlers live.
             SetTabProperties()
-            mDummy = False
+            mFillingControls = False
             tabMain.Visible = True
 
         End If
@@ -359,7 +359,7 @@ Friend Class ctlEditProject
 
     End Sub
     Private Sub UpdateGeneralTab()
-        mDummy = True
+        mFillingControls = True
 
         Dim prpProperties As Velvotro.Properties
         Dim blnEnabled As Boolean
@@ -483,7 +483,7 @@ Friend Class ctlEditProject
 
         txtCaseNo.Focus()
 
-        mDummy = False
+        mFillingControls = False
     End Sub
     Private Sub SetTabProperties()
         If Not mEntity Is Nothing Then
@@ -491,11 +491,11 @@ Friend Class ctlEditProject
                 Case 0
                     UpdateGeneralTab()
                 Case 1
-                    mDummy = True
+                    mFillingControls = True
                     ' Appending empty text turns a Nothing or DBNull value into empty text.
                     txtComments.Text = mEntity.Properties.Item("PROP_COMMENT").value & ""
                     txtComments.Enabled = ControlEnabled
-                    mDummy = False
+                    mFillingControls = False
                 Case 2
                     Me.ctlEditDocument.SetEntity(mEntity, "RL_CHAPTER", True)
             End Select

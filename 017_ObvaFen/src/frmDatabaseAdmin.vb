@@ -7,7 +7,7 @@ Friend Class frmDatabaseAdmin
 
     Private mDatabase As Database
     Private mUser As User
-    Private fDummy As Boolean
+    Private fFillingControls As Boolean
 
     ''' <summary>
     ''' Call this before using the form. Every user action reads mDatabase.
@@ -147,7 +147,7 @@ Friend Class frmDatabaseAdmin
         Try
             ' Only a user's click gets past this check. Changes made by the selection code, or
             ' made while no user is selected, are ignored.
-            If (Not fDummy) AndAlso (mUser IsNot Nothing) Then
+            If (Not fFillingControls) AndAlso (mUser IsNot Nothing) Then
                 If mUser.CanDelete Then
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                     ' Unchecking the box deactivates the user by marking it deleted. The user
@@ -256,11 +256,11 @@ Friend Class frmDatabaseAdmin
             Me.btnDelete.Enabled = mUser.CanDelete
             ' Set while the box is synced to the selected user, so the CheckStateChanged handler
             ' does not save that change back.
-            fDummy = True
+            fFillingControls = True
             ' In Visual Basic, Not False is -1 and Not True is 0, so an active user gives 1
             ' (Checked) and a deleted user gives 0 (Unchecked).
             Me.chkActive.CheckState = Math.Abs(CInt(Not mUser.Deleted))
-            fDummy = False
+            fFillingControls = False
 
         End If
 
