@@ -86,10 +86,8 @@ Public Class IndexManagerImpl
     Private Function GetIndexPath(ByVal databaseGuid As String) As String
         mWriteLog("IndexManagerImpl:GetIndexPath()")
 
-        Dim path As String
         ' For example, base "C:\Idx" and guid "abc" give "C:\Idx\Xapian\abc".
-        path = mIndexBasePath + "\Xapian\" + databaseGuid
-        Return path
+        Return mIndexBasePath + "\Xapian\" + databaseGuid
     End Function
 #End Region
 

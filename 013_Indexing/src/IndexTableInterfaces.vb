@@ -31,8 +31,7 @@ Public Class TextExtractor
     ''' </summary>
     Dim mRtfProcessor As Object
     Sub New()
-        Dim RtfProcessor = New XSearch.XRTFProcessor
-        mRtfProcessor = RtfProcessor
+        mRtfProcessor = New XSearch.XRTFProcessor
     End Sub
 
     Public Function ExtractText(ByVal text As String) As String

@@ -17,8 +17,7 @@ Public Class PublicServiceProvider
 
     Private Function ConnectToDataLayer(ByVal address As String) As Object
         Utility.Remoting.DefaultInstance.RegisterType(GetType(KernelData.RemotePublicServices), address)
-        Dim Data As Object = New KernelData.RemotePublicServices
-        Return Data
+        Return New KernelData.RemotePublicServices
     End Function
 
 End Class
