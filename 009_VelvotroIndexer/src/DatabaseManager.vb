@@ -215,7 +215,7 @@ Public Class DatabaseManager
         For Each userEntity In dataContext.GetTable(Of Indexing.Users)()
             'write to logg
             mWriteLog.Invoke("dataContext.GetTable(Of Users)")
-            If CInt(userEntity.userSecurityLevel) = 2 Then
+            If CInt(userEntity.userSecurityLevel) = User.enmSecurityLevel.Admin Then
                 Return userEntity
             End If
         Next

@@ -264,7 +264,7 @@ Partial Public Class EntityServices
             Using dr
                 dt = ReaderToDataTable(dr)
                 dwRecordCount = dt.Rows.Count
-                dwPageSize = 50
+                dwPageSize = RECORDSET_PAGESIZE
 
                 SearchFilesByType = New DataTableReader(dt)
             End Using

@@ -430,7 +430,7 @@ Partial Public Class Database
                 If mApplicationVersion.AllowProjectImport Then
                     ' This case reads CurrentUser.SecurityLevel, while the other cases read
                     ' UserSecurityLevel.
-                    If Me.Connected AndAlso Me.CurrentUser.SecurityLevel = 2 Then
+                    If Me.Connected AndAlso Me.CurrentUser.SecurityLevel = User.enmSecurityLevel.Admin Then
                         menuItem = NodeLib.Enums.enmButtonStatus.btnEnabled
                     End If
                 Else
@@ -458,7 +458,7 @@ Partial Public Class Database
 
             Case NodeLib.Enums.enmButtonActions.btnEditDatabaseInternetShared
                 'Make read only
-                If (Me.Connected() And ((Not Me.Entity_Location.IsRemote) And (Me.UserSecurityLevel = 2))) Then
+                If (Me.Connected() And ((Not Me.Entity_Location.IsRemote) And (Me.UserSecurityLevel = User.enmSecurityLevel.Admin))) Then
                     If Me.InternetShared Then
                         menuItem = menuItem Or NodeLib.Enums.enmButtonStatus.btnEnabled
                     Else
@@ -468,7 +468,7 @@ Partial Public Class Database
 
             Case NodeLib.Enums.enmButtonActions.btnDisableEditDatabaseInternetShared
                 'Make read only
-                If (Me.Connected() And ((Not Me.Entity_Location.IsRemote) And (Me.UserSecurityLevel = 2))) Then
+                If (Me.Connected() And ((Not Me.Entity_Location.IsRemote) And (Me.UserSecurityLevel = User.enmSecurityLevel.Admin))) Then
                     If Not Me.InternetShared Then
                         menuItem = menuItem Or NodeLib.Enums.enmButtonStatus.btnEnabled
                     Else
@@ -485,18 +485,18 @@ Partial Public Class Database
                 'MultiLingual
 
             Case NodeLib.Enums.enmButtonActions.btnDeleteProject
-                If (Me.Connected And Not Me.Entity_Location.IsRemote() And Me.UserSecurityLevel = 2) Then
+                If (Me.Connected And Not Me.Entity_Location.IsRemote() And Me.UserSecurityLevel = User.enmSecurityLevel.Admin) Then
                     menuItem = NodeLib.Enums.enmButtonStatus.btnEnabled
                 End If
 
             Case NodeLib.Enums.enmButtonActions.btnViewEditCustomerBank
-                If (Me.Connected And Me.UserSecurityLevel = 2) Then
+                If (Me.Connected And Me.UserSecurityLevel = User.enmSecurityLevel.Admin) Then
                     menuItem = NodeLib.Enums.enmButtonStatus.btnEnabled
                 End If
 
             Case NodeLib.Enums.enmButtonActions.btnTranslationReview
 
-                If (Me.Connected And Me.UserSecurityLevel = 2) Then
+                If (Me.Connected And Me.UserSecurityLevel = User.enmSecurityLevel.Admin) Then
                     menuItem = NodeLib.Enums.enmButtonStatus.btnEnabled
                 End If
 

@@ -101,9 +101,9 @@ Imports VB = Microsoft.VisualBasic
             ' Any level other than 1 or 2, including the default 0, shows as the last name.
             Select Case m.SecurityLevel
                 '---------------------------------------------------
-                Case 2
+                Case enmSecurityLevel.Admin
                     SecurityLevelName = "Database administrator"
-                Case 1
+                Case enmSecurityLevel.User
                     SecurityLevelName = "Bruger" 'str102.
                 Case Else
                     SecurityLevelName = "Gæst" 'str103.
