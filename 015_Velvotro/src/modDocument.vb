@@ -408,9 +408,6 @@ Module modDocument
 
     Private Sub DOCUMENT_PRINT_AUTOTEXT(ByVal refDocEntity As EntityDocument, ByVal refDescType As RegistryNode,
                                         Optional ByRef autoTextXml As System.Xml.Linq.XDocument = Nothing, Optional revisionId As String = Nothing)
-        'Issue 1: Double heading level were creating double heading and too deep for doc.
-        'Issue 2: Better query strategy for printing subchapters. 
-
         refDocEntity.CurrentHeadingLevel = refDocEntity.CurrentHeadingLevel + 1
         ' Restarts the counter that DOCUMENT_PRINTENTITY appends to the chapter number, so
         ' numbering begins again for each auto-text block.

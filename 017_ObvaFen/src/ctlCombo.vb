@@ -158,7 +158,6 @@ Public Overrides Function PreProcessMessage(ByRef message As System.Windows.Form
 		Dim KeyCode As System.Windows.Forms.Keys
 		' The low 16 bits of WParam hold the virtual key code.
 		KeyCode = message.WParam.ToInt32 And &HFFFF
-           'BUG 63807 - Find Empty Delete Button doesn't work.
            If KeyCode = System.Windows.Forms.Keys.Delete Then
                ' Delete skips the base key preprocessing on both key down and key up.
                Return False
