@@ -30,11 +30,11 @@ Partial Public Class EntityServices
         ' *********************************************************************************
         '  Description:	Search entities. Returns sub recordset
         '  Returns:		recordset of entities
-        '  Modified:	28-07-2014  (Issue 3321, 3327)
+        '  Modified:	28-07-2014
         '               - Adding new parameter name strWorkGUID
-        '               09-10-2014  (Issue 3510)
+        '               09-10-2014
         '               - Change filter condition
-        '               15-05-2016 Issue 4824 - Added option to search ALL status types, not only STATUS_OK and STATUS_DRAFT
+        '               15-05-2016 - Added option to search ALL status types, not only STATUS_OK and STATUS_DRAFT
         ' *********************************************************************************
 
         Try
