@@ -312,12 +312,12 @@ namespace AlvaLor
                 {
                     previousTable = previousTable.PreviousSibling;
                 }
-                string previosTableRowCount = previousTable.Attributes.GetNamedItem("rowcount").Value;
+                string previousTableRowCount = previousTable.Attributes.GetNamedItem("rowcount").Value;
                 string currentTableRowCount = genericNode.Attributes.GetNamedItem("rowcount").Value;
 
                 // Only tables with identical rowcount text are merged; "3" and "03" count as
                 // different.
-                if (previosTableRowCount != currentTableRowCount)
+                if (previousTableRowCount != currentTableRowCount)
                 {
                     return;
                 }

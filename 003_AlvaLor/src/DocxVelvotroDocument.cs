@@ -12,10 +12,10 @@ namespace AlvaLor
     /// </summary>
     class DocXVelvotroDocument : DocxWorkdescription
     {
-        internal DocXVelvotroDocument(DocxXMLParser parser, bool useHightLight,
+        internal DocXVelvotroDocument(DocxXMLParser parser, bool useHighLight,
             bool skipUnnumberedHeadings, bool tortalinParadigm, HeaderFooterFactory factory,
             UKGLayoutFactory ukgFactory) : 
-            base(parser, useHightLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
+            base(parser, useHighLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
         {                    
         }
 

@@ -19,10 +19,10 @@ namespace AlvaLor
         protected int mCurrentChapterNumber;
         private bool mNotFirstBuildingPart = false;
 
-        internal DocxWorkdescription(DocxXMLParser parser, bool useHightLight,
+        internal DocxWorkdescription(DocxXMLParser parser, bool useHighLight,
             bool skipUnnumberedHeadings, bool tortalinParadigm, HeaderFooterFactory factory, 
             UKGLayoutFactory ukgFactory) : 
-            base(parser, useHightLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
+            base(parser, useHighLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
         {
         }
 
@@ -184,9 +184,9 @@ namespace AlvaLor
     /// </summary>
     class DocxWorkdescriptionRestartPageNumbers : DocxWorkdescription
     {
-        internal DocxWorkdescriptionRestartPageNumbers(DocxXMLParser parser, bool useHightLight,
+        internal DocxWorkdescriptionRestartPageNumbers(DocxXMLParser parser, bool useHighLight,
             bool skipUnnumberedHeadings, bool tortalinParadigm, HeaderFooterFactory factory, UKGLayoutFactory ukgFactory) :
-            base(parser, useHightLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
+            base(parser, useHighLight, skipUnnumberedHeadings, tortalinParadigm, factory, ukgFactory)
         {                    
         }
 

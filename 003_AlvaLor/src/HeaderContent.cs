@@ -128,32 +128,32 @@ namespace AlvaLor
     public class DocxHeader  : Header
     {
         private int mBorderWidth = 2;
-        public DocxHeader(HeaderContentBase content, HeaderLayout layout_, bool showPageNumers_)
+        public DocxHeader(HeaderContentBase content, HeaderLayout layout_, bool showPageNumbers_)
         {
-            Paragraph devloper = new Paragraph();
-            devloper.StyleName = DocxStyles.HEADER_STYLE;
-            devloper.Spacing = new Spacing();
-            devloper.Spacing.After = 100;
-            devloper.Spacing.Before = 100;
-            devloper.Indentation = new Indentation();
-            devloper.Indentation.Left = layout_.Left;
+            Paragraph developer = new Paragraph();
+            developer.StyleName = DocxStyles.HEADER_STYLE;
+            developer.Spacing = new Spacing();
+            developer.Spacing.After = 100;
+            developer.Spacing.Before = 100;
+            developer.Indentation = new Indentation();
+            developer.Indentation.Left = layout_.Left;
             // One right tab at Tab3 pushes the building project to the right edge, after the
             // developer name.
-            devloper.Tabs.Add(new Tab(layout_.Tab3, TabType.Right));
+            developer.Tabs.Add(new Tab(layout_.Tab3, TabType.Right));
 
             foreach (IParagraphContent item in content.DeveloperName)
             {
-                devloper.Add(item);
+                developer.Add(item);
             }
             Run tab = new Run();
             tab.AddTab();
-            devloper.Add(tab);
+            developer.Add(tab);
             foreach (IParagraphContent item in content.BuildingProject)
             {
-                devloper.Add(item);
+                developer.Add(item);
             }
 
-            this.Add(devloper);
+            this.Add(developer);
             // This single Spacing object is shared by the four framed paragraphs, so changing it
             // on one changes all of them.
             Spacing spacing = new Spacing();
@@ -249,7 +249,7 @@ namespace AlvaLor
 
             // Without page numbers the label, the number and the total are all left out, and the
             // sub chapter line stays empty.
-            if (showPageNumers_)
+            if (showPageNumbers_)
             {
                 Run run = new Run();
                 run.AddTab();
@@ -291,7 +291,7 @@ namespace AlvaLor
             subchapter.Indentation.Hanging = 0;
 
 
-            if (showPageNumers_)
+            if (showPageNumbers_)
             {
                 foreach (IParagraphContent item in content.SubChapterName)
                 {

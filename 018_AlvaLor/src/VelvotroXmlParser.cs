@@ -137,7 +137,7 @@ namespace AlvaLor
 
 
         #region textmapping function overrides
-        protected override void AddAfsnit(XmlNode genericNode, object current, object parent, object parentColum)
+        protected override void AddAfsnit(XmlNode genericNode, object current, object parent, object parentColumn)
         {
             Link link;
             var buildingpartAttributeValue = genericNode.Attributes.GetNamedItem("bygningsdel"); 
@@ -508,11 +508,11 @@ namespace AlvaLor
             MemoryStream jpegMemory = new MemoryStream();
 
             image.Save(jpegMemory, ImageFormat.Jpeg);
-            int pichwgoal = Convert.ToInt32(genericNode.Attributes.GetNamedItem("picwgoal").Value);
+            int picwgoal = Convert.ToInt32(genericNode.Attributes.GetNamedItem("picwgoal").Value);
             int pichgoal = Convert.ToInt32(genericNode.Attributes.GetNamedItem("pichgoal").Value);
             int scaleheight = Convert.ToInt32(genericNode.Attributes.GetNamedItem("scaleheight").Value);
             int scalewidth = Convert.ToInt32(genericNode.Attributes.GetNamedItem("scalewidth").Value);
-            RtfPictureProperties pp = new RtfPictureProperties(RtfPictureType.Jpeg, null, scalewidth, scaleheight, pichwgoal, pichgoal, null, null, null);
+            RtfPictureProperties pp = new RtfPictureProperties(RtfPictureType.Jpeg, null, scalewidth, scaleheight, picwgoal, pichgoal, null, null, null);
             writingVisitor.AddImage(jpegMemory.ToArray(), pp);
 
 

@@ -21,10 +21,10 @@ namespace AlvaLor
 				// heading.
 				if (this.currentSection.FirstSection)
 				{ // Don't add heading
-					TextParagraph paragraphh = new TextParagraph();
-					paragraphh.SpacingAfter = 10.0;
-					paragraphh.Fragments.Add(new LineBreakFragment());
-					this.currentSection.Paragraphs.Add(paragraphh);
+					TextParagraph paragraph = new TextParagraph();
+					paragraph.SpacingAfter = 10.0;
+					paragraph.Fragments.Add(new LineBreakFragment());
+					this.currentSection.Paragraphs.Add(paragraph);
 				}
 				else
 					this.CreateHeading(0, headline, level, false, false);

@@ -95,13 +95,13 @@ namespace Privelia.Rtf.Core
         /// Creates the destination once and reuses it on later calls; the handler is attached only
         /// at creation, so repeated calls never add a second subscription.
         /// </summary>
-        public static T Instance<T>(ref T destination, DestinationEventFunc onResultHanlder) where T : DestinationBase, new()
+        public static T Instance<T>(ref T destination, DestinationEventFunc onResultHandler) where T : DestinationBase, new()
         {
             if (destination == null)
             {
                 destination = new T();
-                if (onResultHanlder != null)
-                    destination.OnResult += onResultHanlder;
+                if (onResultHandler != null)
+                    destination.OnResult += onResultHandler;
             }
             return destination;
         }
