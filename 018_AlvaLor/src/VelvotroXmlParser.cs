@@ -722,10 +722,10 @@ namespace VelvotroXmlParser
         {
             // Each description gets a new parser bound to the innermost open project. Empty
             // chapters and building parts are kept, and no character converter is given.
-            AlvaLor.VelvotroXmlParser alvaLorLud = new AlvaLor.VelvotroXmlParser(mProjectStack.Peek(), false, false, null);
+            AlvaLor.VelvotroXmlParser parser = new AlvaLor.VelvotroXmlParser(mProjectStack.Peek(), false, false, null);
             XmlDocument doc= new XmlDocument();
             doc.Load(description.CreateReader());
-            alvaLorLud.Parse(doc, Velvotro.Desktop.DefaultInstance.Settings.XSDPath);
+            parser.Parse(doc, Velvotro.Desktop.DefaultInstance.Settings.XSDPath);
         }
     }//class
 }

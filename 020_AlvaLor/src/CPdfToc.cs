@@ -48,24 +48,24 @@ namespace AlvaLor
         {
             Drawing drawing = new Drawing();
             drawing.Width = cellWidth;
-            string tmpText = CPdfHyphenation.HyphenateText(entryText, bold ? pdfDocument.layout.Document.DefaultBoldFont :
+            string hyphenatedText = CPdfHyphenation.HyphenateText(entryText, bold ? pdfDocument.layout.Document.DefaultBoldFont :
                     pdfDocument.layout.Document.DefaultFont, fontSize, bold, cellWidth, true, 0, 0);
             // The hyphenator marks line breaks with '\r'; every piece except the last becomes its
             // own shape, and the last continues as entryText.
-            if (tmpText.Contains("\r"))
+            if (hyphenatedText.Contains("\r"))
             {
-                string[] temp = tmpText.Split(new char[] { '\r' });
-                for (int count = 0; count < temp.Length - 1; count++)
+                string[] lines = hyphenatedText.Split(new char[] { '\r' });
+                for (int count = 0; count < lines.Length - 1; count++)
                 {
-                    TextShape tsTemp;
+                    TextShape lineTextShape;
                     if (bold)
-                        tsTemp = new TextShape(0, 0, temp[count], pdfDocument.layout.Document.DefaultBoldFont, fontSize);
+                        lineTextShape = new TextShape(0, 0, lines[count], pdfDocument.layout.Document.DefaultBoldFont, fontSize);
                     else
-                        tsTemp = new TextShape(0, 0, temp[count], pdfDocument.layout.Document.DefaultFont, fontSize);
-                    tsTemp.Bold = bold;
-                    drawing.Shapes.Add(tsTemp);
+                        lineTextShape = new TextShape(0, 0, lines[count], pdfDocument.layout.Document.DefaultFont, fontSize);
+                    lineTextShape.Bold = bold;
+                    drawing.Shapes.Add(lineTextShape);
                 }
-                entryText = temp[temp.Length - 1];
+                entryText = lines[lines.Length - 1];
             }
             TextShape entryTextShape;
             if (bold)

@@ -835,10 +835,10 @@ namespace AlvaLor
 			catch (Exception)
 			{}
 
-			double confind = 0;
+			double leftMargin = 0;
 			try
 			{
-				confind = new Unit(int.Parse(
+				leftMargin = new Unit(int.Parse(
 					genericNode.Attributes.GetNamedItem("marginLeft").Value),
 					UnitType.Mm);
 			}
@@ -874,7 +874,7 @@ namespace AlvaLor
 				TextParagraph paragraph = new TextParagraph();
 				paragraph.LineSpacing = (double)pdfDocument.layout.Document.LineSpacing_points;
 					
-				paragraph.LeftIndentation = confind;
+				paragraph.LeftIndentation = leftMargin;
 				paragraph.FirstLineIndentation = ind;
 				paragraph.HorizontalAlignment = align;
 				
@@ -906,7 +906,7 @@ namespace AlvaLor
 						Drawing dr = new Drawing();
 						MultilineTextShape multi = new MultilineTextShape();
 						
-						multi.LeftMargin = confind;
+						multi.LeftMargin = leftMargin;
 
 						multi.FirstLineIndentation = ind;
 						multi.HorizontalAlignment = align;
@@ -929,7 +929,7 @@ namespace AlvaLor
 				else
 				{
 					TextParagraph paragraph = new TextParagraph();
-					paragraph.LeftIndentation = confind;
+					paragraph.LeftIndentation = leftMargin;
 
 					paragraph.FirstLineIndentation = ind;
 					paragraph.HorizontalAlignment = align;
@@ -1088,9 +1088,9 @@ namespace AlvaLor
 							string[] seps = new string[] { "\r" };
 							// Every "\r" becomes its own LineBreakFragment. Empty pieces add no
 							// text fragment. For example, "a\r\rb" gives a, break, break, b.
-							string[] test = lastAdded.Text.Split(seps, StringSplitOptions.None);
+							string[] pieces = lastAdded.Text.Split(seps, StringSplitOptions.None);
 							bool first = true;
-							foreach (string t in test)
+							foreach (string t in pieces)
 							{
 								if (first) first = false;
 								else frags.Add(new LineBreakFragment());

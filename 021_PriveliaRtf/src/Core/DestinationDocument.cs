@@ -264,7 +264,7 @@ namespace Privelia.Rtf.Core
         {
             bool wasTagText = false;
             string lastTagFound = string.Empty;
-            const string forestiage = "##";
+            const string tagPrefix = "##";
             const string verticalExportTag = "##vertikaleksport##";
             const string newPageTag = "##nyside##";
             const string doubleClickHint = "(Dobbeltklik for at fjerne markeringen)";
@@ -273,7 +273,7 @@ namespace Privelia.Rtf.Core
             int scan = 0;
             do
             {
-                int beginning = text.IndexOf(forestiage, scan, StringComparison.Ordinal);
+                int beginning = text.IndexOf(tagPrefix, scan, StringComparison.Ordinal);
                 if (beginning < 0) break;
 
                 if (BinaryConstructorsTags.IsTag(text, beginning, verticalExportTag))
@@ -294,7 +294,7 @@ namespace Privelia.Rtf.Core
                 {
                     // A "##" that starts no known tag is left in the text; the scan resumes after
                     // it.
-                    scan = beginning + forestiage.Length;
+                    scan = beginning + tagPrefix.Length;
                 }
 
                 if (lastTagFound != string.Empty)
@@ -322,16 +322,16 @@ namespace Privelia.Rtf.Core
                 // produce an empty text block on its end.
                 tagsInParagraph = true;
 
-                int forestitaCount = text.Length - i;
+                int tailLength = text.Length - i;
                 if (documentTextBuilder.Length > 0)
                 {
-                    if (forestitaCount > 0)
-                        documentTextBuilder.Append(text, i, forestitaCount);
+                    if (tailLength > 0)
+                        documentTextBuilder.Append(text, i, tailLength);
                     text = documentTextBuilder.ToString();
                     documentTextBuilder.Length = 0;
                 }
-                else if (forestitaCount > 0)
-                    text = text.Substring(i, forestitaCount);
+                else if (tailLength > 0)
+                    text = text.Substring(i, tailLength);
                 else
                     text = string.Empty;
             }

@@ -282,7 +282,7 @@ namespace Privelia.Rtf.Writing {
 			bool bold, bool italic, UnderlineType underline,
 			bool subscript, bool superscript, bool strike)
 		{
-			var tempText = new CVCharFormattingInfo(
+			var savedFormatting = new CVCharFormattingInfo(
 				this.currentFontName, this.currentFontSize, this.currentForegroundColor, this.currentBackgroundColor, 
 				this.currentBold, this.currentItalic, this.currentUnderline, this.currentSubscript, this.currentSuperscript, this.currentStrike);
 			body.WriteGroupStart("field");
@@ -296,16 +296,16 @@ namespace Privelia.Rtf.Writing {
 			AddTextFragment(text, fontFamily, fontSize, fontForeground, fontBackground, bold, italic, underline, subscript, superscript, strike);
 			body.WriteGroupEnd();
 			body.WriteGroupEnd();
-			this.currentFontName = tempText.FontName;
-			this.currentFontSize = tempText.FontSize;
-			this.currentForegroundColor = tempText.ForegroundColor;
-			this.currentBackgroundColor = tempText.BackgroundColor;
-			this.currentBold = tempText.Bold;
-			this.currentItalic = tempText.Italic;
-			this.currentStrike = tempText.Strike;
-			this.currentUnderline = tempText.Underline;
-			this.currentSubscript = tempText.Subscript;
-			this.currentSuperscript = tempText.Superscript;
+			this.currentFontName = savedFormatting.FontName;
+			this.currentFontSize = savedFormatting.FontSize;
+			this.currentForegroundColor = savedFormatting.ForegroundColor;
+			this.currentBackgroundColor = savedFormatting.BackgroundColor;
+			this.currentBold = savedFormatting.Bold;
+			this.currentItalic = savedFormatting.Italic;
+			this.currentStrike = savedFormatting.Strike;
+			this.currentUnderline = savedFormatting.Underline;
+			this.currentSubscript = savedFormatting.Subscript;
+			this.currentSuperscript = savedFormatting.Superscript;
 		}
 
 		// <span bold>text</span> ===>  {\f1\fs18\cf1\b text}
@@ -331,9 +331,9 @@ namespace Privelia.Rtf.Writing {
 			
 			if (ValueUpdate(ref this.currentBackgroundColor, fontBackground))
 				{
-				int tempBackColor = this.colorTable.GetColorIndex(fontBackground);
-				body.WriteControlWord("highlight", tempBackColor);
-				body.WriteControlWord("cb", tempBackColor);
+				int backgroundColorIndex = this.colorTable.GetColorIndex(fontBackground);
+				body.WriteControlWord("highlight", backgroundColorIndex);
+				body.WriteControlWord("cb", backgroundColorIndex);
 				}
 			
 			if (ValueUpdate(ref this.currentBold, bold))
