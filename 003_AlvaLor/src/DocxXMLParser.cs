@@ -105,13 +105,13 @@ namespace AlvaLor
             // logged in finally and then still propagates to the caller.
             try
             {
-                using (XmlTextReader mReader = new XmlTextReader(templateFileName))
+                using (XmlTextReader reader = new XmlTextReader(templateFileName))
                 {
                     // The resolver is cleared so the template cannot pull in external entities or
                     // DTDs while it loads.
-                    mReader.XmlResolver = null;
+                    reader.XmlResolver = null;
                     XmlDocument doc = new XmlDocument();
-                    doc.Load(mReader);
+                    doc.Load(reader);
                     // Get some secifics regarding the headings
                     XmlNodeList data = doc.SelectNodes("//headings");
                     foreach (XmlNode node in data)

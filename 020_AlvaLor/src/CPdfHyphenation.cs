@@ -71,7 +71,7 @@ namespace AlvaLor
             {
                 OffSet = 0;
             }
-            string word = "";
+            string separator = "";
             string ret = "";
             Stack<String> stack = new Stack<String>();
             ArrayList list = new ArrayList();
@@ -179,19 +179,19 @@ namespace AlvaLor
                 {
                     // A separating space is added only while more items remain, so the last word
                     // has no trailing space.
-                    word = (stack.Count > 1) ? " " : "";
-                    string str = "";
+                    separator = (stack.Count > 1) ? " " : "";
+                    string nextWord = "";
                     // Leading spaces are trimmed only at the true start of a line, where OffSet is
                     // zero and the row is empty.
                     if (OffSet == 0 && row.Length == 0)
                     {
-                        str = stack.Pop().TrimStart(' ');
+                        nextWord = stack.Pop().TrimStart(' ');
                     }
                     else
                     {
-                        str = stack.Pop();
+                        nextWord = stack.Pop();
                     }
-                    row = row + str + word;
+                    row = row + nextWord + separator;
                     NoBreakSpaceOffSet = 0;
                 }
             }

@@ -487,15 +487,15 @@ namespace AlvaLor
                     }
 
                 // page number and publication footer on the left page of a spread
-                Area myLogo = new Area(marginleftpos,
+                Area leftFooterArea = new Area(marginleftpos,
                          Section.Margin.Bottom,  
                          (Section.PageSize.Width / 2 - Section.Margin.Left),  
                          pdfDocument.layout.Document.Footer.Height_mm + pdfDocument.layout.Document.Footer.SpacingBefore_mm);
 
-                myLogo.Middle = false;
-                myLogo.Last = false;
-                TextParagraph TextTest = new TextParagraph();
-                TextTest.SpacingBefore = pdfDocument.layout.Document.Footer.SpacingBefore_mm;
+                leftFooterArea.Middle = false;
+                leftFooterArea.Last = false;
+                TextParagraph leftFooterParagraph = new TextParagraph();
+                leftFooterParagraph.SpacingBefore = pdfDocument.layout.Document.Footer.SpacingBefore_mm;
                 // The left half of the spread shows the page number before the one just
                 // incremented. For example, if e.PageNumber becomes 8 here, the left footer prints
                 // 7.
@@ -503,17 +503,17 @@ namespace AlvaLor
                          fragment1.Font = pdfDocument.layout.Document.DefaultFont;
                 fragment1.FontSize = (double)pdfDocument.layout.Document.Footer.FontSize_points;
                 fragment1.Bold = true;
-                TextTest.Fragments.Add(fragment1);
+                leftFooterParagraph.Fragments.Add(fragment1);
  
                 Fragment fragment2 = new Fragment("  tortalin " + stamdata.Bipsstamdata.Publikationsnummer + " / " + stamdata.PublikationsDato);
                             fragment2.PreserveWhiteSpace = true;
                          fragment2.Font = pdfDocument.layout.Document.DefaultFont;
                 fragment2.FontSize = (double)pdfDocument.layout.Document.Footer.FontSize_points;
                 fragment2.Bold = false;
-                            TextTest.Fragments.Add(fragment2);
-                myLogo.Paragraphs.Add(TextTest);
+                            leftFooterParagraph.Fragments.Add(fragment2);
+                leftFooterArea.Paragraphs.Add(leftFooterParagraph);
 
-                Section.BackgroundAreas.Add(myLogo);
+                Section.BackgroundAreas.Add(leftFooterArea);
                     }
                 }
 
