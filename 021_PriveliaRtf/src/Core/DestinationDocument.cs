@@ -123,17 +123,17 @@ namespace Privelia.Rtf.Core
         private ReadOnlyDictionary<string, ControlWordToTextFunc> ControlToTextHandlers()
         {
             Dictionary<string, ControlWordToTextFunc> dict = new Dictionary<string, ControlWordToTextFunc>();
-            dict["tab"]                                 = (param) => textTokenMerger.Append('\t');
-            dict["emdash"]                              = (param) => textTokenMerger.Append('—');
-            dict["endash"]                              = (param) => textTokenMerger.Append('–');
-            dict["emspace"]                             = (param) => textTokenMerger.Append('\u2003');
-            dict["enspace"]                             = (param) => textTokenMerger.Append('\u2002');
-            dict["qmspace"]                             = (param) => textTokenMerger.Append('\u2005');
-            dict["bullet"]                              = (param) => textTokenMerger.Append('•');
-            dict["lquote"]                              = (param) => textTokenMerger.Append('‘');
-            dict["rquote"]                              = (param) => textTokenMerger.Append('’');
-            dict["ldblquote"]                           = (param) => textTokenMerger.Append('“');
-            dict["rdblquote"]                           = (param) => textTokenMerger.Append('”');
+            dict["tab"]                                 = (param) => textTokenMerger.Append(SpecialChars.Tab);
+            dict["emdash"]                              = (param) => textTokenMerger.Append(SpecialChars.EmDash);
+            dict["endash"]                              = (param) => textTokenMerger.Append(SpecialChars.EnDash);
+            dict["emspace"]                             = (param) => textTokenMerger.Append(SpecialChars.EmSpace);
+            dict["enspace"]                             = (param) => textTokenMerger.Append(SpecialChars.EnSpace);
+            dict["qmspace"]                             = (param) => textTokenMerger.Append(SpecialChars.QmSpace);
+            dict["bullet"]                              = (param) => textTokenMerger.Append(SpecialChars.Bullet);
+            dict["lquote"]                              = (param) => textTokenMerger.Append(SpecialChars.LQuote);
+            dict["rquote"]                              = (param) => textTokenMerger.Append(SpecialChars.RQuote);
+            dict["ldblquote"]                           = (param) => textTokenMerger.Append(SpecialChars.LDblQuote);
+            dict["rdblquote"]                           = (param) => textTokenMerger.Append(SpecialChars.RDblQuote);
             dict["u"]                                   = OnUnicodeChar;
             dict["'"]                                   = OnChar8Bit;
             dict["cell"]                                = OnTableCellPreview;
