@@ -165,7 +165,7 @@ namespace Privelia.Rtf.Utils
 						result = false;
 						break;
 					}
-					value += (uint)(n << bit);
+					value += n << bit;
 					bit += 4;
 				}
 
