@@ -418,8 +418,7 @@ namespace AlvaLor
                     byte[] bs = new byte[data.Length / 2];
                     for (int i = 0; i < data.Length / 2; i++)
                     {
-                        byte b = Convert.ToByte(data.Substring(i * 2, 2), 16);
-                        bs[i] = b;
+                        bs[i] = Convert.ToByte(data.Substring(i * 2, 2), 16);
                     }
                     object addedObject = AddImage(genericNode, current, parent, bs);
                     if (addedObject != null)
