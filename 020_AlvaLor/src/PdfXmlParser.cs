@@ -102,7 +102,7 @@ namespace AlvaLor
 			column = Math.Max(column, 2);
 
 			// When columns are left over, the table is cloned. The original keeps columns
-			// 0..column-1. The clone keeps column 0 plus column-1 onward, so the first column
+			// 0..column-1. The clone keeps column 0 plus column onward, so the first column
 			// repeats as a row heading. The clone is then split again recursively.
 			if (end>column+1)
 			{
