@@ -33,7 +33,6 @@ namespace AlvaLor
 			columnsTable.ForceWidth = true;
 			// The table is forced to the printable width, and every column and spacer width below
 			// is derived from it.
-			columnsTable.PreferredWidth = PageSize.Width - Margin.Left - Margin.Right;
 			Paragraphs.Add(columnsTable);
 			CPdfParagraphs paragraphs;
 			// One paragraph collection per parser column name. AddRow uses indexes 0 and 1, so it
@@ -46,8 +45,8 @@ namespace AlvaLor
 
 			#endregion
 
-			// Runs after the table is built, so the table width is set again from the section
-			// page size and margins.
+			// SetSectionLayout sets the section page size and margins, so the table width is taken
+			// from them after it.
 			SetSectionLayout();
 			columnsTable.PreferredWidth = PageSize.Width - Margin.Left - Margin.Right;
 		}
