@@ -20,12 +20,13 @@ Public Class Internet
                 End Using
             End Using
 
-            ' 9 is the length of "Address: ". If parsing throws after the read, the raw response
-            ' body is returned instead of "unknown".
+            ' 9 is the length of "Address: ". If the marker is missing or parsing throws after the read,
+            ' "unknown" is returned.
             Dim first As Integer = ipAddress.IndexOf("Address: ") + 9
             Dim last As Integer = ipAddress.LastIndexOf("</body>")
-            ipAddress = ipAddress.Substring(first, (last - first))
+            If first < 9 Then ipAddress = "unknown" Else ipAddress = ipAddress.Substring(first, (last - first))
         Catch ex As Exception
+            ipAddress = "unknown"
         End Try
 
         Return ipAddress
