@@ -1,7 +1,7 @@
 Public Class Color
     Public Shared Function ColorToUint(ByVal color As Drawing.Color) As UInt32
         Dim lngColor As UInt32
-        lngColor = color.R * (2 ^ 16) + color.G * (2 ^ 8) + color.B
+        lngColor = color.B * (2 ^ 16) + color.G * (2 ^ 8) + color.R
         Return lngColor
     End Function
 
