@@ -10,6 +10,10 @@ Public Class Pointer
     End Function
 
     Public Shared Sub FreePtr(ByVal p As IntPtr)
-        mPtrMap(p).Free()
+        Dim gch As GCHandle
+        If mPtrMap.TryGetValue(p, gch) Then
+            mPtrMap.Remove(p)
+            gch.Free()
+        End If
     End Sub
 End Class
