@@ -125,6 +125,7 @@ Public Class DatabaseManager
 
                 ' AdminUser returns Nothing when no user has security level 2.
                 userFound = Me.AdminUser(dataContext)
+                If userFound Is Nothing Then Exit Sub
 
                 RegisteredAlready = True
 
