@@ -130,7 +130,9 @@
             Dim objIterator As Nodes
             Dim blnReturn As Boolean
 
-            If Not Contains(vKey) Then
+            If Contains(vKey) Then
+                GetGuidMatch = Item(vKey)
+            Else
                 For Each objItem In Me
                     ' The cast fails for any child whose SubNodes is not a Nodes.
                     objIterator = CType(objItem.SubNodes(), Nodes)
