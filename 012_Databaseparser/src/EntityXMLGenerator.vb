@@ -145,10 +145,12 @@ Public Class EntityXMLGenerator
     End Sub
 
     Public Sub LeaveDescription() Implements Visitors.DocumentTracker.LeaveDescription
-        ' The two pops undo the two pushes VisitDescription makes when it creates the beskrivelser
-        ' collection: the description element, then the collection.
+        ' Pops the description element, then the beskrivelser collection only when VisitDescription
+        ' pushed one for it.
         mCurrentElement.Pop()
-        mCurrentElement.Pop()
+        If mCurrentElement.Peek.Name = "beskrivelser" Then
+            mCurrentElement.Pop()
+        End If
     End Sub
 
     Public Sub VisitDescription(ByVal textType As String, ByVal strChapterName As String) Implements Visitors.DocumentTracker.VisitDescription
