@@ -77,6 +77,11 @@ Public Class IndexManagerImpl
             Next
         Catch ex As Exception
             mWriteLog(ex.ToString)
+            If indexMap IsNot newIndexMap Then
+                For Each builtIndexer In newIndexMap.Values
+                    builtIndexer.Dispose()
+                Next
+            End If
         End Try
     End Function
 #End Region
@@ -126,6 +131,10 @@ Public Class IndexManagerImpl
 
         ' Remove returns False for an unknown guid instead of throwing, so unregistering twice
         ' does no harm.
+        Dim removedIndexer As Indexer = Nothing
+        If indexMap.TryGetValue(databaseGuid, removedIndexer) Then
+            removedIndexer.Dispose()
+        End If
         indexMap.Remove(databaseGuid)
         mIndexTableMap.Remove(databaseGuid)
 
