@@ -98,6 +98,7 @@ Public Class DatabaseServices
         Dim cnt As Integer = 0
         Dim redo As Boolean
         Dim recordCount As Integer = 0
+        Dim lastError As Exception = Nothing
 
         redo = True
 
@@ -124,11 +125,16 @@ Public Class DatabaseServices
                         End While
 
                         CleanUpChildEntities = cnt
-                    Catch
+                    Catch ex As Exception
                         redo = True
+                        lastError = ex
                     End Try
                 End Using
             End While
+
+            If redo And lastError IsNot Nothing Then
+                Throw New Exception("Kunne ikke rydde op i underentiteter", lastError)
+            End If
         End Using
     End Function
 
@@ -205,6 +211,7 @@ Public Class DatabaseServices
                     Next
 
                     deleteScope.complete()
+                    SaveProjectUsers = True
                     'Ledertype. Finished! on low level.
                 Catch ex As Exception
                     Throw New Exception("Kunne ikke gemmme projektbrugere", ex)
