@@ -28,7 +28,7 @@ Partial Public Class EntityServices
 
             If Len(strEntreprise) > 0 Then
                 If Len(strEntityType) > 0 Then
-                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " FROM Entities e2, EntityProperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID='" & strProjectGUID & "' AND ep1.EntityType='" & strEntityType & "' AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = '" & strEntreprise & "' GROUP BY ep1.ValueNodeKey "
+                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, EntityProperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID='" & strProjectGUID & "' AND ep1.EntityType='" & strEntityType & "' AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = '" & strEntreprise & "' GROUP BY ep1.ValueNodeKey "
                 Else
                     strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, entityproperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID='" & strProjectGUID & "' AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = '" & strEntreprise & "' GROUP BY ep1.ValueNodeKey "
                 End If
@@ -165,6 +165,7 @@ Partial Public Class EntityServices
 
                 tx.Complete()
             End Using 'transaction
+            Return True
         End Using 'refConn
 
     End Function
@@ -257,6 +258,7 @@ Partial Public Class EntityServices
                         .Rows(0)("SortOrder") = dwSortOrder
                         'Update the DataSet with the connection
                         cmdChildLink.Update(oLinksDataTable)
+                        SaveLink = True
 
                     End With
                 End Using
