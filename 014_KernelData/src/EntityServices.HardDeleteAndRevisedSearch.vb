@@ -64,6 +64,7 @@ Partial Public Class EntityServices
 
                     ExecuteSQL(cn, strQuery, False)
                     scope.Complete()
+                    Return True
                 End Using
             End Using
         Catch ex As Exception
