@@ -201,11 +201,11 @@ Partial Public Class EntityServices
 
     ''' <summary>
     ''' Turns a comma-separated status list into quoted SQL literals for an IN clause. For example,
-    ''' "STATUS_A, 'STATUS_B'" becomes "'STATUS_A','STATUS_B'". Null, empty or all-blank input is
-    ''' returned unchanged.
+    ''' "STATUS_A, 'STATUS_B'" becomes "'STATUS_A','STATUS_B'". Null, empty or all-blank input
+    ''' becomes '', which matches no status.
     ''' </summary>
     Private Shared Function QuoteTenderStatusList(ByVal strList As String) As String
-        If String.IsNullOrEmpty(strList) OrElse strList.Trim().Length = 0 Then Return strList
+        If String.IsNullOrEmpty(strList) OrElse strList.Trim().Length = 0 Then Return "''"
         Dim arrParts As String() = strList.Split(","c)
         For i As Integer = 0 To arrParts.Length - 1
             Dim strItem As String = arrParts(i).Trim()
