@@ -181,7 +181,7 @@ Partial Public Class EntityServices
                             cmSQL = cmSQL & "LEFT JOIN EntityProperties AS EPSORT ON  (SAPV.ProjectGUID = EPSORT.ProjectGUID AND SAPV.EntityGUID = EPSORT.EntityGUID) "
                             cmSQL = cmSQL & "WHERE (EPSORT.LanguageCode IS NULL OR EPSORT.LanguageCode='" & strLanguageCode & "') "
                             cmSQL = cmSQL & "AND   (EPSORT.PropertyTagCode IS NULL OR  EPSORT.PropertyTagCode='" & strSortPropertyTagCode & "') "
-                            cmSQL = cmSQL & "AND " & strJoinCriteria & " "
+                            cmSQL = cmSQL & "AND (" & strJoinCriteria & ") "
                             cmSQL = cmSQL & "GROUP BY EPSORT.ValueText, SAPV.EntityGUID "
                             cmSQL = cmSQL & "HAVING COUNT(*)=" & dwUBound
                             cmSQL = cmSQL & ") "
@@ -213,7 +213,7 @@ Partial Public Class EntityServices
                             cmSQL = cmSQL & "INNER JOIN Users U2 ON (E.ChangedBy = U2.UserGUID) "
                             cmSQL = cmSQL & "LEFT JOIN EntityProperties EP3 ON (E.ProjectGUID = EP3.ProjectGUID AND E.EntityGUID = EP3.EntityGUID AND EP3.PropertyTagCode='" & strSortPropertyTagCode & "' AND EP3.LanguageCode='" & strLanguageCode & "') "
                             cmSQL = cmSQL & "WHERE E.StatusType IN ('STATUS_OK','STATUS_DRAFT') "
-                            cmSQL = cmSQL & "ORDER BY EP3.ValueText ASC "
+                            cmSQL = cmSQL & "ORDER BY EP3.ValueText " & If(fDescendingSort, "DESC ", "ASC ")
                         End If
                         rsItem = ReturnDisconnectedSQL(objData, cmSQL, dwCurrPage, 10, dwRecordCount)
 
