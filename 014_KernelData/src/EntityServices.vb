@@ -33,6 +33,7 @@ Partial Public Class EntityServices
             If dbEntities.Length Then dbEntities &= ","
             dbEntities &= "'" & SqlEscape(flagEntity) & "'"
         Next
+        If dbEntities.Length = 0 Then dbEntities = "NULL"
 
         refConn = GetConnection(strApplication, strDatabaseGUID, "", "", "", False, "", "", -1, "", fPublicCall)
 
@@ -55,6 +56,7 @@ Partial Public Class EntityServices
                 ExecuteSQL(refConn, "DELETE FROM ProjectUsers WHERE UserGUID='" & SqlEscape(strUserGUID) & "'", False)
                 ExecuteSQL(refConn, "DELETE FROM Users WHERE UserGUID='" & SqlEscape(strUserGUID) & "'", False)
                 transaction.complete()
+                RemoveUser = True
             End Using
         End Using
 
