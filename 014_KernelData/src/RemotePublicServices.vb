@@ -462,7 +462,7 @@ Public Class RemotePublicServices
         Next
 
         Dim dataRow As DataRow
-        ' The reader is consumed to the end and is not closed here. An empty result gives a table
+        ' The reader is consumed to the end and then closed. An empty result gives a table
         ' with all its columns and zero rows.
         Do While reader.Read()
             dataRow = ReaderToDataTable.NewRow()
@@ -473,5 +473,6 @@ Public Class RemotePublicServices
             Next
             ReaderToDataTable.Rows.Add(dataRow)
         Loop
+        reader.Close()
     End Function
 End Class
