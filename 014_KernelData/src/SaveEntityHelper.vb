@@ -71,9 +71,11 @@ Partial Public Class SaveEntityHelper
             ' SaveEntity returns.
             Dim aEventUpdateIndex As New SaveEntityHelperUpdateIndex(arrEvents, strApplication, databaseGuid)
             aEventUpdateIndex.Start()
+            Return True
         Catch ex As Exception
             Dim log As ILog = LogManager.GetLogger(System.Reflection.MethodBase.GetCurrentMethod().DeclaringType)
             log.Error(ex)
+            Return False
         End Try
     End Function
 
