@@ -275,6 +275,7 @@ Partial Public Class EntityServices
             ' Pairs the opening tag with the first closing tag after it, so with nested quotes the
             ' inner closing tag ends the block.
             nBlockQuoteEnd = InStr(nULOLStartPos, sHTML, "</BLOCKQUOTE>", CompareMethod.Text)
+            If nBlockQuoteEnd = 0 Then Exit Sub
             ' Example: for "a<BLOCKQUOTE>x</BLOCKQUOTE>b" the start is 2 and the end is 15, so Mid
             ' takes 15-2+13 = 26 characters, positions 2 to 27.
             sULOL = sULOL & Mid(sHTML, nULOLStartPos, nBlockQuoteEnd - nULOLStartPos + Len("</BLOCKQUOTE>"))
@@ -308,7 +309,7 @@ Partial Public Class EntityServices
     End Sub
 
     ''' <summary>
-    ''' Adds BORDER and CELLPADDING only to the first "&lt;TABLE " tag lacking BORDER and to the
+    ''' Adds BORDER, CELLPADDING and CELLSPACING only to the first "&lt;TABLE " tag lacking BORDER and to the
     ''' first bare "&lt;TABLE&gt;", then pads the rows of the tables.
     ''' </summary>
     Private Sub ValidateHTML(ByRef sHTML As String)
@@ -325,14 +326,14 @@ Partial Public Class EntityServices
             ' the page does not count.
             If InStr(nTblStart, UCase(Left(sHTML, nTblEnd)), "BORDER", CompareMethod.Text) = 0 Then
                 sTableStart = Mid(sHTML, nTblStart, nTblEnd - nTblStart)
-                sHTML = Replace(sHTML, sTableStart, sTableStart & " BORDER=""3"" CELLPADDING=""1"" CELLPADDING=""3""", , 1, CompareMethod.Text)
+                sHTML = Replace(sHTML, sTableStart, sTableStart & " BORDER=""3"" CELLPADDING=""1"" CELLSPACING=""3""", , 1, CompareMethod.Text)
             End If
             ValidateTable(sHTML, 1)
         End If
 
         nTblStart = InStr(1, sHTML, "<TABLE>")
         If nTblStart > 0 Then
-            sHTML = Replace(sHTML, "<TABLE>", "<TABLE BORDER=""3"" CELLPADDING=""1"" CELLPADDING=""3"">", , 1, CompareMethod.Text)
+            sHTML = Replace(sHTML, "<TABLE>", "<TABLE BORDER=""3"" CELLPADDING=""1"" CELLSPACING=""3"">", , 1, CompareMethod.Text)
             ValidateTable(sHTML, 1)
         End If
 
