@@ -76,18 +76,21 @@ Public Class TransactionScope
             ' commit throws.
             mScope = Nothing
             ' Commits only when complete() was called. Any other disposal rolls back.
-            If (mComplete) Then
-                mTransaction.Commit()
-            Else
-                mTransaction.Rollback()
-            End If
-            mTransaction.Dispose()
-            If mConnection.State = ConnectionState.Open Then
-                mConnection.Close()
-            End If
-            ' The scope owns the connection passed to it and disposes it along with the
-            ' transaction.
-            mConnection.Dispose()
+            Try
+                If (mComplete) Then
+                    mTransaction.Commit()
+                Else
+                    mTransaction.Rollback()
+                End If
+            Finally
+                mTransaction.Dispose()
+                If mConnection.State = ConnectionState.Open Then
+                    mConnection.Close()
+                End If
+                ' The scope owns the connection passed to it and disposes it along with the
+                ' transaction.
+                mConnection.Dispose()
+            End Try
         End If
         Me.disposedValue = True
     End Sub
