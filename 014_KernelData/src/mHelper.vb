@@ -638,6 +638,7 @@ End Module
 		' thread load the content before this change.
 		oNode = Nothing
 		xmlDoc.save(strXMLfilePath)
+		InsertVelvotroID = True
 
 		'==========================================================================
 		' clear the mutex
@@ -696,6 +697,7 @@ End Module
 
 			' Save the updated document.
 			xmlDoc.save(strXMLfilePath)
+			DeleteVelvotroID = True
 
 		End If
 
@@ -1030,14 +1032,14 @@ End Module
 			On Error GoTo ErrHandler
 
 			' set the turn with the number of this thread
-			Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(TurnFileName(strXMLfilePath), System.IO.FileMode.Create))
+			Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(TurnFileName(strXMLfilePath), System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.Read))
 			' FileMode.Create truncates the turn file, so it only ever holds the number of the
 			' last writer, e.g. "0".
 			sw.Write(CStr(nThreadNo))
 			sw.Close()
 
 		Else
-			Dim sr As System.IO.StreamReader = New System.IO.StreamReader(System.IO.File.Open(TurnFileName(strXMLfilePath), System.IO.FileMode.Open))
+			Dim sr As System.IO.StreamReader = New System.IO.StreamReader(System.IO.File.Open(TurnFileName(strXMLfilePath), System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite))
 
 			If Not sr.EndOfStream Then
 
