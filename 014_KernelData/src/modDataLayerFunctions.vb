@@ -73,7 +73,7 @@ Public Module modDataLayerFunctions
                         Throw New Exception("Bruger er slettet")
                     End If
                     strUserGUID = CStr(rsUsers.Item("UserGUID"))
-                    strUserStamp = CStr(rsUsers.Item("UserGuarantyStamp"))
+                    strUserStamp = CStr(rsUsers.Item("UserGuarantyStamp") & "")
                     dwProjectSecurity = CInt("0" & rsUsers.Item("SecurityLevel"))
                     dwDatabaseSecurity = CInt("0" & rsUsers.Item("UserSecurityLevel"))
                     strFullName = CStr(rsUsers.Item("UserFullname") & "")
