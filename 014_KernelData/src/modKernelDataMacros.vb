@@ -30,7 +30,7 @@ Module modKernelDataMacros
         strLongFileName = MACRO_REMOVEFOLDERS(strLongFileName)
 
         If InStr(strLongFileName, ".") > 0 Then
-            strLongFileName = Left(strLongFileName, InStr(strLongFileName, ".") - 1)
+            strLongFileName = Left(strLongFileName, InStrRev(strLongFileName, ".") - 1)
 
             MACRO_FILENAMEONLY = strLongFileName
         Else
