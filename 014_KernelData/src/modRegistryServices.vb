@@ -148,6 +148,7 @@ Public Module modRegistryServices
                 KernelRegistry.RegistryServices.RegWriteValue(HKEY_LOCAL_MACHINE, strBase, strProperty, RegValueType.REG_SZ, vValue & "")
             End If
         End If
+        SaveOption = True
     End Function
 
     '**********************************************
@@ -394,9 +395,9 @@ Public Module modRegistryServices
                         IsDBNull(GetDatabaseInfo(strApplication, vData(i), "InternetShared")) Or _
                                 GetDatabaseInfo(strApplication, vData(i), "InternetShared") Is Nothing, _
                                 False, GetDatabaseInfo(strApplication, vData(i), "InternetShared"))
-                    mRow("FileName") = GetDatabaseInfo(strApplication, vData(i), "FileName")
-                    mRow("ServerName") = GetDatabaseInfo(strApplication, vData(i), "ServerName")
-                    mRow("DatabaseName") = GetDatabaseInfo(strApplication, vData(i), "DatabaseName")
+                    mRow("FileName") = GetDatabaseInfo(strApplication, vData(i), "FileName") & ""
+                    mRow("ServerName") = GetDatabaseInfo(strApplication, vData(i), "ServerName") & ""
+                    mRow("DatabaseName") = GetDatabaseInfo(strApplication, vData(i), "DatabaseName") & ""
 
                     '-- To make binding simpler
                     If IsDBNull(mRow("ServerName")) Then mRow("ServerName") = ""
@@ -673,12 +674,13 @@ Public Module modRegistryServices
                 ' is written only when a database type is given, so a typed registration always
                 ' has InternetShared.
                 KernelRegistry.RegistryServices.RegWriteValue(HKEY_CURRENT_USER, strPath, "InternetShared", RegValueType.REG_DWORD, Math.Abs(CInt(fShared)))
+                RegisterDatabase = True
             Else
                 ' Without a type, the whole key is removed after the values above were written, so
                 ' a failed registration leaves no partial entry. The error is raised only after
                 ' that cleanup.
                 KernelRegistry.RegistryServices.RegDeleteKey(HKEY_CURRENT_USER, strPath)
-                Err.Raise(Err.Number, "Registry::RegisterDatabase", "Mangler information om database type. Afslutter registrering")
+                Err.Raise(5, "Registry::RegisterDatabase", "Mangler information om database type. Afslutter registrering")
             End If
         End Function
     End Class
