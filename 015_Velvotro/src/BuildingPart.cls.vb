@@ -449,9 +449,9 @@ Public Class BuildingPart
         workDescrLinks = mEntity.Children("RL_WORKDESCR")
 
         ' Reads the first work description straight from Children and bypasses the creation in
-        ' SubEntity, so one must already exist. The flag follows whether its PROP_WORKTYPE is
-        ' set.
-        If Not mEntity.Children("RL_WORKDESCR").Item(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value Is Nothing Then
+        ' SubEntity, so when none exists the flag is cleared. The flag follows whether its
+        ' PROP_WORKTYPE is set.
+        If workDescrLinks.Count > 0 AndAlso Not mEntity.Children("RL_WORKDESCR").Item(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value Is Nothing Then
             mEntity.AttachedToWorkDescription = True
             ' The stored name is the work type node's Name(False).
             mEntity.AttachedWorkDescriptionName = CType(mEntity.Children("RL_WORKDESCR").Item(1).ChildEntity.Properties.Item("PROP_WORKTYPE").Value, NodeLib.INode).Name(False)
