@@ -82,16 +82,16 @@ Imports Microsoft.VisualBasic.Compatibility
         End Get
     End Property
     ''' <summary>
-    ''' Text after the last dot, upper-cased. For example, "C:\docs\plan.v2.dwg" reversed is
-    ''' "gwd.2v.nalp\scod\:C"; the part before the first dot is "gwd", which reversed back gives
+    ''' Text after the last dot of the file name, upper-cased. For example, "plan.v2.dwg" from
+    ''' "C:\docs\plan.v2.dwg" reversed is "gwd.2v.nalp"; the part before the first dot is "gwd", which reversed back gives
     ''' "DWG".
     ''' </summary>
     Public ReadOnly Property FileNameExt() As String
         Get
             Dim Result As String
 
-            If InStr(mFileName, ".") > 0 Then
-                Result = StrReverse(mFileName)
+            If InStr(FileName, ".") > 0 Then
+                Result = StrReverse(FileName)
                 Result = Left(Result, InStr(Result, ".") - 1)
                 Result = StrReverse(Result)
             End If
@@ -231,7 +231,7 @@ Imports Microsoft.VisualBasic.Compatibility
     ''' </summary>
     Private ReadOnly Property INode_Key() As String Implements INode.Key
         Get
-            INode_Key = FilePath & FileName
+            INode_Key = mFileName
         End Get
     End Property
     Private ReadOnly Property INode_SecondaryKey() As String Implements INode.SecondaryKey
@@ -297,10 +297,13 @@ Imports Microsoft.VisualBasic.Compatibility
         Dim iFile As IO.FileStream
         Dim fileByteArray() As Byte
 
-        iFile = New IO.FileStream(mFileName, IO.FileMode.Open)
-        ReDim fileByteArray(CInt(iFile.Length()) - 1)
-        iFile.Read(fileByteArray, 0, CInt(iFile.Length()))
-        iFile.Close()
+        iFile = New IO.FileStream(mFileName, IO.FileMode.Open, IO.FileAccess.Read)
+        Try
+            ReDim fileByteArray(CInt(iFile.Length()) - 1)
+            iFile.Read(fileByteArray, 0, CInt(iFile.Length()))
+        Finally
+            iFile.Close()
+        End Try
         FileContent = VB6.CopyArray(fileByteArray)
     End Function
 
@@ -345,6 +348,8 @@ Imports Microsoft.VisualBasic.Compatibility
                     sMsg = "The path could not be found"
                 Case SE_ERR_SHARE
                     sMsg = "A sharing violation occured"
+                Case 0
+                    sMsg = "The operating system is out of memory or resources"
                 ' Any other code, including every success value above 32, leaves sMsg empty and
                 ' counts as success.
                 Case Else
