@@ -200,9 +200,8 @@ Public Class Chapter
     End Function
 
     Protected Overloads Overrides Function Entity_MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = #12:00:00 AM#, Optional ByVal refSegmentEntityKeys As System.Collections.Generic.ICollection(Of String) = Nothing) As IEntity
-        ' All arguments are ignored. The revision always gets an empty name, the default date
-        ' and no segment keys.
-        Return mEntity.MakeRevision("", #12:00:00 AM#, Nothing)
+        ' The name, date and segment keys are passed on to the entity.
+        Return mEntity.MakeRevision(revisionName, revisionDate, refSegmentEntityKeys)
     End Function
 
 #Region " Object system "
