@@ -405,7 +405,7 @@ Public Class Company
         Return MACRO_INODE(mEntity).QueryFunctionality(dwActionCode)
     End Function
 
-    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity)
+    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity) Handles mEntity.QueryTopObjectReference
         ' Answers with this Company wrapper so the entity reports it as its top object.
         refTopEntity = Me
     End Sub
