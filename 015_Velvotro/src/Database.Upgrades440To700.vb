@@ -94,6 +94,7 @@ Partial Public Class Database
         '* Færdigbehandlet
         With Entity_Location
             Call .Desktop.x_ProcessMessage("Opgraderer til db v.506", Enums.enmMessageType.enmDevelopment)
+            On Error Resume Next
             .RunSQL(Me, "INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeSortOrder, NodeNumber) VALUES ('STATUS_DELETED','REG_STATUS',NULL,NULL,0,0,60,NULL)")
             .RunSQL(Me, "INSERT INTO RegistryLanguage (NodeKey, LanguageCode, NodeText) VALUES ('STATUS_DELETED','DK','I skraldespanden')")
 
@@ -101,6 +102,7 @@ Partial Public Class Database
                 'Registeret eksisterer der, rettelsen ander det visende tekst i registeret
                 .RunSQL(Me, "UPDATE RegistryLanguage SET NodeText = 'I skraldespanden' WHERE NodeKey = 'STATUS_DELETED' AND LanguageCode='DK'")
             End If
+            On Error GoTo 0
 
             ' Only the DK rows change. Texts in other languages stay as they are.
             .RunSQL(Me, "UPDATE RegistryLanguage SET NodeText = 'Ikke færdigbehandlet' WHERE NodeKey = 'STATUS_DRAFT' AND LanguageCode='DK'")
