@@ -20,6 +20,7 @@ Partial Public Class Database
         Dim objSQLscript As Collection
         Dim strSQL As Object
         Dim cmdCreateDatabase As DbCommand
+        Dim bDatabaseExisted As Boolean
 
         Try
             strFilename = Trim(strFilename)
@@ -43,6 +44,8 @@ Partial Public Class Database
                 Me.Desktop.x_ProcessPercent(5)
                 objCatalog = New Catalog
                 objCatalog.Create(MACRO_GETCONNECTIONSTRING(m.FileName, , , , , , m.DatabaseType))
+                objCatalog.ActiveConnection.Close()
+                objCatalog = Nothing
                 If InStr(strFilename, ".") > 0 Then
                     m.Name = Left(strFilename, InStr(strFilename, ".") - 1)
                 Else
@@ -83,11 +86,17 @@ Partial Public Class Database
                 cnDatabase.Open()
 
                 cmdCreateDatabase = CType(cnDatabase.CreateCommand, DbCommand)
+                cmdCreateDatabase.CommandText = "SHOW DATABASES"
+                Using rdrDatabases As DbDataReader = cmdCreateDatabase.ExecuteReader()
+                    While rdrDatabases.Read()
+                        If String.Equals(CStr(rdrDatabases(0)), strDatabaseName, StringComparison.OrdinalIgnoreCase) Then bDatabaseExisted = True
+                    End While
+                End Using
                 cmdCreateDatabase.CommandText = "CREATE DATABASE IF NOT EXISTS " & QuoteDatabaseName(strDatabaseName)
                 cmdCreateDatabase.ExecuteNonQuery()
                 m.Name = strDatabaseName
                 cnDatabase.Close()
-                bIsJET = True
+                bIsJET = Not bDatabaseExisted
 
                 ' Læs scriptet.
 
@@ -162,7 +171,9 @@ Partial Public Class Database
             Return Me
         Catch objException As System.Exception
             Try
-                cnDatabase.Close()
+                If Not cnDatabase Is Nothing Then
+                    cnDatabase.Close()
+                End If
                 cnDatabase = Nothing
 
                 If bIsJET Then

@@ -8,6 +8,9 @@ namespace ADOX
 	[ProgId("ADOX.Catalog")]
 	public class Catalog
 	{
+		/// <summary>The connection Create opened; its caller closes it.</summary>
+		public object ActiveConnection;
+
 		/// <summary>Creates the database the connection string names (a Jet file).</summary>
 		public object Create(string ConnectString)
 		{
