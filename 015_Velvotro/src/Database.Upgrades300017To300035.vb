@@ -276,7 +276,7 @@ Partial Public Class Database
             lo_tmp_location.RunSQL(Me, "update projectusers set projectGUID = '{' + projectGUID + '}' where projectGUID not like '{%}' and projectGUID <> 'DATABASE';")
             lo_tmp_location.RunSQL(Me, "update projectusers set userGUID = '{' + userGUID + '}' where userGUID not like '{%}' and userGUID <> 'DATABASE';")
             lo_tmp_location.RunSQL(Me, "update projectregister set projectGUID = '{' + projectGUID + '}' where projectGUID not like '{%}' and projectGUID <> 'DATABASE';")
-            lo_tmp_location.RunSQL(Me, "update users set userguid = '{' + userguid + '}' where userguid not like '{%}' and userguid <> 'DATABASE';")
+            lo_tmp_location.RunSQL(Me, "update users set userguid = '{' + userguid + '}' where userguid not like '{%}' and userguid <> 'DATABASE' and '{' + userguid + '}' not in (select u2.userguid from users u2);")
             ' Bare rows are deleted only at the end, after every reference has been rewritten
             ' to a braced value.
             lo_tmp_location.RunSQL(Me, "delete from entities where projectguid not like '{%}' and projectguid <> 'DATABASE';")
