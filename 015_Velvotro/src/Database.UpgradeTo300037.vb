@@ -262,7 +262,10 @@ Partial Public Class Database
                 ' later rows for a key DS returns more than once, because the first such row has
                 ' already been inserted. Only the text of the first row read for a key is kept,
                 ' and it is stored under 'DK' whatever language it had before.
-                If Not Entity_Location.RunSQL(Me, "select * from registry where nodekey = '" + DS("nodekey").ToString.Replace("'", "''") + "'").HasRows Then
+                Dim chk As DbDataReader = Entity_Location.RunSQL(Me, "select * from registry where nodekey = '" + DS("nodekey").ToString.Replace("'", "''") + "'")
+                Dim keyExists As Boolean = chk.HasRows
+                chk.Close()
+                If Not keyExists Then
                     Entity_Location.RunSQL(Me, "INSERT INTO Registry (NodeKey, ParentNodeKey, NodeTypeKey, NodeExtraData, NodeDeletable, NodeDeleted, NodeNumber, NodeSortOrder) VALUES ('" + DS("nodekey").ToString.Replace("'", "''") + "','REG_ENTERPRISETYPES','',NULL,0,0,NULL," + index.ToString + " );")
                     ' Single quotes are doubled so that keys and texts containing an apostrophe
                     ' stay valid SQL string literals.
@@ -295,6 +298,8 @@ Partial Public Class Database
             ' skips it, and the scope is disposed in Finally without being completed.
             trn.complete()
         Finally
+            If Not DS Is Nothing Then DS.Close()
+            If Not ES Is Nothing Then ES.Close()
             If Not trn Is Nothing Then
                 ' Disposal runs on both the normal path and the exception path.
                 DirectCast(trn, IDisposable).Dispose()
