@@ -463,7 +463,7 @@ Partial Public Class Database
     Public ReadOnly Property Registered() As Boolean
         Get
             ' Opens database and all config and user files (if missing then they are created)
-            Registered = Len(DatabaseGUID) > 0
+            Registered = Len(m.DatabaseGUID) > 0
         End Get
     End Property
     Public Property LastLogin() As String
@@ -593,6 +593,7 @@ Partial Public Class Database
     End Property
     Private ReadOnly Property INode_SecondaryKey() As String Implements INode.SecondaryKey
         Get
+            If Project Is Nothing Then Return ""
             Return Project.ProjectGUID
         End Get
     End Property
@@ -821,6 +822,7 @@ Partial Public Class Database
 
             Desktop.RedrawItem_Renamed(Entity_Location, True, True, True, True, True)
             Desktop.RedrawItem_Renamed(Me, , True, True, True)
+            Register = True
         End If
     End Function
 End Class
