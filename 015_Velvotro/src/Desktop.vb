@@ -475,7 +475,7 @@ Public Class Desktop
         FileOpen(h, strFilename, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
 
         'Redim the read in variable to be the same size as the source file (-1 forhh det aktuelle skriver/position)
-        ReDim bReadIn(LOF(h))
+        ReDim bReadIn(LOF(h) - 1)
 
         'Store the contents of the file to the variable
         FileGet(h, bReadIn)
@@ -486,6 +486,7 @@ Public Class Desktop
         Return VB6.CopyArray(bReadIn)
 
 Hell:
+        Call FileClose(h)
     End Function
 
     Function SaveTempFile(ByVal strFilename As String, ByRef bData() As Byte) As String
@@ -500,6 +501,7 @@ Hell:
         Dim h As Integer = FreeFile()
 
         'Open up the destination file
+        If System.IO.File.Exists(strFilename) Then System.IO.File.Delete(strFilename)
         FileOpen(h, strFilename, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
 
         FilePut(h, bData)
