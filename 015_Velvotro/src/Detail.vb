@@ -318,7 +318,7 @@ Imports Utility
     ''' A new PROP_NAME is copied to the first RL_WORKDESCR child. A new classification clears the
     ''' revision number so the next save fetches one for that class.
     ''' </summary>
-    Private Sub mEntity_PropertyChanged(refProperty As Property_Renamed)
+    Private Sub mEntity_PropertyChanged(refProperty As Property_Renamed) Handles mEntity.PropertyChanged
         If refProperty.PropertyType.Key = "PROP_NAME" Then
             CType(Me, IEntity)("RL_WORKDESCR")(1).ChildEntity.Properties.Item("PROP_NAME"
                                                           ).Value = refProperty.ValueText
