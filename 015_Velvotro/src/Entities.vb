@@ -96,21 +96,25 @@ Public Class Entities
         p_CheckMixed()
     End Sub
     ''' <summary>
-    ''' Recomputes the type from EntityType.Key of every member. Unlike Add, Links are not mapped to
-    ''' "LINK" here. An empty group gives "".
+    ''' Recomputes the type of every member the same way as Add, with Links counted as "LINK". An
+    ''' empty group gives "".
     ''' </summary>
     Private Sub p_CheckMixed()
         Dim oEntity As IEntity
         mEntityType = ""
-        If Count > 0 Then mEntityType = Me.Item(1).EntityType.Key
+        If Count > 0 Then mEntityType = p_TypeKey(Me.Item(1))
 
         For Each oEntity In Me
-            If oEntity.EntityType.Key <> mEntityType Then
+            If p_TypeKey(oEntity) <> mEntityType Then
                 mEntityType = "MIXED"
                 Exit For
             End If
         Next
     End Sub
+    Private Function p_TypeKey(ByVal refEntity As IEntity) As String
+        If TypeOf refEntity Is Link Then Return "LINK"
+        Return refEntity.BaseEntity.x_EntityTypeKey
+    End Function
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 
 
@@ -128,8 +132,9 @@ Public Class Entities
 
     'Added Feb 23 2001:
     Friend Sub x_Clear()
-        ' Only the items are dropped; mEntityType keeps its value.
+        ' The items are dropped and the type is reset.
         mCol = New Collection
+        mEntityType = ""
     End Sub
 
     Private Sub Class_Initialize_Renamed()
@@ -217,13 +222,14 @@ Public Class Entities
         Next
     End Sub
     ''' <summary>
-    ''' Each member saves itself; their results are ignored and the group always returns False.
+    ''' Each member saves itself; the group returns True only when every member saves successfully.
     ''' </summary>
     Protected Overrides Function Entity_Save() As Boolean
         Dim oEntity As IEntity
         ' Let each item decide
+        Entity_Save = True
         For Each oEntity In Me
-            oEntity.BaseEntity.Save()
+            If Not oEntity.BaseEntity.Save() Then Entity_Save = False
         Next
 
     End Function
@@ -317,9 +323,14 @@ Public Class Entities
 
             ' The status node is returned only when every member holds the same object, compared
             ' by reference; otherwise Nothing, and Nothing for an empty group.
+            Dim fFirst As Boolean = True
             For Each oEntity In Me
-                If oCurType Is Nothing Then oCurType = oEntity.StatusType
-                If oCurType IsNot oEntity.StatusType Then Exit Property
+                If fFirst Then
+                    oCurType = oEntity.StatusType
+                    fFirst = False
+                ElseIf oCurType IsNot oEntity.StatusType Then
+                    Exit Property
+                End If
 
             Next
             Entity_StatusType = oCurType
