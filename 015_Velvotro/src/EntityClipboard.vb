@@ -127,6 +127,7 @@ Partial Public Class EntityClipboard
 
         objDestDesktop.x_ProcessStart("Starter kopiering...", True, 0)
         Indexing.IndexFileStorageCommitter.Instance.StopProcess()
+        Try
 
         For Each refEntity In m.RootEntities
           x = (x + 1)
@@ -137,7 +138,9 @@ Partial Public Class EntityClipboard
           p_CloneCopy(refEntity, True, refDestProject)
         Next
 
-        Indexing.IndexFileStorageCommitter.Instance.StartProcess()
+        Finally
+          Indexing.IndexFileStorageCommitter.Instance.StartProcess()
+        End Try
       End If
 
       objDestDesktop.RedrawItem_Renamed(refDestProject, False, False, False, False, True, "")
