@@ -214,7 +214,10 @@ Public Class FileObject
         If fOverwrite Then
             On Error Resume Next
             Kill(strFilename)
-            On Error GoTo 0
+            On Error GoTo ERR_SaveAs
+        Else
+            FileOpen(FileNum, strFilename, OpenMode.Output)
+            FileClose(FileNum)
         End If
         FileOpen(FileNum, strFilename, OpenMode.Binary)
         ' When no content is stored (DBNull), the file is still created, with zero bytes.
