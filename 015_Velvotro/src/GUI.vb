@@ -236,7 +236,6 @@ Partial Public Class GUI
                         m.CurrentDatabase = Nothing
                         m.CurrentProject = Nothing
                         m.DatabaseConnected = False
-                        m.NewEnabled = False
 
                 End Select
 
@@ -347,8 +346,8 @@ Partial Public Class GUI
                         ' Or (database full control).
                         Case TypeOf mEntity Is Project
                             'write access is ok
-                            CanChange = CurrentProject.ProjectUser.SecurityLevel = _
-                                KernelData.Enums.enmAccessCredentials.acSuperAccess Or _
+                            CanChange = (Not CurrentProject.ProjectUser Is Nothing AndAlso CurrentProject.ProjectUser.SecurityLevel = _
+                                KernelData.Enums.enmAccessCredentials.acSuperAccess) Or _
                                     CurrentDatabase.UserSecurityLevel = KernelData.Enums.enmAccessCredentials.acFullControl
                         Case Else
                             oNode = CType(Entity, NodeLib.INode)
@@ -388,7 +387,7 @@ Partial Public Class GUI
                     m.DatabaseChanged = True
                 Else
                     'otherwise variable is set when current database is set
-                    m.DatabaseChanged = Not mEntity.DataBase Is m.CurrentDatabase
+                    m.DatabaseChanged = Not oEntity.DataBase Is m.CurrentDatabase
                 End If
 
             ' An item that is not an entity counts as a change only when a database was current.
@@ -401,6 +400,7 @@ Partial Public Class GUI
 
         End Select
 
+        Return m.DatabaseChanged
     End Function
 
     Private Function p_ProjectChanged(ByVal NewItem As NodeLib.INode)
@@ -409,7 +409,7 @@ Partial Public Class GUI
             If m.CurrentProject Is Nothing Then
                 m.ProjectChanged = True
             Else
-                m.ProjectChanged = Not mEntity.Project Is m.CurrentProject
+                m.ProjectChanged = Not CType(NewItem, IEntity).Project Is m.CurrentProject
             End If
         ElseIf Not m.CurrentProject Is Nothing Then
             m.ProjectChanged = True
@@ -417,6 +417,7 @@ Partial Public Class GUI
             m.ProjectChanged = False
         End If
 
+        Return m.ProjectChanged
     End Function
 
 
