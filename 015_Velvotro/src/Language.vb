@@ -51,7 +51,7 @@ Partial Public Class Language
 
     Public ReadOnly Property Initialized() As Boolean
         Get
-            Return (m.NodeText.Count > 0)
+            Return (m.NodeText IsNot Nothing AndAlso m.NodeText.Count > 0)
         End Get
     End Property
 
