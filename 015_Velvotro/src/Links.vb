@@ -472,7 +472,7 @@ Public Class Links
     End Sub
 
     Friend Sub x_Remove(ByRef vKey As Object)
-        If Not Item(vKey) Is Nothing Then
+        If Not TypeOf vKey Is String OrElse mCol.Contains(vKey) Then
             mCol.Remove(vKey)
         End If
     End Sub
