@@ -41,6 +41,7 @@ Public Class MinimizedMemoryCollection
     Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
         ' Enumeration stops at the first Nothing entity. For example, a source of [A, Nothing, B]
         ' yields only A.
+        If mCurrentNode Is Nothing Then Return False
         Dim moveOK As Boolean = (Not (mCurrentNode.mNext Is Nothing OrElse mCurrentNode.mNext.mIEntity Is Nothing))
         mCurrentNode = mCurrentNode.mNext
         Return moveOK
