@@ -124,40 +124,43 @@ Partial Public Class Project
     ''' </summary>
     Public ReadOnly Property SFBCount(Optional ByVal fRefresh As Boolean = False) As RegistryNode
         Get
-            Dim dbr As DbDataReader
+            Dim dbr As DbDataReader = Nothing
             Dim objRegistryNodes As RegistryNodes = DataBase.RegistryNodes
             Dim objValueNode As RegistryNode, objColumnNode As RegistryNode
             ' The counts are cached until fRefresh is passed. Or evaluates both operands, which is
             ' harmless here.
             If m.SFBCount Is Nothing Or fRefresh Then
                 m.DemoCount = 0
-                objRegistryNodes("SFB").ClearDummies(-1)
-                dbr = Me.Location().GetSFBCount(Me, "", "")
-                Do While dbr.Read
-                    objValueNode = objRegistryNodes(dbr("ValueNodeKey"))
-                    objColumnNode = objValueNode.ParentNode
-                    If objColumnNode IsNot Nothing Then
-                        ' Dummy on the shared registry tree is scratch space. ClearDummies(-1)
-                        ' marks every node under "SFB", and this walk resets each ancestor of a
-                        ' counted value node to 0. It stops at "SFB" or at the first ancestor
-                        ' already reset, so each branch is walked once.
-                        Do While Not (objColumnNode.Key = "SFB") And objColumnNode.Dummy = -1
-                            objColumnNode.Dummy = 0
-                            objColumnNode = objColumnNode.ParentNode
-                        Loop
-                    End If
-                    ' The value node keeps its own count in Dummy. With counts 3 and 4 under the
-                    ' same column, both value nodes hold their counts, the column node holds 0,
-                    ' and DemoCount ends at 7.
-                    objRegistryNodes(dbr("ValueNodeKey")).Dummy = dbr(1)
-                    m.DemoCount += Val(dbr(1))
-                Loop
-                dbr.Close()
-                ' The result is a clone, taken before the shared tree's Dummy values are cleared
-                ' to DBNull. Clearing first would leave an empty snapshot, and not clearing would
-                ' leak this project's counts to the next caller.
-                m.SFBCount = objRegistryNodes("SFB").Clone(Nothing)
-                objRegistryNodes("SFB").ClearDummies(DBNull.Value)
+                Try
+                    objRegistryNodes("SFB").ClearDummies(-1)
+                    dbr = Me.Location().GetSFBCount(Me, "", "")
+                    Do While dbr.Read
+                        objValueNode = objRegistryNodes(dbr("ValueNodeKey"))
+                        objColumnNode = objValueNode.ParentNode
+                        If objColumnNode IsNot Nothing Then
+                            ' Dummy on the shared registry tree is scratch space. ClearDummies(-1)
+                            ' marks every node under "SFB", and this walk resets each ancestor of a
+                            ' counted value node to 0. It stops at "SFB" or at the first ancestor
+                            ' already reset, so each branch is walked once.
+                            Do While Not (objColumnNode.Key = "SFB") And objColumnNode.Dummy = -1
+                                objColumnNode.Dummy = 0
+                                objColumnNode = objColumnNode.ParentNode
+                            Loop
+                        End If
+                        ' The value node keeps its own count in Dummy. With counts 3 and 4 under the
+                        ' same column, both value nodes hold their counts, the column node holds 0,
+                        ' and DemoCount ends at 7.
+                        objRegistryNodes(dbr("ValueNodeKey")).Dummy = dbr(1)
+                        m.DemoCount += Val(dbr(1))
+                    Loop
+                    ' The result is a clone, taken before the shared tree's Dummy values are cleared
+                    ' to DBNull. Clearing first would leave an empty snapshot, and not clearing would
+                    ' leak this project's counts to the next caller.
+                    m.SFBCount = objRegistryNodes("SFB").Clone(Nothing)
+                Finally
+                    If dbr IsNot Nothing Then dbr.Close()
+                    objRegistryNodes("SFB").ClearDummies(DBNull.Value)
+                End Try
             End If
             Return m.SFBCount
         End Get
@@ -419,11 +422,10 @@ Partial Public Class Project
     Private Function x_ExportEntityType(ByVal strEntityType As String, ByVal refDestProject As Project) As Boolean
         Dim objQuery As Query = QueryObject("EXPORT")
         Dim fCanceled As Boolean
-        ' Cancelling at this first message returns True, so ExportTo goes on to the next entity
-        ' type. Only a cancel during copying returns False.
+        ' Cancelling at this first message or during copying returns False, so ExportTo stops.
         RaiseEvent ProcessMessage(Enums.enmMessageType.enmProgress, "Søger", 0, fCanceled)
         If fCanceled Then
-            Return True
+            Return False
         Else
             With objQuery
                 .EntityType = DataBase.RegistryNodes(strEntityType)
@@ -499,10 +501,11 @@ Partial Public Class Project
 
     Public Function ExportTo(ByVal refDestProject As Project)
         ' Process events are switched off for the whole export. The previous state is restored at
-        ' SKIP, which every path reaches, including any runtime error through On Error GoTo SKIP.
+        ' SKIP, which every path reaches, including any runtime error, which On Error GoTo LEAVE
+        ' reports as a cancel.
         Dim fStartEvents As Boolean = Desktop.x_EnableProcessEvents(False)
         Dim fCanceled As Boolean
-        On Error GoTo SKIP
+        On Error GoTo LEAVE
         ' Both answers are reset at the start of each export, so a choice made during an earlier
         ' export does not carry over into the paste calls.
         m.AlwaysOverwrite = False
@@ -515,10 +518,9 @@ Partial Public Class Project
             If DataBase.RegistryNodes("ET_WORK") IsNot Nothing Then
                 RaiseEvent ProcessMessage(Enums.enmMessageType.enmOK, "Kopierer arbejder", 5, fCanceled)
                 If fCanceled Then GoTo LEAVE
-                ' Works are copied only when the registry defines ET_WORK, and this step's result
-                ' is ignored. Every later type is copied in a fixed order, and the copy stops as
-                ' soon as one reports a cancel.
-                x_ExportEntityType("ET_WORK", refDestProject)
+                ' Works are copied only when the registry defines ET_WORK. Every type is copied
+                ' in a fixed order, and the copy stops as soon as one reports a cancel.
+                If Not x_ExportEntityType("ET_WORK", refDestProject) Then GoTo LEAVE
             End If
             RaiseEvent ProcessMessage(Enums.enmMessageType.enmOK, "Kopierer bygningsdele", 10, fCanceled)
             If fCanceled Then GoTo LEAVE
@@ -541,7 +543,7 @@ Partial Public Class Project
             RaiseEvent ProcessMessage(Enums.enmMessageType.enmOK, "Færdig", 100, fCanceled)
         End If
         GoTo SKIP
-' LEAVE is reached only through a cancel. A normal finish jumps past it.
+' LEAVE is reached through a cancel or a runtime error. A normal finish jumps past it.
 LEAVE:
         RaiseEvent ProcessCanceled()
         RaiseEvent ProcessMessage(Enums.enmMessageType.enmOK, "Operationen blev annulleret", 100, fCanceled)
@@ -753,7 +755,7 @@ SKIP:
     'ProjectClass
 
     Private Sub p_ReadProjectUsers()
-        Dim dbr As DbDataReader
+        Dim dbr As DbDataReader = Nothing
         ' The reader is closed even when a user row fails to load. ResetUsers makes the next
         ' access to Users read the list again.
         Try
@@ -765,8 +767,11 @@ SKIP:
                 m.Users_Renamed.x_Add(objAccessCredentials)
             Loop
             m.Users_Renamed.x_SetProject(Me)
+        Catch
+            m.Users_Renamed = Nothing
+            Throw
         Finally
-            dbr.Close()
+            If dbr IsNot Nothing Then dbr.Close()
         End Try
     End Sub
 
