@@ -430,7 +430,7 @@ Imports Velvotro.modVelvotroMACROS
                 End If
             Case "FT_BYTEBLOB"
                 If fInitWithBlobData Then
-                    Value = oRs("ValueByteBlob")
+                    x_SetValue(oRs("ValueByteBlob"))
                 Else
                     m.Value = IIf(Math.Abs(oRs("ByteBlobExists")), Nothing, DBNull.Value)
                 End If
@@ -499,7 +499,7 @@ Imports Velvotro.modVelvotroMACROS
                         intIndex = UBound(vInValue)
                         If Err.Number <> 0 Or intIndex = -1 Then
                             Err.Clear()
-                            x_SetValue(DBNull.Value)
+                            x_SetValue = x_SetValue(DBNull.Value)
                             Exit Function
                         End If
                     Else
