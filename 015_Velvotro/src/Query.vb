@@ -330,7 +330,7 @@ Implements NodeLib.INode
         ' Advanced mode wins over revision mode when both flags are set.
         If m.AdvancedSearchMode Then
             'Include property data in search
-            mSearch.SearchPropertiesData = m.SearchProperties.GetCompareData()
+            mSearch.SearchPropertiesData = SearchProperties.GetCompareData()
             p_InitSearch(enmSearchMode.smAdvancedSearch)
         ElseIf m.RevisionSearchMode Then
             ' Revision search needs SelectedEntity to be set, because p_Search reads its
