@@ -429,7 +429,7 @@ Partial Public Class RegistryNode
         If Not Me.m.ChildNodes Is Nothing AndAlso Me.m.TraverseIndex <= Me.m.ChildNodes.Count Then
             oNode = Me.m.ChildNodes(Me.m.TraverseIndex)
         End If
-        If oNode Is Nothing AndAlso (Not Me.ParentNode Is Nothing) Then
+        If oNode Is Nothing AndAlso (Not Me.ParentCloneNode Is Nothing) Then
             oNode = Me.ParentCloneNode.MoveNext
         End If
         Return oNode
