@@ -32,7 +32,7 @@ Public Class RemoteCopyHelper
         Next
 
         If (_location Is Nothing = False) And (_project Is Nothing = False) Then
-            Dim rdr As System.Data.Common.DbDataReader = _location.CollectData(_project, indexArray)
+            Using rdr As System.Data.Common.DbDataReader = _location.CollectData(_project, indexArray)
 
             While rdr.Read
 
@@ -53,6 +53,7 @@ Public Class RemoteCopyHelper
                 data.Add(key, rdr("ValueTextBlob"))
 
             End While
+            End Using
 
 
         End If
