@@ -293,7 +293,7 @@ Public Class Report
 
 #Region " Various "
 
-    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity)
+    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity) Handles mEntity.QueryTopObjectReference
         refTopEntity = Me
     End Sub
 
