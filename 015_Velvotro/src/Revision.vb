@@ -74,7 +74,7 @@ Partial Public Class Revision
       End If
     Else
       objProp = New Property_Renamed
-      objProp.x_Init("PROP_REVISIONNO", revisionName, refEntity, Nothing, Nothing, "")
+      objProp.x_Init("PROP_REVISION_NO", 0, refEntity, Nothing, Nothing, "")
       refEntity.Properties.x_Add(objProp)
       refEntity.Properties.Item("PROP_REVISION_NO").x_SetValue(0)
     End If
@@ -150,7 +150,7 @@ Partial Public Class Revision
         End If
       Else
         objProp = New Property_Renamed
-        objProp.x_Init("PROP_REVISIONNO", revisionName, refEntity, Nothing, Nothing, "")
+        objProp.x_Init("PROP_REVISION_NO", 0, refEntity, Nothing, Nothing, "")
         refEntity.Properties.x_Add(objProp)
         refEntity.Properties.Item("PROP_REVISION_NO").x_SetValue(0)
       End If
