@@ -101,7 +101,7 @@
       Dim lngIndex As Integer
       Dim strRoles As String
 
-      For lngIndex = LBound(mRoles) To UBound(mRoles)
+      For lngIndex = LBound(mRoles) To mRoleCount - 1
         If mRoles(lngIndex).Links_Renamed Is Nothing Then
           ' Gives a quoted, comma-separated list. For example, with A and C uninitialized and B
           ' initialized the result is 'A','C'. Mid removes the leading comma.
@@ -121,7 +121,7 @@
     Get
       'hvis der ikke er nogle roller overhovedet, er vi altid initialiseret
       If Me.RoleCount = 0 Then
-        ' Needed because the empty placeholder slot would otherwise be listed as uninitialized.
+        ' With no roles there is nothing left to initialize.
         FullyInitialized = True
       Else
         FullyInitialized = (Len(Me.UninitializedRoles) = 0)
@@ -202,7 +202,7 @@
       End If
     Next lngIndex
     ' Reached only when the link's role was never added.
-    System.Diagnostics.Debugger.Break()
+    If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
 
   End Sub
 
