@@ -195,7 +195,7 @@ Public Class Room
     End Function
 
     Protected Overrides Function Entity_MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = #12:00:00 AM#, Optional ByVal refSegmentEntityKeys As ICollection(Of String) = Nothing) As IEntity
-        Return mEntity.MakeRevision()
+        Return mEntity.MakeRevision(revisionName, revisionDate, refSegmentEntityKeys)
     End Function
 
     Private Sub IEntity_Reset() Implements IEntity.Reset_Renamed
