@@ -268,7 +268,7 @@ Imports NodeLib
 	''' <summary>
 	''' Lets the wrapped entity report this wrapper, not itself, as the top object.
 	''' </summary>
-	Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity)
+	Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity) Handles mEntity.QueryTopObjectReference
 		refTopEntity = Me
 	End Sub
 End Class
