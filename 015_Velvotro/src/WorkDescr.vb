@@ -224,7 +224,9 @@ Imports System.Collections.Generic
 
         '-- An entity of type WorkDescr cannot exist as an IEntity so
         '-- we have to get the refEntity as the Entity(IEntityBase.BaseEntity())
+        RemoveHandler mEntity.PropertyChanged, AddressOf PropertyChanged
         mEntity = refEntity.BaseEntity()
+        AddHandler mEntity.PropertyChanged, AddressOf PropertyChanged
     End Sub
 
 
@@ -241,7 +243,7 @@ Imports System.Collections.Generic
 	End Function
 
     ' "Construct user-friendly text to carry the work description."
-    Private Sub mEntity_PropertyChanged(ByVal refProperty As Property_Renamed)
+    Private Sub mEntity_PropertyChanged(ByVal refProperty As Property_Renamed) Handles mEntity.PropertyChanged
         ' Only a call without a property rebuilds PROP_DESCRIPTION. It becomes the work type's
         ' display text, or empty when no work type is set.
         If refProperty Is Nothing Then
