@@ -176,8 +176,8 @@ Public Class XmlWriterVisitor
     End Sub
 
     Public Sub VisitCell(ByVal cellWidthTwips As System.Nullable(Of Integer)) Implements Visitors.DocumentVisitor.VisitCell
-        ' Twips to points, so 2880 becomes 144.
-        Dim cellWidth As Integer = CInt((cellWidthTwips / 20)) 'Divide by 20 to get point
+        ' Twips to points, so 2880 becomes 144. A cell without a width gets 1000 twips, as in RtfWriter.
+        Dim cellWidth As Integer = CInt((cellWidthTwips.GetValueOrDefault(1000) / 20)) 'Divide by 20 to get point
         Dim xRead As XElement
         xRead = New XElement("col")
         xRead.Add(New XAttribute("width", (cellWidth.ToString)))
@@ -238,9 +238,9 @@ Public Class XmlWriterVisitor
         Else
             xe = New XElement("paragraf")
         End If
-        xe.Add(New XAttribute("textIndent", textIndentPoint.ToString))
-        xe.Add(New XAttribute("marginLeft", marginLeftPoint.ToString))
-        xe.Add(New XAttribute("align", strAlign))
+        xe.SetAttributeValue("textIndent", textIndentPoint.ToString)
+        xe.SetAttributeValue("marginLeft", marginLeftPoint.ToString)
+        xe.SetAttributeValue("align", strAlign)
         'If current element is listepunkt, no need to add as child...
         If (xe.Name.LocalName.Equals("paragraf")) Then
             currentXElt.Add(xe)
@@ -278,14 +278,16 @@ Public Class XmlWriterVisitor
         Next
 
         'Remove page breaks in list items
-        Dim lstNewPage As List(Of XElement) = (From nyside In currentXElt.Document.Descendants.Elements("nyside") Where nyside.Parent.Name = "liste" Select nyside).ToList()
+        Dim lstNewPage As List(Of XElement) = (From nyside In currentXElt.Document.Descendants.Elements("nyside") Where nyside.Parent.Name = "liste" OrElse nyside.Parent.Name = "listepunkt" Select nyside).ToList()
         For Each nySide As XElement In lstNewPage
             nySide.Remove()
         Next
 
         'Validate
         Dim schemaSet As XmlSchemaSet = New XmlSchemaSet
-        schemaSet.Add("", System.Xml.XmlReader.Create(Desktop.DefaultInstance.Settings.XSDPath))
+        Using schemaReader As System.Xml.XmlReader = System.Xml.XmlReader.Create(Desktop.DefaultInstance.Settings.XSDPath)
+            schemaSet.Add("", schemaReader)
+        End Using
         ' With no handler, the first schema error throws XmlSchemaValidationException and leaves
         ' the document unvalidated.
         currentXElt.Document.Validate(schemaSet, Nothing)
