@@ -567,7 +567,7 @@ Partial Public Class Link
     End Function
 
     Protected Function Entity_PrintEntity(ByVal refEntityDocument As EntityDocument, Optional ByVal dwPrintOptions As Integer = 0, Optional ByVal revisionId As String = Nothing) As Object Implements IEntity.PrintEntity
-        Return m.Child.PrintEntity(refEntityDocument, dwPrintOptions, Nothing)
+        Return m.Child.PrintEntity(refEntityDocument, dwPrintOptions, revisionId)
     End Function
 
     ''' <summary>
@@ -1044,7 +1044,6 @@ Partial Public Class Link
                     Else
                         refEntity = m.ParentLink
                     End If
-                    Return result
                 Case "CHILD", "CHAPTER", "CURRENT", "SECTION"
                     refEntity = m.Child
                 Case Else
