@@ -571,7 +571,9 @@ DoNotGoDeeper:
                     annotation = eEntity.Properties.Item("PROP_REVISIONNO").Value
                     ' The date is read only when a revision number is present; otherwise both keep
                     ' their defaults.
-                    annotationDate = eEntity.Properties.Item("PROP_REVISIONDATE").Value
+                    If Not IsDBNull(eEntity.Properties.Item("PROP_REVISIONDATE").Value) Then
+                        annotationDate = eEntity.Properties.Item("PROP_REVISIONDATE").Value
+                    End If
                 End If
             End If
 
@@ -696,8 +698,6 @@ DoNotGoDeeper:
                     Dim i As System.Xml.Linq.XElement = xmlDoc.FirstNode
                     Dim t As New System.Xml.Linq.XElement("listepunkt")
                     Dim tekst As New System.Xml.Linq.XElement("tekst")
-                    entityNumber = entityNumber.Replace("&", "&amp;").Replace(">", "&gt;")
-
                     tekst.SetValue(entityNumber)
                     t.Add(tekst)
                     i.Add(t)
