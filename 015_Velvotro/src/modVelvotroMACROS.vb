@@ -440,7 +440,7 @@ Exit_Function:
     End Function
 
     ''' <summary>
-    ''' An unknown database type gives "", and the shape prefix is only added to a non-empty string.
+    ''' An unknown database type gives "", and the shape prefix is only added for JET4.
     ''' The prefix's trailing "Data " turns a leading "Provider=" into "Data Provider=".
     ''' </summary>
     Public Function MACRO_GETCONNECTIONSTRING(Optional ByVal strFilename As String = "", Optional ByVal strServerName As String = "", Optional ByVal strDatabaseName As String = "", Optional ByVal fUseShapeProvider As Boolean = False, Optional ByVal strUID As String = "", Optional ByVal strPWD As String = "", Optional ByVal strDatabaseType As String = "") As String
@@ -469,7 +469,7 @@ Exit_Function:
             Case Else
                 strCS = ""
         End Select
-        If fUseShapeProvider And Len(strCS) Then strCS = "Provider=MSDataShape;Data " & strCS
+        If fUseShapeProvider And Len(strCS) And strDatabaseType = "JET4" Then strCS = "Provider=MSDataShape;Data " & strCS
         MACRO_GETCONNECTIONSTRING = strCS
 
     End Function
@@ -654,7 +654,7 @@ Exit_Function:
 
             iFile = FreeFile()
             FileOpen(iFile, strFilename, OpenMode.Input)
-            Do While Not EOF(iFile)
+            Do While Err.Number = 0 AndAlso Not EOF(iFile)
                 strLine = LineInput(iFile)
                 strText = strText & strLine
             Loop
