@@ -8,7 +8,7 @@ Module modWinsock
     Public Const WSABASEERR As Short = 10000
     Public Const WSAEFAULT As Integer = 10014
     Public Const WSAEINVAL As Integer = 10022
-    Public Const WSAEINPROGRESS As Integer = 10050
+    Public Const WSAEINPROGRESS As Integer = 10036
     Public Const WSAENETDOWN As Integer = 10050
     Public Const WSASYSNOTREADY As Integer = 10091
     Public Const WSAVERNOTSUPPORTED As Integer = 10092
@@ -165,7 +165,7 @@ Module modWinsock
         Dim sReturn As String
         Dim lRtn As Integer
         Dim lChar As Integer = 0
-        Dim sString As String = lPointer
+        Dim sString As String = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(New IntPtr(lPointer))
         sReturn = New String(ChrW(lChar), lstrlen(sString))
         lRtn = lstrcpy(sReturn, lPointer)
         ' When lstrcpy returns 0 the result stays Nothing, so callers must check for it.
