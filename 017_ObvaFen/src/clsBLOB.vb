@@ -41,7 +41,7 @@ Friend Class clsBLOB
         'Close the file.
         FileClose(IntFile)
         'Read in the image.
-        BinToPic = Image.FromFile(StrTempPath)
+        BinToPic = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(StrTempPath)))
         'Kill the temporary data.
         Kill(StrTempPath)
         Exit Function
@@ -82,7 +82,7 @@ L0:
         FileOpen(intFile, strTmpPath, OpenMode.Binary, OpenAccess.Read, OpenShare.LockRead)
 
         'Make the array big enough for the data.
-        ReDim tmpBin(CInt(LOF(intFile)))
+        ReDim tmpBin(CInt(LOF(intFile)) - 1)
 
         'Read the data into the array.
         FileGet(intFile, tmpBin, 1)
@@ -94,8 +94,6 @@ L0:
         Kill(strTmpPath)
 
         'Copy the data into newbin().
-        '(This is because Lof() returns a higher number than actually
-        'used).
         newBin = CType(VB6.CopyArray(tmpBin), Byte())
 
         'Return the bytes.
