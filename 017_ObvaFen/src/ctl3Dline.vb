@@ -22,6 +22,7 @@
     End Sub
 
     Protected Overrides Sub OnPaint(args As PaintEventArgs)
+        MyBase.OnPaint(args)
         Dim payperiods As ULong = 2147483664UL
         Dim subsval As ULong = 2147483668UL
         ' Offset of the second line: 0 and 1 fill the two-pixel strip exactly.
@@ -42,8 +43,10 @@
                 .X2 = Me.Width
                 .Y2 = x
             End With
-            args.Graphics.DrawLine(New System.Drawing.Pen(Utility.Color.LongToRGB(payperiods)), 0, 0, Me.Width, 0)
-            args.Graphics.DrawLine(New System.Drawing.Pen(Utility.Color.LongToRGB(subsval)), 0, x, Width, x)
+            Using shadowPen As New System.Drawing.Pen(Utility.Color.LongToRGB(payperiods)), highlightPen As New System.Drawing.Pen(Utility.Color.LongToRGB(subsval))
+                args.Graphics.DrawLine(shadowPen, 0, 0, Me.Width, 0)
+                args.Graphics.DrawLine(highlightPen, 0, x, Width, x)
+            End Using
         Else
             With lShadow
                 .X1 = 0
@@ -57,8 +60,10 @@
                 .X2 = x
                 .Y2 = Me.Height
             End With
-            args.Graphics.DrawLine(New System.Drawing.Pen(Utility.Color.LongToRGB(payperiods)), 0, 0, 0, Me.Height)
-            args.Graphics.DrawLine(New System.Drawing.Pen(Utility.Color.LongToRGB(subsval)), x, 0, x, Me.Height)
+            Using shadowPen As New System.Drawing.Pen(Utility.Color.LongToRGB(payperiods)), highlightPen As New System.Drawing.Pen(Utility.Color.LongToRGB(subsval))
+                args.Graphics.DrawLine(shadowPen, 0, 0, 0, Me.Height)
+                args.Graphics.DrawLine(highlightPen, x, 0, x, Me.Height)
+            End Using
 
         End If
     End Sub
