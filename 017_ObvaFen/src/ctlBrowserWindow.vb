@@ -38,7 +38,7 @@ Friend Class ctlBrowserWindow
 
     Public Property URL() As String
         Get
-            URL = ctlBrowser.Url.OriginalString
+            URL = If(ctlBrowser.Url Is Nothing, "", ctlBrowser.Url.OriginalString)
         End Get
         Set(value As String)
             ' mCompleted is cleared even for a blank address. Navigations before the next
