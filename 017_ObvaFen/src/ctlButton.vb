@@ -72,8 +72,8 @@ Friend Class ctlButton
         End Set
     End Property
 
-    Private Sub ctlButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
-        If mButtonStyle = ctlButtonStyles.Checked_Button Then Checked = Not Checked
+    Private Sub ctlButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click, CheckBox1.Click
+        If mButtonStyle = ctlButtonStyles.Checked_Button AndAlso eventSender Is Button1 Then Checked = Not Checked
         ' Passes Me as sender, not Button1, so handlers see this control.
         RaiseEvent Click(Me, eventArgs)
     End Sub
