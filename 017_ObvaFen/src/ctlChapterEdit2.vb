@@ -109,6 +109,12 @@ Friend Class ctlChapterEdit2
             If Value <> m.Enabled_Renamed Then
                 m.Enabled_Renamed = Value
                 ctlCI.ControlEnabled = Value
+                ctlTree.ControlEnabled = Value
+                If m.RoleType = "RL_DOCCHAPTER" Then
+                    m.ShowToolbar = Value
+                    tlbChapters.Visible = Value
+                End If
+                p_UpdateToolbar()
             End If
         End Set
     End Property
@@ -150,7 +156,9 @@ Friend Class ctlChapterEdit2
         Set(ByVal Value As String)
             If Value <> m.RoleType Then
                 m.RoleType = Value
-                SetRootEntity(m.RootEntity)
+                Dim entRoot As Velvotro.IEntity = m.RootEntity
+                m.RootEntity = Nothing
+                SetRootEntity(entRoot)
                 Select Case m.RoleType
                     Case "RL_DOCCHAPTER"
                         tlbChapters.Visible = m.Enabled_Renamed
@@ -536,8 +544,8 @@ Friend Class ctlChapterEdit2
 
         If Len(strNewRole) > 0 Then
             m.NotBuildPart = NotBuildPart
-            ' The setter calls SetRootEntity with the current root, which returns at the identity
-            ' check below, so this does not recurse.
+            ' The setter calls SetRootEntity with the current root and no role, so this does not
+            ' recurse.
             Me.RoleType = strNewRole
         End If
         ' Returns before any tree rebuild when the same entity is passed again; a role given in
@@ -546,6 +554,7 @@ Friend Class ctlChapterEdit2
         WithVar1 = ctlTree
         m.Init = True
         m.RootEntity = refEntity
+        mBuildingPartsExpanded = False
         WithVar1.RoleType = RoleType
         WithVar1.ShowIcons = True
         WithVar1.ControlEnabled = ControlEnabled
@@ -624,7 +633,7 @@ Friend Class ctlChapterEdit2
     Private Sub chkAutoText_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoText.CheckedChanged
         If isInitializing Then Exit Sub
         ' The lower auto-text panel is shown only while the box is checked.
-        SplitContainer1.Panel2Collapsed = Not chkAutoText.Checked
+        SplitContainer1.Panel2Collapsed = Not m.ShowSplit Or (TypeOf m.RootEntity Is Velvotro.TortalinDescription) Or Not chkAutoText.Checked
         chkAutoText.Text = AutoText
     End Sub
 
