@@ -184,7 +184,7 @@ Friend Class ctlChildEntities
     Private Sub mDesktop_ChildsAdded(ByVal refRoot As Velvotro.IEntity, ByVal strRole As String) Handles mDesktop.ChildsAdded
 
         ' Reloads only for this panel's entity and role; all other ChildsAdded events are ignored.
-        If refRoot.Key = mEntity.Key And strRole = mRoleType Then ctlChilds.SetListData((mEntity.EntityName), strRole, Nothing, Nothing)
+        If refRoot.Key = mEntity.Key And strRole = mRoleType Then ctlChilds.SetListData((mEntity), strRole, Nothing, Nothing)
 
     End Sub
     
