@@ -88,7 +88,7 @@ Public Sub SetRootItem(ByVal refRoot As INode, Optional ByVal refSelectedItem As
 	mItemCollection.Clear()
 	mSelectedItem = Nothing
 
-       If Not refSelectedItem Is Nothing Then
+       If Not refSelectedItem Is Nothing AndAlso Not refRoot Is Nothing Then
            ' A selection not found by key under the root falls back to a GUID match, otherwise it
            ' is cleared.
            If Not refRoot.SubNodes("").Contains(refSelectedItem.Key) Then
@@ -131,7 +131,7 @@ End Sub
 
    Private Sub cmbNodes_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmbNodes.SelectedIndexChanged
        ' Text is the padded display string, so it finds the matching dictionary entry.
-       mSelectedItem = mItemCollection.Item(Me.cmbNodes.Text)
+       mItemCollection.TryGetValue(Me.cmbNodes.Text, mSelectedItem)
        RaiseEvent ItemSelected(Me, New ItemSelectedEventArgs(mSelectedItem))
    End Sub
 
