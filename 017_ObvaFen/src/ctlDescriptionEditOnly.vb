@@ -30,6 +30,7 @@ Friend Class ctlDescriptionEditOnly
             If modCommonDialogs.cmdlg_OpenFile(Me.Handle.ToInt32, CurDir(), PIC_FILE_FORMATS, strFilename) Then
                 Call ctlPicture1.Browse(strFilename)
                 Call frmPreview.Close()
+                If LCase(ctlPicture1.FileExtension2) = "dwg" Then mEntity.Properties.Item("PROP_AUTOCADFILE").Value = ctlPicture1.PictureDWG
                 mEntity.Properties.Item("PROP_PNGLARGE").Value = ctlPicture1.PicturePNGhRes
                 mEntity.Properties.Item("PROP_PNGSMALL").Value = ctlPicture1.PicturePNGlRes
                 mEntity.Properties.Item("PROP_PNGTHUMB").Value = ctlPicture1.PicturePNGthumb
@@ -55,6 +56,7 @@ Friend Class ctlDescriptionEditOnly
         End Get
     End Property
     Private Sub tabMain_Switch(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tabMain.SelectedIndexChanged
+        If mEntity Is Nothing Then Exit Sub
         SetTabProperties(tabMain.SelectedIndex)
     End Sub
     Private Sub SetLanguage()
@@ -147,6 +149,7 @@ Friend Class ctlDescriptionEditOnly
                     ' Runs the same Val normalisation a user edit gets, so stored and typed values
                     ' display alike.
                     txtFloor_LostFocus(txtFloor, Nothing)
+                    UpdateFloorName()
                 Else
                     Label1.Visible = False
                     lblFloorname.Visible = False
