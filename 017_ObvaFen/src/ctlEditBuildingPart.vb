@@ -83,7 +83,7 @@ Public Class ctlEditBuildingPart
         CtlPicture1.DeletePicture()
     End Sub
     Private Function p_fixhttp(ByVal strURL As String) As String
-        If UCase(Microsoft.VisualBasic.Left(strURL, 5)) <> "HTTP:" Then
+        If UCase(Microsoft.VisualBasic.Left(strURL, 5)) <> "HTTP:" AndAlso UCase(Microsoft.VisualBasic.Left(strURL, 6)) <> "HTTPS:" Then
             p_fixhttp = "http://" & strURL
         Else
             p_fixhttp = strURL
@@ -177,8 +177,8 @@ Public Class ctlEditBuildingPart
             txtProducentURL.Enabled = Value
             txtProductURL.Enabled = Value
             txtID.Enabled = Value
-            Me.ctlEditPrice.ControlEnabled = True
-            Me.ctlEditExternalCADReference.ControlEnabled = True
+            Me.ctlEditPrice.ControlEnabled = Value
+            Me.ctlEditExternalCADReference.ControlEnabled = Value
         End Set
     End Property
 
@@ -274,7 +274,9 @@ Public Class ctlEditBuildingPart
                 ' Revision "000" with no usable class shows the name alone.
                 If (mEntity.Properties.Item("PROP_SFBREVISIONNO").ValueText = "000") And (strSfbNumber = "x") Then
                     txtIDogNavn.Text = mEntity.EntityName
+                    mFillingControls = True
                     txtID.Text = ""
+                    mFillingControls = False
                 Else
                     ' Example: SfBNumber "21", revision "003", name "Wall" gives "21.003 Wall".
                     ' With no class or the NULLREF class the number part is "x".
@@ -396,7 +398,7 @@ Public Class ctlEditBuildingPart
             ' for all others.
             PageVisible(2, Not TypeOf refEntity Is Velvotro.BuildingPart)
         Else
-            TabMain.Visible = True
+            TabMain.Visible = False
         End If
         SetTabProperties()
         mFillingControls = False
