@@ -105,6 +105,7 @@ Friend Partial Class ctlEditChapter
 		' When adding a panel, a link the first editor finds incompatible is ignored and mLink is
 		' kept.
 		If addNewPanel AndAlso htmlEditors IsNot Nothing AndAlso htmlEditors.Count > 0 AndAlso Not htmlEditors.Values(0).IsCompatibleLink(refLink) Then
+			mInit = False
 			Exit Sub
 		End If
 		
@@ -297,6 +298,9 @@ Friend Partial Class ctlEditChapter
 				TabMain.Controls.Add(existingTabs(s))
 			End If
 		Next
+		For Each oldTp As TabPage In existingTabs.Values
+			DisposeUnusedTab(oldTp)
+		Next
 			
 		If TabMain.TabPages.ContainsKey(FirstTabKey) Then
 			TabMain.SelectedIndex = TabMain.TabPages.IndexOfKey(FirstTabKey)
@@ -332,6 +336,25 @@ Friend Partial Class ctlEditChapter
 
         isInitializing = False
 		
+	End Sub
+
+	Private Sub DisposeUnusedTab(ByVal tp As TabPage)
+		If TabMain.TabPages.Contains(tp) Then Exit Sub
+		Dim editors As New List(Of ctlHtmlEditor)
+		For Each c As System.Windows.Forms.Control In tp.Controls
+			Dim ed As ctlHtmlEditor = TryCast(c, ctlHtmlEditor)
+			If ed IsNot Nothing Then
+				If htmlEditors.ContainsValue(ed) Then Exit Sub
+				editors.Add(ed)
+			End If
+		Next
+		For Each ed As ctlHtmlEditor In editors
+			RemoveHandler ed.DisplayChanged, AddressOf CtlHtmlEditor_DisplayChanged
+			RemoveHandler ed.ActiveLinkChanged, AddressOf CtlHtmlEditor_ActiveLinkChanged
+			RemoveHandler ed.DeletePanelEvent, AddressOf CtlHtmlEditor_DeletePanelEvent
+			RemoveHandler ed.RequestEntity, AddressOf mEdit_RequestEntity
+		Next
+		tp.Dispose()
 	End Sub
 
 	Private Sub UserControl_Initialize()
@@ -424,6 +447,7 @@ Friend Partial Class ctlEditChapter
 	End Sub
 	
 	Private Sub TerminateEditControl()
+		If htmlEditors Is Nothing Then Exit Sub
 		For Each mEdit As ctlHtmlEditor In htmlEditors.Values
             mEdit.Enabled = False
         Next
