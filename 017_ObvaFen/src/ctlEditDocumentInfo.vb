@@ -175,6 +175,7 @@ Friend Class ctlEditDocumentInfo
     Public Sub SetEntity(ByVal refEntity As Velvotro.IEntity)
         ''' # 外部接口 设置输入参数
         mEntity = refEntity
+        Me.TabMain.Controls(0).Enabled = (refEntity IsNot Nothing)
 
         If refEntity Is Nothing Then
             ' With no entity, only the chapter tab is cleared. The fields on tab 0 keep their last
@@ -210,6 +211,7 @@ Friend Class ctlEditDocumentInfo
 
         Select Case Newtab
             Case 0
+                If Me.mEntity Is Nothing Then Exit Select
                 Call x_SetPictureData()
                 '注释
                 If Me.mEntity.DataBase.PropertyTypes.Item("PROP_COMMENT") IsNot Nothing Then
@@ -225,6 +227,7 @@ Friend Class ctlEditDocumentInfo
                     Me.txtRevisionNo.Enabled = Me.ControlEnabled
                 Else
                     Me.txtRevisionNo.Text = ""
+                    Me.txtRevisionNo.Enabled = False
                 End If
 
                 If Me.mEntity.Properties.Item("PROP_EXTRAA") IsNot Nothing Then
@@ -232,6 +235,7 @@ Friend Class ctlEditDocumentInfo
                     Me.txtExtra1.Enabled = Me.ControlEnabled
                 Else
                     Me.txtExtra1.Text = ""
+                    Me.txtExtra1.Enabled = False
                 End If
 
                 '用户定义 --B
@@ -240,6 +244,7 @@ Friend Class ctlEditDocumentInfo
                     Me.txtExtra2.Enabled = Me.ControlEnabled
                 Else
                     Me.txtExtra2.Text = ""
+                    Me.txtExtra2.Enabled = False
                 End If
 
                 ' The date is loaded only if the value passes IsDate. Otherwise the box is
