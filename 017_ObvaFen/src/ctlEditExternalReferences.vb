@@ -90,7 +90,7 @@ Friend Class ctlEditExternalReferences
 	
 	Private Sub btnBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnBrowse.Click
 		Dim strExternalXMLLocation As String
-        Dim strFilter As String = "Supporterede formater (*.xml)|*.xml|XML filer (*.xml)"
+        Dim strFilter As String = "Supporterede formater (*.xml)|*.xml|XML filer (*.xml)|*.xml"
 
 		If cmdlg_OpenFile(Me.Handle.ToInt32, CurDir(), strFilter, strExternalXMLLocation) Then
 			' A rejected file leaves the previous path in place.
