@@ -44,10 +44,11 @@ Partial Friend Class ctlEditFile
 		' below is not stored as a user edit.
 		mInit = True
 		
-		' Both controls need luFuncRead enabled and ControlEnabled set. They are only recomputed
-		' here, so a later ControlEnabled change reaches btnUpdate only on the next SetEntity.
-		txtComments.Enabled = MACRO_GETITEM(mEntity).QueryFunctionality(enmVelvotroFunctions.luFuncRead) = enmButtonStatus.buttonEnabled And mEnabled
-		btnUpdate.Enabled = MACRO_GETITEM(mEntity).QueryFunctionality(enmVelvotroFunctions.luFuncRead) = enmButtonStatus.buttonEnabled And mEnabled
+		' Both controls need lfSave (the user's write access) enabled and ControlEnabled set. They
+		' are only recomputed here, so a later ControlEnabled change reaches btnUpdate only on the
+		' next SetEntity.
+		txtComments.Enabled = MACRO_GETITEM(mEntity).QueryFunctionality(enmVelvotroFunctions.lfSave) = enmButtonStatus.buttonEnabled And mEnabled
+		btnUpdate.Enabled = MACRO_GETITEM(mEntity).QueryFunctionality(enmVelvotroFunctions.lfSave) = enmButtonStatus.buttonEnabled And mEnabled
 		
 		lblFileNameValue.Text = NOAMP(refEntity.Properties.Item("PROP_FILENAME").ValueText)
         Dim fo As Velvotro.FileObject = CType(refEntity, Velvotro.FileObject)
@@ -68,7 +69,7 @@ Partial Friend Class ctlEditFile
     End Sub
 
     Private Sub btnSaveAs_Click(eventSender As Object, eventArgs As System.EventArgs) Handles btnSaveAs.Click
-        ' Any error jumps to L0, which only restores the cursor. The error is not reported.
+        ' Any error jumps to L0, which restores the cursor and reports the error.
         On Error GoTo L0
 		
 		Dim sFilename As String
@@ -83,6 +84,7 @@ Partial Friend Class ctlEditFile
 		
 L0: 
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+		If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 	End Sub
 
     Private Sub btnUpdate_Click(eventSender As Object, eventArgs As System.EventArgs) Handles btnUpdate.Click
@@ -100,6 +102,7 @@ L0:
 
 L0:
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 	
     Private Sub SetLanguage()
