@@ -179,6 +179,8 @@ Friend Class ctlEditHeader
                     Else
                         Me.lblSfB.Text = ""
                     End If
+                Else
+                    Me.lblSfB.Text = ""
                 End If
 
                 ' The price flag is stored as a registry node and is compared by its display name
@@ -277,6 +279,9 @@ Friend Class ctlEditHeader
         End If
     End Sub
     Private Sub chkPrisbærende_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPrisbærende.CheckedChanged
+        If mInitMode Then
+            Exit Sub
+        End If
         If Me.chkPrisbærende.Checked Then
             mEntity.Properties.Item("PROP_PRISBAERENDE").Value = mEntity.DataBase.RegistryNodes.Item("BOOL_YES")
         Else
