@@ -245,7 +245,7 @@ Partial Friend Class ctlEditPrice
     Private Sub ctlExpPercentage1_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ctlExpPercentage1.LostFocus
         ctlExpPercentage1.Text = FormatText(ctlExpPercentage1.Text)
         If ctlExpPercentage1.Text <> "" And ctlUnitPrice.Text <> "" Then
-            ctlExpPrice1.Text = CStr(CDbl(ctlUnitPrice.Text) * (CShort(ctlExpPercentage1.Text) / 100))
+            ctlExpPrice1.Text = CStr(CDbl(ctlUnitPrice.Text) * (CDbl(ctlExpPercentage1.Text) / 100))
             ctlExpPrice1.Enabled = False
         Else
             ctlExpPrice1.Enabled = True
@@ -265,7 +265,7 @@ Partial Friend Class ctlEditPrice
         ctlExpPercentage2.Text = FormatText(ctlExpPercentage2.Text)
 
         If ctlExpPercentage2.Text <> "" And ctlUnitPrice.Text <> "" Then
-            ctlExpPrice2.Text = CStr(CDbl(ctlUnitPrice.Text) * (CShort(ctlExpPercentage2.Text) / 100))
+            ctlExpPrice2.Text = CStr(CDbl(ctlUnitPrice.Text) * (CDbl(ctlExpPercentage2.Text) / 100))
             ctlExpPrice2.Enabled = False
         Else
             ctlExpPrice2.Enabled = True
@@ -312,6 +312,8 @@ Partial Friend Class ctlEditPrice
     End Sub
     Private Sub ctlUnitPrice_LostFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles ctlUnitPrice.LostFocus
         ctlUnitPrice.Text = FormatText(ctlUnitPrice.Text)
+        ctlExpPercentage1_LostFocus(eventSender, eventArgs)
+        ctlExpPercentage2_LostFocus(eventSender, eventArgs)
     End Sub
 
     Private Sub ctlVSPrice_Change(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles ctlVSPrice.Change
