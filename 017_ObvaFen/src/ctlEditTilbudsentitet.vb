@@ -5,7 +5,7 @@ Public Class ctlEditTilbudsentitet
 
     Private mEntity As IEntity
     ''' <summary>
-    ''' Stays True until SetEntity first completes, so the handlers ignore the events raised while
+    ''' Is True while SetEntity loads the fields, so the handlers ignore the events raised while
     ''' the fields are being loaded.
     ''' </summary>
     Private mInit As Boolean = True
@@ -16,6 +16,7 @@ Public Class ctlEditTilbudsentitet
         ' Nothing keeps the previous entity and leaves the handlers as they were.
         If refEntity Is Nothing Then Return
 
+        mInit = True
         mEntity = refEntity
         refEnterprise = mEntity.Properties.Item("PROP_ENTERPRISE").Value
 
