@@ -118,6 +118,7 @@ Friend Class ctlEditTortalinDescription
         ' here does not overwrite the entity. With no entity it stays True.
         mInit = True
         mEntity = refEntity
+        Me.tbISBN.Text = ""
 
         Me.CtlTextBoxBtal.Enabled = Not refEntity Is Nothing
         Me.ctlComboBoxAar.Enabled = Not refEntity Is Nothing
