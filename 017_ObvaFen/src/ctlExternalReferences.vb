@@ -144,7 +144,7 @@ Partial Friend Class ctlExternalReferences
                 If mNodes.item(i).selectNodes("FriendlyName").length > 0 Then
                     strName = strName & mNodes.item(i).selectNodes("FriendlyName").item(0).text
                 End If
-                mItem = Me.lvCADElements.Items.Insert(1, strName, 1)
+                mItem = Me.lvCADElements.Items.Add(strName, 1)
 
                 If mItem.SubItems.Count > 1 Then
                     ' SubItems(1) holds k, the 1-based index into mXMLExternalLocations.
@@ -161,7 +161,7 @@ Partial Friend Class ctlExternalReferences
                         ' PROP_EXTERNALLOCATION.
                         mItem.SubItems(2).Text = mItem.SubItems(2).Text & mNodes.item(i).selectNodes("Occurrences//Occurrence").item(j).selectSingleNode("FileName").nodeTypedValue & "*"
                     Else
-                        mItem.SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, mItem.SubItems(2).Text & mNodes.item(i).selectNodes("Occurrences//Occurrence").item(j).selectSingleNode("FileName").nodeTypedValue & "*"))
+                        mItem.SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, mNodes.item(i).selectNodes("Occurrences//Occurrence").item(j).selectSingleNode("FileName").nodeTypedValue & "*"))
                     End If
                 Next
                 ' The tag holds the ExtID. Re-selecting the current ExtID keeps the user's place
@@ -177,7 +177,7 @@ Partial Friend Class ctlExternalReferences
                 If mNodes.item(i).selectNodes("FriendlyName").length > 0 Then
                     strName = strName & mNodes.item(i).selectNodes("FriendlyName").item(0).text
                 End If
-                mItem = Me.lvCADElements.Items.Insert(1, strName, 2)
+                mItem = Me.lvCADElements.Items.Add(strName, 2)
 
                 If mItem.SubItems.Count > 1 Then
                     mItem.SubItems(1).Text = k
@@ -191,7 +191,7 @@ Partial Friend Class ctlExternalReferences
         Next
 
         If Me.lvCADElements.Items.Count > 0 Then
-            Me.lvCADElements.FocusedItem = Me.lvCADElements.Items.Item(1)
+            Me.lvCADElements.FocusedItem = Me.lvCADElements.Items.Item(0)
         Else
             Me.optProject.Enabled = False
             Me.optProductBank.Enabled = False
@@ -301,16 +301,19 @@ Partial Friend Class ctlExternalReferences
                     BuildElementList()
                 End If
             Else
-                If SelectBuildingPart(Me.lvCADElements.FocusedItem.Text, Me.cbProjectBP, mProjectKeys) = True Then
+                Dim bProjectMatch As Boolean = SelectBuildingPart(Me.lvCADElements.FocusedItem.Text, Me.cbProjectBP, mProjectKeys)
+                If bProjectMatch = True Then
                     Me.optProject.Checked = True
                 Else
                     Me.optManual.Checked = True
                 End If
 
-                ' This call runs second, so its outcome decides which option is left checked,
-                ' whatever the project match set.
+                ' This call runs second, so a product bank match wins; otherwise a project match
+                ' keeps the project option checked.
                 If SelectBuildingPart(Me.lvCADElements.FocusedItem.Text, Me.cbProductbankBP, mProductBankKeys) = True Then
                     Me.optProductBank.Checked = True
+                ElseIf bProjectMatch = True Then
+                    Me.optProject.Checked = True
                 Else
                     Me.optManual.Checked = True
                 End If
@@ -358,6 +361,9 @@ Partial Friend Class ctlExternalReferences
         Me.cbProjectBP.Items.Add("<Opret ny bygningsdel>")
 
         Me.cbProductbankBP.Items.Clear()
+        Do While mPBEntityGUIDs.Count > 0
+            mPBEntityGUIDs.Remove(1)
+        Loop
 
         ' Slot 1 pairs with the create entry; an empty key never matches.
         ReDim mProjectKeys(1)
@@ -472,7 +478,7 @@ Partial Friend Class ctlExternalReferences
 
         If mEntity IsNot Nothing Then
 
-            If VarType(mEntity.Properties.Item("PROP_EXTERNALREFERENCE")) <> vbNull Then    'Hvis bygningsdelen har andre referencer skal de slettes
+            If VarType(mEntity.Properties.Item("PROP_EXTERNALREFERENCE").Value) <> vbNull Then    'Hvis bygningsdelen har andre referencer skal de slettes
                 ' The link is removed only once the ExtID no longer exists in the XML location.
                 If mLocation.ExistsExtID(strExternalXMLLocation, strExtID) = False Then
                     mLocation.DeleteVelvotroID(strExternalXMLLocation, strExtID)
@@ -567,6 +573,7 @@ Partial Friend Class ctlExternalReferences
             ' text.
             lEntity = Me.mSelectedProductBank.QueryObject("MAIN").ResultEntities.Item(strEntityGUID).Clone(Me.mSelectedProject).ClonedEntity
             lEntity.Properties.Item("PROP_NAME").Value = GetItemString(Me.cbProductbankBP, Me.cbProductbankBP.SelectedIndex)
+            strEntityGUID = lEntity.EntityGUID
 
         ElseIf Me.optManual.Checked = True Then
             strEntityGUID = mSelectedBPGUID
@@ -582,6 +589,7 @@ Partial Friend Class ctlExternalReferences
                     ' refused.
                     If TypeOf (mSelectedManualProject.QueryObject("MAIN").ResultEntities.Item(strEntityGUID)) Is Velvotro.BuildingPart Then
                         lEntity = mSelectedManualProject.QueryObject("MAIN").ResultEntities.Item(strEntityGUID).Clone(Me.mSelectedProject).ClonedEntity
+                        strEntityGUID = lEntity.EntityGUID
                     Else
                         MsgBox("Der kan kun knyttes referencer til bygningsdele. Vælg derfor en bygningsdel fra listen", MsgBoxStyle.Information)
                         Exit Sub
@@ -631,7 +639,7 @@ Partial Friend Class ctlExternalReferences
             lStarPosition = InStr(1, strReference, "*", CompareMethod.Text)
 
             Do While lStarPosition > 0
-                If InStr(1, mEntity.Properties.Item(strPropertyTagCode).Value, Mid(strReference, lCounter, lStarPosition - lCounter), CompareMethod.Text) = 0 Then
+                If InStr(1, "*" & mEntity.Properties.Item(strPropertyTagCode).Value, "*" & Mid(strReference, lCounter, lStarPosition - lCounter) & "*", CompareMethod.Text) = 0 Then
                     mEntity.Properties.Item(strPropertyTagCode).Value = mEntity.Properties.Item(strPropertyTagCode).Value & Mid(strReference, lCounter, lStarPosition - lCounter) & "*"
                 End If
                 lCounter = lStarPosition + 1
