@@ -373,7 +373,7 @@ Partial Friend Class ctlHtmlEditor
             ' Removes the same text type from the panes of every other link, so a text type is
             ' hidden across all panes together.
             If recurse Then
-                For Each lnk In mHorizontalPanels.Keys
+                For Each lnk In New List(Of Link)(mHorizontalPanels.Keys)
                     If lnk.LinkGUID <> dyingTextControlId.link.LinkGUID Then
                         Dim tcId As New TextControlId(dyingTextControlId.textType, lnk)
                         If textControls.ContainsKey(tcId) Then
