@@ -400,7 +400,7 @@ Partial Friend Class ctlHtmlEditor
 			' This may change sender's size  making it scroll
 			Dim ctlToFocus As List(Of TextControl) = New List(Of TextControl)
 			For Each kvp As KeyValuePair(Of TextControlId, ctlTextEditor) In textControls
-				If kvp.Value.Name <> CType(sender, TextControl).Name _
+				If kvp.Value.TextControl1.Name <> CType(sender, TextControl).Name _
 				    AndAlso kvp.Key.link.LinkGUID = ActiveTextControlId.link.LinkGUID Then
 					If Not mTextControlNeedsUpdate.ContainsKey(kvp.Value.TextControl1.Name) Then
 						mTextControlNeedsUpdate.Add(kvp.Value.TextControl1.Name, kvp.Key)
