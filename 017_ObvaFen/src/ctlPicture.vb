@@ -409,8 +409,9 @@ ErrHandle:
         End If
 
         ' pic stays Nothing for DWG and Userdefined, and when the selected array is Nothing.
-        If pic Is Nothing Then
+        If pic Is Nothing OrElse pic.Length = 0 Then
             Picture = Nothing
+            PictureBox1.Image = Nothing
         Else
             ' The image reads from this stream for as long as it lives, so the stream is not
             ' closed here.
@@ -632,7 +633,7 @@ ErrHandle1:
             HeaderData = System.Text.Encoding.Unicode.GetBytes(Microsoft.VisualBasic.Left(System.Text.Encoding.Unicode.GetString(FileToBin(m.FileName, False)), 25))
         End If
         ' True only when the converted header starts with "AC1014"; any other start gives False.
-        If Microsoft.VisualBasic.Left(Microsoft.VisualBasic.StrConv(System.Text.Encoding.Unicode.GetString(HeaderData), Microsoft.VisualBasic.VbStrConv.Wide), 6) = "AC1014" Then
+        If HeaderData IsNot Nothing AndAlso Microsoft.VisualBasic.Left(System.Text.Encoding.ASCII.GetString(HeaderData), 6) = "AC1014" Then
             CheckAcadR14 = True
         Else
             CheckAcadR14 = False
