@@ -126,6 +126,12 @@ Friend Class ctlProjectPanel
 
             ' Reports the project's last active query, so the host opens the same view as the
             ' selected tab.
+            Dim iTab As Integer = Array.IndexOf(New String() {"MAIN", "SFB", "WORK", "FILES"}, mProject.ActiveQuery)
+            If iTab >= 0 Then
+                mByPass = True
+                TabMain.SelectedIndex = iTab
+                mByPass = False
+            End If
             Query = mProject.QueryObject(mProject.ActiveQuery)
             RaiseEvent ItemAction(Me, New ItemActionEventArgs(Query, Velvotro.Enums.enmVelvotroFunctions.VelvotroAction_Query_Opening))
         Else
@@ -432,6 +438,10 @@ Friend Class ctlProjectPanel
         Const cTHIS_ERRC As Integer = modClientMacros.eObvaFenControls.ctlProjectPanel
 
         Dim Search As Velvotro.Query
+
+        If mByPass Then
+            Exit Sub
+        End If
 
         Select Case TabMain.SelectedIndex
             Case 0 'Søgning
