@@ -103,6 +103,9 @@ Friend Class ctlSearchPanel
         If (oNode.ChildNodes.Contains("STATUS_REVISION")) Then
             oNode.ChildNodes.Remove("STATUS_REVISION")
         End If
+        If (oNode.ChildNodes.Contains("STATUS_REVISION_DRAFT")) Then
+            oNode.ChildNodes.Remove("STATUS_REVISION_DRAFT")
+        End If
         cmbStatus.SetRootItem(oNode, Nothing, True)
 		
         If (txtName.Visible = True And txtName.Enabled = True) Then
