@@ -57,7 +57,7 @@ Friend Class ctlToolbar
 
             ' If "NEXT" cannot be found, the error is skipped and the getter returns False.
             On Error Resume Next
-            Return Me.tlbMain.Items.Item("NEXT").Visible
+            Return Me.tlbMain.Items.Item("NEXT").Available
 
         End Get
         Set(ByVal value As Boolean)
@@ -216,7 +216,7 @@ Friend Class ctlToolbar
             .Item("CLONE").Enabled = mGUI.CanDuplicate
             ' The separator after CLONE follows CLONE's visibility, so hiding CLONE does not leave
             ' a stray separator.
-            .Item("S5").Visible = .Item("CLONE").Visible
+            .Item("S5").Visible = .Item("CLONE").Available
             .Item("DELETE").Enabled = mGUI.CanDelete
 
             ' S8 is only ever shown here, for a Document outside main view; nothing in this method
