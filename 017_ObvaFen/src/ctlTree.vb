@@ -158,6 +158,9 @@ Partial Friend Class ctlTree
         Set(ByVal Value As Boolean)
             If Value <> m.ShowIcons Then
                 m.ShowIcons = Value
+                If m.ShowIcons AndAlso Me.DesignMode = False AndAlso Me.ctlTree_Renamed.ImageList Is Nothing Then
+                    Me.ctlTree_Renamed.ImageList = InitSmallNodeImages()
+                End If
                 RootItem = m.RootItem
             End If
             RaiseEvent ShowIconsChange()
@@ -589,6 +592,8 @@ Partial Friend Class ctlTree
                         Velvotro.Desktop.DefaultInstance.ClipboardData.Copy(Me.SelectedItem)
                         ' Then do a real OLE drag-drop
                         Me.DoDragDrop(Me.SelectedItem, DragDropEffects.Copy Or DragDropEffects.Move)
+                        ' The drag has ended, dropped or not, so its source is no longer in use.
+                        m.DropSource = Nothing
                 End Select
             End If
         End If
