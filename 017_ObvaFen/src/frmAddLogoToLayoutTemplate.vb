@@ -48,7 +48,7 @@ Public Class frmAddLogoToLayoutTemplate
 
             ' Convert.ToInt32 throws for files larger than Int32.MaxValue bytes.
             sizeLength = Convert.ToInt32(fStreamImageFile.Length)
-            ReDim Preserve bmpArray(sizeLength)
+            ReDim Preserve bmpArray(sizeLength - 1)
             fStreamImageFile.Read(bmpArray, 0, sizeLength)
 
             fStreamImageFile.Close()
