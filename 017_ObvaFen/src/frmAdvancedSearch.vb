@@ -5,7 +5,7 @@ Imports Velvotro
 Imports Microsoft.VisualBasic.Compatibility.VB6
 Friend Class frmAdvancedSearch
 	Inherits System.Windows.Forms.Form
-	Private mCancel As Boolean
+	Private mCancel As Boolean = True
 	Private mRoot As IEntity
 
     Public ReadOnly Property CancelError() As Boolean
@@ -137,6 +137,7 @@ Friend Class frmAdvancedSearch
 	Public Sub Initialize(ByVal refRoot As IEntity, ByRef refProject As Project, ByVal refQry As Query)
 
 
+        mCancel = True
         btnAdd.Enabled = False
         ctlSearchPanel.SetQuery(refQry)
         ctlResult.Populate(refQry, Nothing, Nothing)
