@@ -209,7 +209,7 @@ Friend Class frmEventHandler
     Public Sub RequestOpenBuildingPart(ByVal sServerName As String, ByVal sDBName As String, ByVal sDBFileName As String, ByVal sProjectGUID As String, ByVal sEntityGUID As String)
 
         Dim fEntityFormOpened As Boolean
-        Dim ofrmMain As frmMain
+        Dim ofrmMain As frmMain = frmMain.DefaultInstance
         Dim oDB As Database
         Dim oBuildingPart As Entity
         Dim oProject As Project
