@@ -28,10 +28,13 @@ Friend Class frmFolderSelect
 			
 			' MkDir is relative to the current directory, so switch to mFolder's drive and folder
 			' first, then restore the caller's directory.
-			ChDrive(VB.Left(path, 1))
-			ChDir(mFolder)
-			MkDir(txtNewFolder.Text)
-			ChDir(curr)
+			Try
+				ChDrive(VB.Left(path, 1))
+				ChDir(mFolder)
+				MkDir(txtNewFolder.Text)
+			Finally
+				ChDir(curr)
+			End Try
 			
 			folders.Path = path
 			
