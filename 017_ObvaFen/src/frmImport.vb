@@ -30,7 +30,7 @@ Public Class frmImport
         Dim Openxmldoc As New XmlDocument
         ' With no resolver, external DTDs or entities referenced by the file are not fetched.
         Openxmldoc.XmlResolver = Nothing
-        Using reader = New System.IO.FileStream(fileName, IO.FileMode.Open)
+        Using reader = New System.IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
             Openxmldoc.Load(reader)
         End Using
         CType(parser, AlvaLor.AlvaLor).Parse(Openxmldoc, Desktop.DefaultInstance.Settings.XSDPath)
