@@ -830,7 +830,9 @@ EH:
                                                                          visitorCounter.Counter), eventObject.PrintSettings.EntrepriseNode)
         Finally
             ' Closes the spreadsheet generator even when the export throws.
-            visitor.CloseSpreadSheetGenerator()
+            If visitor IsNot Nothing Then
+                visitor.CloseSpreadSheetGenerator()
+            End If
         End Try
     End Sub
 
