@@ -36,9 +36,9 @@ Friend Class frmMessage
     Public Sub SetError(ByVal err As Exception)
         modVelvotro.WriteLog(err.ToString, Enums.enmLogGroup.Errors)
 
-        lblText.Text = err.Message & err.StackTrace.ToString
+        lblText.Text = err.Message & err.StackTrace
         If Not err.InnerException Is Nothing Then
-            lblText.Text = lblText.Text & " Inner " & err.InnerException.Message & err.InnerException.StackTrace.ToString
+            lblText.Text = lblText.Text & " Inner " & err.InnerException.Message & err.InnerException.StackTrace
         End If
     End Sub
 
