@@ -35,7 +35,7 @@ Friend Class frmNew
 			Call frmDatabaseSelect.Show()
 
 		Else
-			newEntity = mItem
+			newEntity = Nothing
 
             Select Case lstNew.SelectedItemKey
                 Case "PT_PROJECT"
@@ -75,7 +75,7 @@ Friend Class frmNew
                     End If
             End Select
 
-            If newEntity.EntityType.Key = "ET_BUILDINGPART" Then
+            If Not newEntity Is Nothing AndAlso newEntity.EntityType.Key = "ET_BUILDINGPART" Then
                 ' A new building part starts at revision 0.
                 newEntity.BaseEntity().Properties.Item("PROP_SFBREVISIONNO").Value = 0
             End If
