@@ -86,9 +86,10 @@ Partial Public Class frmNewPopup
 
             If hasItem Then
                 FixSeparators()
-                ' refForm must be supplied whenever an item is visible, because the cursor
-                ' position is converted through it.
-                Me.Show(frmMain.DefaultInstance, refForm.PointToClient(System.Windows.Forms.Cursor.Position))
+                ' The menu is shown on refForm when supplied, otherwise on the main form, and the
+                ' cursor position is converted through that same form.
+                Dim ownerForm As System.Windows.Forms.Control = If(refForm, frmMain.DefaultInstance)
+                Me.Show(ownerForm, ownerForm.PointToClient(System.Windows.Forms.Cursor.Position))
                 If mSelectedNode.DefaultAction <> 0 Then
                 End If
             End If
