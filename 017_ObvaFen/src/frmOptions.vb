@@ -48,8 +48,9 @@ Friend Class frmOptions
                 chkMOTD.CheckState = System.Math.Abs(CInt(.CheckMOTD))
                 chkVirus.CheckState = System.Math.Abs(CInt(.CheckVirus))
                 chkAutocad.CheckState = System.Math.Abs(CInt(.IncludeAutoCad))
-                ' Setting this to Checked runs chkBasisbeskrivelse_CheckedChanged, which opens the
-                ' password dialog. That handler does not consult mInit.
+                chkPrefetchBuildingParts.CheckState = System.Math.Abs(CInt(.PrefetchBuildingParts))
+                ' Setting this to Checked runs chkBasisbeskrivelse_CheckedChanged, which skips the
+                ' password dialog while mInit is True.
                 chkBasisbeskrivelse.CheckState = System.Math.Abs(CInt(.TortalinMode))
                 chkPreferIPLogin.CheckState = System.Math.Abs(CInt(.PreferIPLogin))
                 chkUseStandardFormat.CheckState = System.Math.Abs(CInt(.UseVelvotroFontFormat))
@@ -135,7 +136,7 @@ Friend Class frmOptions
                 .DatabasePath = txtDatabasePath.Text
                 .SQLServer = txtSQLServer.Text
                 .SplitView = chkSplitFolders.Checked
-                .RevisionNoFormat = cmbVersionNo.SelectedItem.ToString
+                .RevisionNoFormat = If(cmbVersionNo.SelectedItem Is Nothing, .RevisionNoFormat, cmbVersionNo.SelectedItem.ToString)
                 .PreviewDriver = sPreviewDriver
                 .PreviewTemplate = PreviewTemplate
                 .Save()
@@ -260,6 +261,7 @@ Friend Class frmOptions
     ''' Checked branch re-enters only the Unchecked branch.
     ''' </summary>
     Private Sub chkBasisbeskrivelse_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBasisbeskrivelse.CheckedChanged
+        If mInit Then Exit Sub
         If chkBasisbeskrivelse.CheckState = CheckState.Checked Then
             Dim f As New frmTortalinPassword
             f.ShowDialog(Me)
