@@ -364,7 +364,7 @@ Friend Class frmProjectAdmin
 
 		' Størrelsen på listeview 1.
 		Me.lstDatabaseUsers.Width = System.Math.Abs(Me.vSplit.Left - Me.lstDatabaseUsers.Left - 1)
-		Me.lstDatabaseUsers.Height = System.Math.Abs(Me.Height - 2200)
+		Me.lstDatabaseUsers.Height = TwipsToPixelsY(System.Math.Abs(PixelsToTwipsY(Me.Height) - 2200))
 
 		' Størrelsen på shape 1.
 		Me.shpDatabase.Height = Me.lstDatabaseUsers.Height + 2
