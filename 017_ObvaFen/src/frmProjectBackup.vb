@@ -122,6 +122,8 @@ Friend Class frmProjectBackup
 
             Call System.Windows.Forms.Application.DoEvents()
         End If
+
+        If mCancel Then fCancel = True
     End Sub
 
     Private Sub mOrgProject_ProcessSearching(ByVal SearchActive As Boolean) Handles mOrgProject.ProcessSearching
