@@ -10,10 +10,14 @@ Friend Class frmProjectVerify
 	End Sub
 	
 	''' <summary>
-	''' Starts False and is set only by the OK and Cancel buttons, so closing from the title bar
-	''' leaves the previous value.
+	''' Set to True each time the form is shown and cleared only by the OK button, so closing
+	''' from the title bar counts as a cancel.
 	''' </summary>
 	Private mCancel As Boolean
+	
+	Private Sub frmProjectVerify_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.VisibleChanged
+		If Me.Visible Then mCancel = True
+	End Sub
 	
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
         mCancel = True
