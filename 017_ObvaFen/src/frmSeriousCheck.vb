@@ -30,6 +30,13 @@ Friend Class frmSeriousCheck
         SetVisibilty(Me, False)
     End Sub
 
+    Private Sub frmSeriousCheck_VisibleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.VisibleChanged
+        ' Treat the dialog as cancelled until OK is clicked
+        If Visible Then
+            mCancel = True
+        End If
+    End Sub
+
     '*****************************************************************
     Private Sub SetLanguage()
         Text = NOAMP(My.Resources.ResourceManager.GetString("str" & 230))
@@ -70,7 +77,7 @@ Friend Class frmSeriousCheck
     End Function
 
     ''' <summary>
-    ''' Stays False until Cancel is clicked.
+    ''' Stays True until OK is clicked.
     ''' </summary>
     ReadOnly Property CancelError() As Boolean
         Get
