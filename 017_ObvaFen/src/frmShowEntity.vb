@@ -207,9 +207,11 @@ Friend Class frmShowEntity
                             'Some cases will need one option, others an other.
                             modVelvotro.WriteLog(exSQL.ToString, Enums.enmLogGroup.LogErrors)
                             MessageBox.Show(My.Resources.Resources.RES_ERROR_DURING_SAVE.Replace("%1", mItem.EntityName))
+                            eventArgs.Cancel = True
                         Catch ex As Exception
                             modVelvotro.WriteLog(ex.ToString, Enums.enmLogGroup.LogErrors)
                             modErrorHandler.ERRORHANDLER(ex)
+                            eventArgs.Cancel = True
                         End Try
                     Case MsgBoxResult.No
                         mItem.Reset_Renamed()
@@ -230,6 +232,8 @@ Friend Class frmShowEntity
     End Sub
 
     Public Sub FormHide()
+        RemoveHandler Velvotro.Desktop.DefaultInstance.EntityDeleted, AddressOf mDesktop_EntityDeleted
+        RemoveHandler Velvotro.Desktop.DefaultInstance.RemoveEntityForm, AddressOf mDesktop_RemoveEntityForm
         MarkedForRevision.Remove(mItem)
         SetItem(Nothing)
         mItem = Nothing
