@@ -206,6 +206,7 @@ Friend Class frmTreeSelect
                     mInit = False
                 Else
                     ' Choosing "classified" keeps OK off until an item is picked in the tree.
+                    ctlTree.ControlEnabled = True
                     btnOK.Enabled = False
                 End If
             End If
