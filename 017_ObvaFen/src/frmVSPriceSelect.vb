@@ -106,7 +106,8 @@ Friend Class frmVSPriceSelect
 			' A preset VSPriceID preselects that part and fills in its details when the form
 			' opens.
 			If mVSPriceID <> "" Then
-				ctlTree.SelectedNode = ctlTree.Nodes.Item(mVSPriceID & "ID")
+				Dim foundNodes() As System.Windows.Forms.TreeNode = ctlTree.Nodes.Find(mVSPriceID & "ID", True)
+				If foundNodes.Length > 0 Then ctlTree.SelectedNode = foundNodes(0)
 				GetBuildingPartDetails(mVSPriceID)
 			End If
 		End If
@@ -152,7 +153,7 @@ Friend Class frmVSPriceSelect
 				' Parts find their group by this name later.
 				nodeParent.Name = CStr(CShort(Replace(CStr(dbReaderGroups("GRnr")), " ", ""))) & "TREE"
 				iPrevGrNode = CShort(nodeParent.Index)
-				iPrevGrIndent = CShort(nodeParent.Index)
+				iPrevGrIndent = 0
 			Else
 				If iPrevGrNode = iPrevGrIndent Then
 					nodeParent = ctlTree.Nodes.Insert(iPrevGrIndent, "")
@@ -266,6 +267,7 @@ Friend Class frmVSPriceSelect
             ' BDFDbog names the table holding the ingredient, read as "tbl" followed by its value.
             strSQL = "SELECT * FROM tbl" & dbReaderBYGNdel_BDFD("BDFDbog") & " WHERE FDid = ?"
 
+            If Not dbReaderBYGNdel_BDFD_FD Is Nothing Then dbReaderBYGNdel_BDFD_FD.Close()
             dbReaderBYGNdel_BDFD_FD = ExecuteSQL(sqlConnection, strSQL, dbReaderBYGNdel_BDFD("BDFDfdnr"))
 
             If dbReaderBYGNdel_BDFD_FD.Read Then
