@@ -18,6 +18,20 @@ Module modClientMacros
     End Structure
 
     Public Declare Sub GlobalMemoryStatus Lib "kernel32" (ByRef lpBuffer As MEMORYSTATUS)
+
+    Private Structure MEMORYSTATUSEX
+        Public dwLength As Integer
+        Public dwMemoryLoad As Integer
+        Public ullTotalPhys As ULong
+        Public ullAvailPhys As ULong
+        Public ullTotalPageFile As ULong
+        Public ullAvailPageFile As ULong
+        Public ullTotalVirtual As ULong
+        Public ullAvailVirtual As ULong
+        Public ullAvailExtendedVirtual As ULong
+    End Structure
+
+    Private Declare Function GlobalMemoryStatusEx Lib "kernel32" (ByRef lpBuffer As MEMORYSTATUSEX) As Boolean
     Public Declare Function GetSystemMetrics Lib "user32" (ByVal nIndex As Integer) As Integer
 
     Public Declare Function GetDeviceCaps Lib "gdi32" (ByVal hdc As Integer, ByVal nIndex As Integer) As Integer
@@ -165,14 +179,14 @@ Module modClientMacros
     ''' byte count.
     ''' </summary>
     Public Function MACRO_GETFREEMEM(Optional ByVal fShowPercent As Boolean = True) As Integer
-        Dim strtmem As MEMORYSTATUS
-        ' dwLength must hold the structure size (32 bytes) before the call.
+        Dim strtmem As MEMORYSTATUSEX
+        ' dwLength must hold the structure size (64 bytes) before the call.
         strtmem.dwLength = System.Runtime.InteropServices.Marshal.SizeOf(strtmem)
-        GlobalMemoryStatus(strtmem)
+        GlobalMemoryStatusEx(strtmem)
         If fShowPercent Then
-            MACRO_GETFREEMEM = CDbl(strtmem.dwAvailPhys / strtmem.dwTotalPhys * 100)
+            MACRO_GETFREEMEM = CDbl(strtmem.ullAvailPhys / strtmem.ullTotalPhys * 100)
         Else
-            MACRO_GETFREEMEM = strtmem.dwAvailPhys
+            MACRO_GETFREEMEM = CInt(Math.Min(strtmem.ullAvailPhys, CULng(Integer.MaxValue)))
         End If
     End Function
     ''' <summary>
