@@ -220,7 +220,7 @@ Module modControls
 
     Public Sub SetAlwaysOnTop(ByVal hwnd As Integer)
 
-        SetWindowPos(hwnd, 0, 0, 0, 0, 0, 3)
+        SetWindowPos(hwnd, -1, 0, 0, 0, 0, 3)
 
     End Sub
 
