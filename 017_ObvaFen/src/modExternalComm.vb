@@ -1,4 +1,5 @@
 Imports Utility.Pointer
+Imports System.Runtime.InteropServices
 Module modExternalComm
 
     'Declare Wie die pfleuge
@@ -21,10 +22,12 @@ Module modExternalComm
     End Structure
 
     Public lpPrevWndProc As WindowProcDelegate
+    Private mWndProc As WindowProcDelegate
     Public gHW As Integer
 
     Public Sub Hook()
-        lpPrevWndProc = SetWindowLong(gHW, GWL_WNDPROC, AddressOf WindowProc)
+        mWndProc = AddressOf WindowProc
+        lpPrevWndProc = SetWindowLong(gHW, GWL_WNDPROC, mWndProc)
     End Sub
 
 
@@ -60,7 +63,7 @@ Module modExternalComm
         pLP = GetPtr(lp)
         pScr = CType(lngParam, IntPtr)
 
-        CopyMemory(pLP, pScr, Len(lp))
+        lp = CType(Marshal.PtrToStructure(pScr, GetType(COPYDATASTRUCT)), COPYDATASTRUCT)
         lngParam = CType(pScr, Integer)
 
 
@@ -75,9 +78,9 @@ Module modExternalComm
 
             Case 3
                 Dim cbCopy As Integer = Math.Min(Math.Max(lp.cbData, 0), UBound(b))
-                CopyMemory(b(1), lp.lpData, cbCopy)
+                Marshal.Copy(New IntPtr(lp.lpData), b, 0, cbCopy)
                 s = StrConv(System.Text.Encoding.Unicode.GetString(b), VbStrConv.Wide)
-                s = Left(s, InStr(1, s, vbNullChar) - 1)
+                If InStr(1, s, vbNullChar) > 0 Then s = Left(s, InStr(1, s, vbNullChar) - 1)
                 ProcessString(s)
 
         End Select
