@@ -18,7 +18,11 @@ Module modVelvotro
 
     <Diagnostics.Conditional("DEBUG")> Private Function IsDebug() As Boolean
 
+#If DEBUG Then
         Dim blnIsInDebugMode As Boolean = True
+#Else
+        Dim blnIsInDebugMode As Boolean = False
+#End If
         Return blnIsInDebugMode
 
     End Function
@@ -1128,6 +1132,10 @@ Module modVelvotro
     Private Function NumberToLetterSeq(no As Integer) As String
         Dim divideBy26 = no \ 26
         Dim modulus = no Mod 26
+        If modulus = 0 Then
+            modulus = 26
+            divideBy26 -= 1
+        End If
         Dim result = CStr(Chr(modulus + 64))
 
         If divideBy26 > 0 Then
