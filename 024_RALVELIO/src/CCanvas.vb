@@ -10,10 +10,11 @@ Imports System.Runtime.InteropServices
             ' start tag's name. LastElement must be set whenever ParagraphStart is.
             m.LastParagraphEnd = HTML_CreateElement("/" & m.ParagraphStart.TAG, Me)
             m.LastElement.x_AddAfter(m.LastParagraphEnd)
+            m.LastElement = m.LastParagraphEnd
         End If
         With m
-            ' LastParagraphEnd can be left over from an earlier paragraph, because Reset_Renamed
-            ' does not clear it. In that case the closing tags below go around that older end tag.
+            ' LastParagraphEnd can be the end tag of an earlier paragraph with other elements after
+            ' it, so only the format closing tags go before it; the others follow the last element.
             If m.LastParagraphEnd IsNot Nothing Then
                 Dim lastNode As cElement = m.LastParagraphEnd
                 ' Each still-active format flag gets its closing tag placed before the paragraph's
@@ -34,8 +35,9 @@ Imports System.Runtime.InteropServices
                     lastNode.x_AddBefore(HTML_CreateElement("/SUP", Me))
                 End If
                 Dim iNode As cElement
-                ' Open list and indent elements are closed after the paragraph's end tag, one
-                ' closing tag per stacked element.
+                ' Open list and indent elements are closed after the last element, one closing tag
+                ' per stacked element.
+                lastNode = m.LastElement
                 For Each iNode In m.IndentStack
                     lastNode.x_AddAfter(HTML_CreateElement("/" & iNode.TAG, Me))
                 Next
