@@ -90,7 +90,7 @@
 
                         'GET TABLE DIMENSIONS
                         If tmpP.TwinTag Is Nothing = False Then
-                            tmpP = tmpP.TwinTag.NextElement
+                            tmpP = tmpP.TwinTag
                         ElseIf tmpP.IsEndTag = False Then
                             Select Case tmpP.TAG
                                 Case "TR"
