@@ -175,7 +175,7 @@ Public Class cElement
 
                     ' Values are written as stored, with their quotes, so quoted input comes back
                     ' quoted.
-                    For i = LBound(m.Properties) To UBound(m.Properties)
+                    For i = LBound(m.Properties) + 1 To UBound(m.Properties)
                         X = X & " " & m.Properties(i).NAME & "=" & m.Properties(i).VALUE
                     Next
                 End If
