@@ -21,7 +21,7 @@ Module modRALVELIO
                     TempTag = Mid(strHTML, I, j - I + 1)
                     TempTag = Replace(TempTag, vbCrLf, "")
                     strHTML = Left(strHTML, (I - 1)) & TempTag & Mid(strHTML, (j + 1))
-                    I = InStr(j + 1, strHTML, "<")
+                    I = InStr(I + Len(TempTag), strHTML, "<")
                 Else
                     ' A tag with no closing ">" ends the scan, so later tags keep their line
                     ' breaks.
@@ -262,7 +262,7 @@ Module modRALVELIO
                     y = HTML_GetTagEnd(HTML, x)
                     If (y > x) Then
                         objElement = New cElement
-                        objElement.x_InitTAG(HTML)
+                        objElement.x_InitTAG(Mid$(HTML, x, (y - x + 1)))
                         objElement.x_SetPos(x, y)
                     End If
                     Exit Do
