@@ -280,7 +280,7 @@ Public Class Chapter
         End If
     End Sub
 
-    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity)
+    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity) Handles mEntity.QueryTopObjectReference
         ' Answers with this Chapter wrapper so the entity reports it as its top object.
         refTopEntity = Me
     End Sub
