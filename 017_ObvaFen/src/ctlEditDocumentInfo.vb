@@ -86,8 +86,7 @@ Friend Class ctlEditDocumentInfo
                 'drop preview
                 frmPreview.Close()
 
-                ' Only the three PNG renderings are stored. PROP_AUTOCADFILE is not set by an
-                ' import.
+                If LCase(ctlPicture1.FileExtension2) = "dwg" Then mEntity.Properties.Item("PROP_AUTOCADFILE").Value = ctlPicture1.PictureDWG
                 mEntity.Properties.Item("PROP_PNGLARGE").Value = ctlPicture1.PicturePNGhRes
                 mEntity.Properties.Item("PROP_PNGSMALL").Value = ctlPicture1.PicturePNGlRes
                 mEntity.Properties.Item("PROP_PNGTHUMB").Value = ctlPicture1.PicturePNGthumb
