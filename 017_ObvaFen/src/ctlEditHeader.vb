@@ -290,6 +290,9 @@ Friend Class ctlEditHeader
     End Sub
 
     Private Sub tbDKB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbDKB.TextChanged
+        If mInitMode Then
+            Exit Sub
+        End If
         ' Writes on every keystroke, not on leaving the field.
         mEntity.Properties.Item("PROP_DKB").Value = Me.tbDKB.Text
     End Sub
