@@ -484,7 +484,7 @@ Partial Friend Class ctlExternalReferences
                     mLocation.DeleteVelvotroID(strExternalXMLLocation, strExtID)
                     ' Removes this ExtID and its "*" separator from the reference list. For
                     ' example, "A1*B2*" with A1 becomes "B2*". The location list is cleared whole.
-                    mEntity.Properties.Item("PROP_EXTERNALREFERENCE").Value = Replace(mEntity.Properties.Item("PROP_EXTERNALREFERENCE").Value, strExtID & "*", "")
+                    mEntity.Properties.Item("PROP_EXTERNALREFERENCE").Value = Mid(Replace("*" & mEntity.Properties.Item("PROP_EXTERNALREFERENCE").Value, "*" & strExtID & "*", "*"), 2)
                     mEntity.Properties.Item("PROP_EXTERNALLOCATION").Value = ""
                     mEntity.Save()
                 End If
