@@ -195,4 +195,12 @@ Public Class KernelDataTests
             Assert.False(found.Read())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub HardDeleteRemovesTheEntityAndReportsIt()
+        Dim projectGUID = NewGuid()
+        Dim workGUID = SaveWork(projectGUID, "Fundament")
+        Assert.True(mEntities.DeleteEntityHard(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID))
+        Assert.True(IsDBNull(mEntities.CheckEntityExists(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID)))
+    End Sub
 End Class

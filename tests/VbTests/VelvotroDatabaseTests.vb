@@ -259,6 +259,24 @@ Public Class VelvotroDeleteAndStatusTests
     End Sub
 
     <Fact>
+    Public Sub vd_SecondDeleteRemovesTheEntityFromTheDeletedList()
+        Dim p As Project = f.NewProject(0, "vd slet helt")
+        Dim doc As IEntity = p.CreateRootEntity("ET_DOCUMENT")
+        doc.EntityName = "vd slettes helt"
+        Assert.True(doc.Save())
+        doc.Delete()
+        Assert.Equal(0, VelvotroDatabase.Find(p, "vd slettes helt").Count)
+
+        Dim q As Query = p.QueryObject("MAIN")
+        q.StatusTypes = New ArrayList From {f.Database.RegistryNodes("STATUS_DELETED")}
+        q.Search()
+        Assert.Equal(1, q.ResultEntities.Count)
+        q.ResultEntities.Item(1).Delete()
+        Assert.Equal(0, q.ResultEntities.Count)
+        q.StatusTypes = Nothing
+    End Sub
+
+    <Fact>
     Public Sub vd_CleanUpAndDeleteRegNode()
         Assert.True(f.Database.CleanUp() >= 0)
         f.Database.CreateRegistryNode("TMP_VD", "REG_ENTERPRISETYPES", "vd entreprise")
