@@ -203,4 +203,22 @@ Public Class KernelDataTests
         Assert.True(mEntities.DeleteEntityHard(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID))
         Assert.True(IsDBNull(mEntities.CheckEntityExists(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID)))
     End Sub
+
+    <Fact>
+    Public Sub UserWithoutStampSavesInAProject()
+        Dim services As New DatabaseServices
+        Dim userGUID = NewGuid()
+        services.SaveUser(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", userGUID, "kdnostamp", "pw", "Uden stempel", False, "", 2)
+        Dim projectGUID = NewGuid()
+        SaveWork(projectGUID, "Stempel")
+        Using conn As DbConnection = GetConnection(KernelDataDatabase.App, mDb.DatabaseGUID)
+            ExecuteSQL(conn, "UPDATE Users SET UserGuarantyStamp = NULL WHERE UserGUID = '" & userGUID & "'", False)
+            ExecuteSQL(conn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES ('" & projectGUID & "','" & userGUID & "', 4)", False)
+        End Using
+        Dim workGUID = NewGuid()
+        mEntities.SaveRootEntity(KernelDataDatabase.App, mDb.DatabaseGUID, "kdnostamp", "pw", "DK", projectGUID,
+            Package(workGUID, "ET_WORK", New Object() {Nothing, Prop("PROP_NAME", "FT_TEXT", "Ny", "Ny")}, DBNull.Value, DBNull.Value), True, False,
+            New IndexDocData(projectGUID, workGUID, "ET_WORK", "STATUS_OK", "Ny", "", "", "", "", "", "", "ET_WORK", workGUID, "", "Projekt"))
+        Assert.False(IsDBNull(mEntities.CheckEntityExists(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID)))
+    End Sub
 End Class
