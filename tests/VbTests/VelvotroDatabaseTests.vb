@@ -130,6 +130,24 @@ Public Class VelvotroDatabaseTests
         Assert.Equal("PT_PROJECT", CType(CType(f.FindProject("vd projekt"), IEntity).Properties.Item("PROP_PROJECTYPE").Value, RegistryNode).Key)
         Assert.Equal("PT_PRODUCTBANK", CType(CType(f.FindProject("vd produktbank"), IEntity).Properties.Item("PROP_PROJECTYPE").Value, RegistryNode).Key)
     End Sub
+
+    <Fact>
+    Public Sub vd_CreatingUnderTheNameOfAnExistingDatabaseKeepsIt()
+        Dim name As String = f.Name & "_e"
+        Dim db As Database = Nothing
+        Try
+            db = f.Desktop.MyComputer.CreateServerDatabase("127.0.0.1", "admin", "pw", "pw", name, "velvotro", "velvotro", "MYSQL")
+            Assert.ThrowsAny(Of Exception)(Sub() f.Desktop.MyComputer.CreateServerDatabase("127.0.0.1", "admin2", "pw", "pw", name, "velvotro", "velvotro", "MYSQL"))
+            Using conn As Data.Common.DbConnection = modVelvotroMACROS.MACRO_GETCONNECTION(, "127.0.0.1", name, , "velvotro", "velvotro", "MYSQL")
+                conn.Open()
+                Dim read As Data.Common.DbCommand = conn.CreateCommand()
+                read.CommandText = "SELECT COUNT(*) FROM Users"
+                Assert.Equal(2, CInt(read.ExecuteScalar()))
+            End Using
+        Finally
+            VelvotroDatabase.Drop(name, db)
+        End Try
+    End Sub
 End Class
 
 ''' <summary>Entities of a project: made, saved, read back, and built into trees.</summary>
