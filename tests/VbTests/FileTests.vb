@@ -52,4 +52,15 @@ Public Class FileTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FileDataPickedForAPropertyIsTheFileWhole()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllBytes(file, New Byte() {65, 67, 49})
+        Try
+            Assert.Equal(New Byte() {65, 67, 49}, CType(f.Desktop.GetFileData(file), Byte()))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
