@@ -30,4 +30,28 @@ Public Class ProjectBackupTests
         Assert.Equal(1, attached.Count)
         Assert.Equal("pb Tagflade", attached.Item(1).EntityName)
     End Sub
+
+    Private mSearches As Integer
+
+    ''' <summary>The progress handler cancels once, as the dialog's Cancel does, at the first "Søger" (the works).</summary>
+    Private Sub CancelAtSearch(ByVal messageType As Velvotro.Enums.enmMessageType, ByVal message As String, ByVal percent As Short, ByRef canceled As Boolean)
+        If message = "Søger" Then
+            mSearches += 1
+            If mSearches = 1 Then canceled = True
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub CancelWhileSearchingStopsTheBackup()
+        Dim source As Project = f.NewProject(0, "pb cancel")
+        Dim part As IEntity = source.CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "pb Tagrende"
+        Assert.True(part.Save())
+        Dim backup As Project = f.NewProject(0, "pb cancel backup")
+        AddHandler source.ProcessMessage, AddressOf CancelAtSearch
+        source.ExportTo(backup)
+        RemoveHandler source.ProcessMessage, AddressOf CancelAtSearch
+
+        Assert.Equal(0, VelvotroDatabase.Find(backup, "pb Tagrende").Count)
+    End Sub
 End Class
