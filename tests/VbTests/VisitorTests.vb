@@ -52,4 +52,15 @@ Public Class VisitorTests
 
         Assert.Equal(database.ToString(), generator.Document.Root.ToString())
     End Sub
+    <Fact>
+    Public Sub XmlWriterGivesACellWithoutAWidthTheDefaultWidth()
+        ' The row defines one cell (2880 twips) but holds two.
+        Dim rtf As String = "{\rtf1\ansi\deff0{\fonttbl{\f0 Verdana;}}\f0\fs20\trowd\cellx2880\intbl A\cell B\cell\row}"
+        Dim visitor As New Velvotro.XmlWriterVisitor
+        visitor.VisitDocument(ZennoLio.Visitors.DocumentType.DOCUMENT, "Tabel")
+        Call New Privelia.Rtf.RtfParser().Parse(New IO.MemoryStream(Text.Encoding.ASCII.GetBytes(rtf)), visitor)
+
+        Dim widths = visitor.Document.Descendants("col").Select(Function(c) c.Attribute("width").Value).ToList()
+        Assert.Equal(New String() {"144", "50"}, widths)
+    End Sub
 End Class
