@@ -84,6 +84,20 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>A building part with a revision number but no revision date is still printed.</summary>
+    <Fact>
+    Public Sub ex_BuildingPartWithRevisionNumberButNoDateExports()
+        Directory.CreateDirectory(mFolder)
+        Dim bp As IEntity = NewBuildingPart()
+        bp.Properties.Item("PROP_REVISIONNO").Value = "A"
+        Assert.True(bp.Save())
+        bp.Reset_Renamed()
+
+        Dim xml As New Xml.XmlDocument
+        xml.Load(Export(bp, "LDXML"))
+        Assert.Equal("Murene opføres i tegl.", xml.SelectSingleNode("//afsnit/beskrivelser/projekttekst").InnerText.Trim())
+    End Sub
+
     Private Shared Function PdfToText(ByVal file As String) As String
         Dim info As New ProcessStartInfo("pdftotext", """" & file & """ -")
         info.UseShellExecute = False
