@@ -71,4 +71,24 @@ Public Class EditorTests
             mainWindow.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The editor of an addition shows one and then another whose unit text is longer than its
+    ''' box takes: showing it leaves the text as stored.
+    ''' </summary>
+    <Fact>
+    Public Sub TenderEntityShownAfterAnotherKeepsItsUnitText()
+        Dim p As Project = f.NewProject(0, "Tilbudsprojekt")
+        Dim first As IEntity = p.CreateRootEntity("ET_TILLAEGFRADRAG")
+        Dim second As IEntity = p.CreateRootEntity("ET_TILLAEGFRADRAG")
+        second.Properties.Item("PROP_ENHED").Value = "løbende meter stillads"
+        Dim editor As Object = Activator.CreateInstance(Client.GetType("ObvaFen.ctlEditTilbudsentitet"), True)
+        Try
+            editor.SetEntity(first)
+            editor.SetEntity(second)
+            Assert.Equal("løbende meter stillads", second.Properties.Item("PROP_ENHED").Value)
+        Finally
+            CType(editor, Control).Dispose()
+        End Try
+    End Sub
 End Class
