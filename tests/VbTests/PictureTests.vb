@@ -6,10 +6,12 @@ Imports Xunit
 Public Class PictureTests
     Private Shared ReadOnly Client As Reflection.Assembly = GetType(ObvaFen.LicenseReservedPersister).Assembly
 
-    <Fact>
-    Public Sub DrawingBrowsedIsKeptWithItsPictures()
+    <Theory>
+    <InlineData("AC1027 tegning")>
+    <InlineData("AC1014 tegning")>
+    Public Sub DrawingBrowsedIsKeptWithItsPictures(ByVal header As String)
         Dim file As String = Path.Combine(Path.GetTempPath(), "tegning_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".dwg")
-        IO.File.WriteAllBytes(file, Text.Encoding.ASCII.GetBytes("AC1027 tegning"))
+        IO.File.WriteAllBytes(file, Text.Encoding.ASCII.GetBytes(header))
         Dim picture As Object = Activator.CreateInstance(Client.GetType("ObvaFen.ctlPicture"))
         ' Presses OK in the import preview once it is up, as the user does.
         Dim pressOk As New Timer With {.Interval = 100}
@@ -23,6 +25,8 @@ Public Class PictureTests
                                      Next
                                  End Sub
         Try
+            ' A drawing's picture is its own, not one an earlier drawing left in the temp folder.
+            IO.File.Delete(Path.Combine(picture.TempDir, "lConstr50-model.png"))
             pressOk.Start()
             picture.Browse((file))
             Assert.Equal(IO.File.ReadAllBytes(file), CType(picture.PictureDWG, Byte()))
