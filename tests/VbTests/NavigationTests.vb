@@ -24,4 +24,21 @@ Public Class NavigationTests
             app.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub BackAndForwardHideWhenWebModeEnds()
+        ' The toolbar of a window not shown yet, as the designer code sets WebMode.
+        Dim form As New Form
+        Dim toolbar As Object = Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.ctlToolbar"))
+        form.Controls.Add(toolbar)
+        Try
+            toolbar.WebMode = True
+            toolbar.WebMode = False
+            Dim strip As ToolStrip = toolbar.Controls.Find("tlbMain", False)(0)
+            Assert.False(strip.Items("PREVIOUS").Available)
+            Assert.False(strip.Items("NEXT").Available)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class
