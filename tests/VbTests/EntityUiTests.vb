@@ -111,4 +111,26 @@ Public Class EntityUiTests
             f.Reconnect()
         End Try
     End Sub
+
+    ''' <summary>Slet on a project asks for OOPS; the warning closed by its close box deletes nothing.</summary>
+    <Fact>
+    Public Sub eu_ProjectDeleteWarningClosedByItsCloseBoxDeletesNothing()
+        Dim p As Project = f.NewProject(0, "eu slettes ikke")
+        Dim closeWarning As New Timer With {.Interval = 100}
+        AddHandler closeWarning.Tick, Sub()
+                                          Dim warning = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = "frmSeriousCheck" AndAlso x.Visible)
+                                          If warning IsNot Nothing Then
+                                              closeWarning.Stop()
+                                              warning.Close()
+                                          End If
+                                      End Sub
+        Try
+            closeWarning.Start()
+            GlobalAction(p, CInt(Velvotro.Enums.enmVelvotroFunctions.LFID_DELETE_MULTI))
+        Finally
+            closeWarning.Dispose()
+        End Try
+        f.Reconnect()
+        Assert.NotNull(f.FindProject("eu slettes ikke"))
+    End Sub
 End Class
