@@ -27,4 +27,36 @@ Public Class SettingsUrlTests
             closer.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Indstillinger opened on a stored Basisbeskrivelse mode and prefetch, and left with OK: no
+    ''' password is asked and both stay on.
+    ''' </summary>
+    <Fact>
+    Public Sub OkKeepsTheStoredModeAndPrefetchWithoutAskingThePassword()
+        Dim stored As New Velvotro.Settings
+        Dim settings As New Velvotro.Settings With {.TortalinMode = True, .PrefetchBuildingParts = True}
+        Dim asked As Integer = 0
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Name = "frmTortalinPassword" AndAlso f.Visible).ToList()
+                                        asked += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        Dim frm As Form = CType(Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.frmOptions"), True), Form)
+        closer.Start()
+        Try
+            CallByName(frm, "Settings", CallType.Let, settings)
+            frm.Show()
+            CType(frm.Controls.Find("btnOK", True)(0), Button).PerformClick()
+            Assert.Equal(0, asked)
+            Assert.True(settings.TortalinMode)
+            Assert.True(settings.PrefetchBuildingParts)
+        Finally
+            closer.Dispose()
+            frm.Dispose()
+            stored.Save()
+        End Try
+    End Sub
 End Class
