@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Velvotro
 Imports Xunit
 
@@ -53,5 +54,42 @@ Public Class ProjectBackupTests
         RemoveHandler source.ProcessMessage, AddressOf CancelAtSearch
 
         Assert.Equal(0, VelvotroDatabase.Find(backup, "pb Tagrende").Count)
+    End Sub
+
+    ''' <summary>Luk, which reads Annuller while the backup runs, stops it: the parts are not copied.</summary>
+    <Fact>
+    Public Sub CancelDuringTheBackupStopsTheCopy()
+        Dim source As Project = f.NewProject(0, "pb afbrudt")
+        Dim part As IEntity = source.CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "pb afbrudt del"
+        Assert.True(part.Save())
+        Dim backup As Project = f.NewProject(0, "pb afbrudt kopi")
+        Dim frm As Form = CType(Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.frmProjectBackup"), True), Form)
+        CallByName(frm, "SetProject", CallType.Method, source, Desktop.DefaultInstance.WriteAccessProjects(source))
+        frm.Show()
+        CallByName(frm.Controls.Find("cmbDestProjects", True)(0), "SelectedNode", CallType.Let, backup)
+        ' Luk is pressed at the export's first message; the cancel message that follows is closed.
+        Dim pressed As Boolean = False
+        AddHandler source.ProcessMessage, Sub()
+                                              If Not pressed Then
+                                                  pressed = True
+                                                  CType(frm.Controls.Find("btnClose", True)(0), Button).PerformClick()
+                                              End If
+                                          End Sub
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                        box.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            CType(frm.Controls.Find("btnStart", True)(0), Button).PerformClick()
+        Finally
+            closer.Dispose()
+            frm.Dispose()
+        End Try
+        Assert.True(pressed)
+        Assert.Equal(0, VelvotroDatabase.Find(backup, "pb afbrudt del").Count)
     End Sub
 End Class
