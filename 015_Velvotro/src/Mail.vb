@@ -255,7 +255,7 @@ Public Class Mail
 
     End Function
 
-    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity)
+    Private Sub mEntity_QueryTopObjectReference(ByRef refTopEntity As IEntity) Handles mEntity.QueryTopObjectReference
         refTopEntity = Me
     End Sub
 End Class
