@@ -347,7 +347,7 @@ Partial  Friend Class ctlPicture
         FileOpen(hFilnr, sFilename, OpenMode.Binary)
         FilePut(hFilnr, picData)
         FileClose(hFilnr)
-        BinToPic = System.Drawing.Bitmap.FromFile(sFilename)
+        BinToPic = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(sFilename)))
         Kill(sFilename)
         Exit Function
 
