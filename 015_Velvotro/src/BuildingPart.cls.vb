@@ -307,8 +307,8 @@ Public Class BuildingPart
     ' Status      : OK
     '******************************************************************
     Protected Overloads Overrides Function Entity_MakeRevision(Optional ByVal revisionName As String = "", Optional ByVal revisionDate As Date = #12:00:00 AM#, Optional ByVal refSegmentEntityKeys As System.Collections.Generic.ICollection(Of String) = Nothing) As IEntity
-        ' Name and date are passed on. refSegmentEntityKeys is not; Nothing is passed instead.
-        Return mEntity.MakeRevision(revisionName, revisionDate, Nothing)
+        ' The name, date and segment keys are passed on to the entity.
+        Return mEntity.MakeRevision(revisionName, revisionDate, refSegmentEntityKeys)
     End Function
 
     Private Sub mEntity_ChildRoleChanged(ByVal strRole As String)

@@ -260,12 +260,12 @@ Imports System.Xml.Linq
         Return mEntity.LookupText(strTagKey)
     End Function
     ''' <summary>
-    ''' Only revisionName is passed to the entity.
+    ''' The name, date and segment keys are passed on to the entity.
     ''' </summary>
     Protected Overrides Function Entity_MakeRevision(Optional revisionName As String = "",
                                               Optional revisionDate As Date = Nothing,
                                               Optional refSegmentEntityKeys As ICollection(Of String) = Nothing) As IEntity
-        Return mEntity.MakeRevision(revisionName)
+        Return mEntity.MakeRevision(revisionName, revisionDate, refSegmentEntityKeys)
     End Function
 
     Private Sub Reset_Renamed() Implements IEntity.Reset_Renamed
