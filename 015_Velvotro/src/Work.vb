@@ -191,7 +191,9 @@ Imports System.Collections.Generic
                     ' last revision numbered 3 and dated on some day passes that 3 and that day to
                     ' MakeRevision.
                     strRevisionID = oBP_LRev.Properties.Item("PROP_REVISIONNO").Value
-                    dRevDate = oBP_LRev.Properties.Item("PROP_REVISIONDATE").Value
+                    If Not IsDBNull(oBP_LRev.Properties.Item("PROP_REVISIONDATE").Value) Then
+                        dRevDate = oBP_LRev.Properties.Item("PROP_REVISIONDATE").Value
+                    End If
 
                     oRev = oBP_LRev.MakeRevision(strRevisionID, dRevDate, Nothing)
                 End If
