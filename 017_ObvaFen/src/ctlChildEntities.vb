@@ -139,7 +139,7 @@ Friend Class ctlChildEntities
                         ' PREVIOUS pastes a duplicate of the clipped child entity, never the
                         ' clipped entity itself. Nothing happens when the clip or its child entity
                         ' is Nothing.
-                        refLink = mEntity.AddChild(Desktop.DefaultInstance.ChildClip.ChildEntity.Duplicate().EntityName)
+                        refLink = mEntity.AddChild(Desktop.DefaultInstance.ChildClip.ChildEntity.Duplicate())
                         modVelvotro.ShowEntityForm(refLink, False)
                         ctlChilds_ItemSelected(ctlChilds, New ctlList.ItemSelectedEventArgs(ctlChilds.SelectedItem))
                     End If
@@ -235,7 +235,7 @@ Friend Class ctlChildEntities
             Case "CLONELINK"
 
                 ' The duplicate is added under the selected link's RootEntity.
-                refLink = refLink.RootEntity.AddChild(refLink.ChildEntity.Duplicate().EntityName)
+                refLink = refLink.RootEntity.AddChild(refLink.ChildEntity.Duplicate())
                 modVelvotro.ShowEntityForm(refLink, False)
                 ctlChilds_ItemSelected(ctlChilds, New ctlList.ItemSelectedEventArgs(ctlChilds.SelectedItem))
 
