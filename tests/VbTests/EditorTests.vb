@@ -44,6 +44,29 @@ Public Class EditorTests
         End Try
     End Sub
 
+    ''' <summary>A detail's child list: its duplicate button (CLONELINK) adds a copy of the selected part to the detail.</summary>
+    <Fact>
+    Public Sub DetailChildListDuplicatesTheSelectedPart()
+        Dim p As Project = f.NewProject(0, "Kopiprojekt")
+        Dim part As IEntity = p.CreateRootEntity("ET_BUILDINGPART")
+        part.EntityName = "Kopidel"
+        Assert.True(part.Save())
+        Dim detail As IEntity = p.CreateRootEntity("ET_DETAIL")
+        detail.AddChild(part)
+        Dim list = CType(Activator.CreateInstance(Client.GetType("ObvaFen.ctlChildEntities"), True), UserControl)
+        ' The copy opens in its window, which the main window owns.
+        Using New ClientMain
+            Dim host As New Form
+            host.Controls.Add(list)
+            host.Show()
+            CallByName(list, "SetEntity", CallType.Method, detail, "RL_CHILDPART")
+            CType(list.Controls.Find("lvList", True)(0), ListView).Items(0).Selected = True
+            Dim strip As ToolStrip = list.Controls.Find("tlbChapters", True)(0)
+            list.GetType().GetMethod("tlbChapters_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, New Object() {strip, New ToolStripItemClickedEventArgs(strip.Items("CLONELINK"))})
+            Assert.Equal(2, detail.Children("RL_CHILDPART").Count)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DialogEndedByHidingGivesItsOwnerBack()
         Dim owner As New Form
