@@ -395,14 +395,10 @@ Public Module modRegistryServices
                         IsDBNull(GetDatabaseInfo(strApplication, vData(i), "InternetShared")) Or _
                                 GetDatabaseInfo(strApplication, vData(i), "InternetShared") Is Nothing, _
                                 False, GetDatabaseInfo(strApplication, vData(i), "InternetShared"))
+                    '-- To make binding simpler, a missing value becomes "".
                     mRow("FileName") = GetDatabaseInfo(strApplication, vData(i), "FileName") & ""
                     mRow("ServerName") = GetDatabaseInfo(strApplication, vData(i), "ServerName") & ""
                     mRow("DatabaseName") = GetDatabaseInfo(strApplication, vData(i), "DatabaseName") & ""
-
-                    '-- To make binding simpler
-                    If IsDBNull(mRow("ServerName")) Then mRow("ServerName") = ""
-                    If IsDBNull(mRow("DatabaseName")) Then mRow("DatabaseName") = ""
-                    If IsDBNull(mRow("FileName")) Then mRow("FileName") = ""
 
                     mData.Rows.Add(mRow)
                 End If
@@ -491,14 +487,10 @@ Public Module modRegistryServices
                     mRow("Description") = GetDatabaseInfo(strApplication, vData(i), "Description")
                     mRow("DatabaseType") = GetDatabaseInfo(strApplication, vData(i), "DatabaseType") & ""
                     mRow("InternetShared") = GetDatabaseInfo(strApplication, vData(i), "InternetShared")
-                    mRow("FileName") = GetDatabaseInfo(strApplication, vData(i), "FileName")
-                    mRow("ServerName") = GetDatabaseInfo(strApplication, vData(i), "ServerName")
-                    mRow("DatabaseName") = GetDatabaseInfo(strApplication, vData(i), "DatabaseName")
-
-                    '-- To make binding simpler
-                    If IsDBNull(mRow("ServerName")) Then mRow("ServerName") = ""
-                    If IsDBNull(mRow("DatabaseName")) Then mRow("DatabaseName") = ""
-                    If IsDBNull(mRow("FileName")) Then mRow("FileName") = ""
+                    '-- To make binding simpler, a missing value becomes "".
+                    mRow("FileName") = GetDatabaseInfo(strApplication, vData(i), "FileName") & ""
+                    mRow("ServerName") = GetDatabaseInfo(strApplication, vData(i), "ServerName") & ""
+                    mRow("DatabaseName") = GetDatabaseInfo(strApplication, vData(i), "DatabaseName") & ""
 
                     mData.Rows.Add(mRow)
                 Next i
