@@ -41,19 +41,9 @@ Public Class Entities
     ''' </summary>
     Public Sub Add(ByVal refEntity As IEntity) Implements _Entities.Add
         If mEntityType = "" Then
-            If TypeOf refEntity Is Link Then
-                mEntityType = "LINK"
-            Else
-                mEntityType = refEntity.BaseEntity.x_EntityTypeKey
-            End If
-        ElseIf mEntityType <> "MIXED" Then
-            If TypeOf refEntity Is Link Then
-                If mEntityType <> "LINK" Then
-                    mEntityType = "MIXED"
-                End If
-            ElseIf refEntity.BaseEntity.x_EntityTypeKey <> mEntityType Then
-                mEntityType = "MIXED"
-            End If
+            mEntityType = p_TypeKey(refEntity)
+        ElseIf mEntityType <> "MIXED" AndAlso p_TypeKey(refEntity) <> mEntityType Then
+            mEntityType = "MIXED"
         End If
         ' Items are keyed by their INode key; adding a key already present raises an error from
         ' Collection.Add.
@@ -96,8 +86,7 @@ Public Class Entities
         p_CheckMixed()
     End Sub
     ''' <summary>
-    ''' Recomputes the type of every member the same way as Add, with Links counted as "LINK". An
-    ''' empty group gives "".
+    ''' Recomputes the type of every member the same way as Add. An empty group gives "".
     ''' </summary>
     Private Sub p_CheckMixed()
         Dim oEntity As IEntity
