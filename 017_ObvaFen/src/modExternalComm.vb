@@ -1,4 +1,3 @@
-Imports Utility.Pointer
 Imports System.Runtime.InteropServices
 Module modExternalComm
 
@@ -55,19 +54,15 @@ Module modExternalComm
         Dim b(255) As Byte
         Dim s As String
         Dim lp As COPYDATASTRUCT
-        Dim pLP As IntPtr
         Dim pScr As IntPtr
 
         'Kopier data over:
 
-        pLP = GetPtr(lp)
         pScr = CType(lngParam, IntPtr)
 
         lp = CType(Marshal.PtrToStructure(pScr, GetType(COPYDATASTRUCT)), COPYDATASTRUCT)
         lngParam = CType(pScr, Integer)
 
-
-        FreePtr(pLP)
 
         Select Case lp.dwData
             Case 1
