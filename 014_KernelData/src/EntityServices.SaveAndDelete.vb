@@ -79,28 +79,56 @@ Partial Public Class EntityServices
     Optional ByVal fPublicCall As Boolean = False) As DbDataReader
         Dim strSql As String
 
-        'Compose SQL statment according to requested property subset
-        strSql = "SELECT EP.PropertyTagCode, EP2.ValueNodeKey, EP.ValueTextBlob, EP.ValueByteBlob FROM " & _
-          "  Entities E, ChildLinks C, EntityProperties EP, EntityProperties EP2 WHERE " & _
-          " E.ProjectGUID = '" & strProjectGUID & "'" & _
-          " AND E.EntityGUID= '" & strEntityGUID & "'" & _
-          " AND    E.ProjectGUID = C.RootProjectGUID" & _
-          " AND    E.EntityGUID = C.RootEntityGUID" & _
-          " AND    C.ChildProjectGUID = EP.ProjectGUID" & _
-          " AND    C.ChildEntityGUID = EP.EntityGUID" & _
-          " AND    EP.LanguageCode = '" & strLanguageCode & "'" & _
-          " AND    EP.LanguageCode = EP2.LanguageCode" & _
-          " AND    EP.ProjectGUID = EP2.ProjectGUID" & _
-          " AND    EP.EntityGUID = EP2.EntityGUID" & _
-          " AND    EP.PropertyTagCode = 'PROP_CHAPTERTEXT'" & _
-          " AND    EP2.PropertyTagCode = 'PROP_CHAPTERNODEREF' "
-
-        ' If an empty chapter list was passed, do not restrict child entities by chapter
-        If Len(strStaticChaptersKey) > 0 Then strSql &= "AND EP2.ValueNodeKey In (" & strStaticChaptersKey & ")"
-
         Using refConn = DirectCast(GetConnection(strApplication, strDatabaseGUID, String.Empty, String.Empty, String.Empty, False, String.Empty, String.Empty, -1, "", fPublicCall), DbConnection)
-            Return ReturnDisconnectedSQL(refConn, strSql, 0, 10, -1)
+            Dim strNames As New List(Of String)({"ProjectGUID", "EntityGUID", "LanguageCode"})
+            Dim strValues As New List(Of String)({strProjectGUID, strEntityGUID, strLanguageCode})
+
+            'Compose SQL statment according to requested property subset
+            strSql = "SELECT EP.PropertyTagCode, EP2.ValueNodeKey, EP.ValueTextBlob, EP.ValueByteBlob FROM " & _
+              "  Entities E, ChildLinks C, EntityProperties EP, EntityProperties EP2 WHERE " & _
+              " E.ProjectGUID = " & SqlParameterMarker(refConn, "ProjectGUID") & _
+              " AND E.EntityGUID= " & SqlParameterMarker(refConn, "EntityGUID") & _
+              " AND    E.ProjectGUID = C.RootProjectGUID" & _
+              " AND    E.EntityGUID = C.RootEntityGUID" & _
+              " AND    C.ChildProjectGUID = EP.ProjectGUID" & _
+              " AND    C.ChildEntityGUID = EP.EntityGUID" & _
+              " AND    EP.LanguageCode = " & SqlParameterMarker(refConn, "LanguageCode") & _
+              " AND    EP.LanguageCode = EP2.LanguageCode" & _
+              " AND    EP.ProjectGUID = EP2.ProjectGUID" & _
+              " AND    EP.EntityGUID = EP2.EntityGUID" & _
+              " AND    EP.PropertyTagCode = 'PROP_CHAPTERTEXT'" & _
+              " AND    EP2.PropertyTagCode = 'PROP_CHAPTERNODEREF' "
+
+            ' If an empty chapter list was passed, do not restrict child entities by chapter
+            If Len(strStaticChaptersKey) > 0 Then strSql &= "AND EP2.ValueNodeKey In (" & p_KeyListMarkers(refConn, strStaticChaptersKey, "ChapterKey", strNames, strValues) & ")"
+
+            Return ReturnDisconnectedParameterSQL(refConn, strSql, strNames.ToArray(), strValues.ToArray())
         End Using
+    End Function
+
+    ''' <summary>
+    ''' Adds a parameter for each key of a list given as quoted keys separated by commas ('A','B')
+    ''' or as one key without quotes, and returns their markers for an In list.
+    ''' </summary>
+    Private Function p_KeyListMarkers(ByVal refConn As DbConnection, ByVal strKeys As String, ByVal strName As String, ByVal strNames As List(Of String), ByVal strValues As List(Of String)) As String
+        Dim astrKeys() As String
+        If InStr(strKeys, "'") = 0 Then
+            astrKeys = New String() {strKeys}
+        Else
+            ' Each key loses its outer quotes and its doubled quotes are undone, as SQL read them.
+            astrKeys = Split(strKeys, ",")
+            For n As Integer = 0 To UBound(astrKeys)
+                astrKeys(n) = Trim(astrKeys(n))
+                If Len(astrKeys(n)) >= 2 AndAlso Left(astrKeys(n), 1) = "'" AndAlso Right(astrKeys(n), 1) = "'" Then astrKeys(n) = Replace(Mid(astrKeys(n), 2, Len(astrKeys(n)) - 2), "''", "'")
+            Next
+        End If
+        Dim astrMarkers(UBound(astrKeys)) As String
+        For n As Integer = 0 To UBound(astrKeys)
+            strNames.Add(strName & n)
+            strValues.Add(astrKeys(n))
+            astrMarkers(n) = SqlParameterMarker(refConn, strName & n)
+        Next
+        Return Join(astrMarkers, ",")
     End Function
 
     Public Function DeleteProject(ByVal strApplication As String, _

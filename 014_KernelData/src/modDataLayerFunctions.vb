@@ -12,7 +12,7 @@ Public Module modDataLayerFunctions
     Public Const CONST_CHUNKSIZE As Short = 2048
     Public Const RECORDSET_PAGESIZE As Integer = 50
 
-    Private Function SqlParameterMarker(ByVal refConn As DbConnection, ByVal strName As String) As String
+    Friend Function SqlParameterMarker(ByVal refConn As DbConnection, ByVal strName As String) As String
         If TypeOf refConn Is OleDb.OleDbConnection Then
             Return "?"
         ElseIf MACRO_ISMYSQL(refConn) Then
@@ -21,18 +21,9 @@ Public Module modDataLayerFunctions
         Return "@" & strName
     End Function
 
-    Private Function ReturnDisconnectedParameterSQL(ByVal refConn As DbConnection, ByVal strSql As String, ByVal strNames() As String, ByVal strValues() As String) As DbDataReader
+    Friend Function ReturnDisconnectedParameterSQL(ByVal refConn As DbConnection, ByVal strSql As String, ByVal strNames() As String, ByVal strValues() As String) As DbDataReader
         Using oDA As DbDataAdapter = GetDataAdapter(strSql, refConn)
-            For i As Integer = 0 To strNames.Length - 1
-                Dim oParam As DbParameter = oDA.SelectCommand.CreateParameter()
-                If TypeOf refConn Is SqlConnection Then
-                    oParam.ParameterName = "@" & strNames(i)
-                Else
-                    oParam.ParameterName = strNames(i)
-                End If
-                oParam.Value = If(strValues(i), "")
-                oDA.SelectCommand.Parameters.Add(oParam)
-            Next
+            AddSqlParameters(oDA.SelectCommand, strNames, strValues)
             Dim table = New DataTable
             Try
                 oDA.Fill(table)
@@ -142,8 +133,8 @@ Public Module modDataLayerFunctions
 
     End Function
 
-    Function Exists(ByVal refConn As DbConnection, ByVal strSelectSQL As String) As Boolean
-        Using rs As DbDataReader = ExecuteSQL(refConn, strSelectSQL, True)
+    Function Exists(ByVal refConn As DbConnection, ByVal strSelectSQL As String, Optional ByVal strNames() As String = Nothing, Optional ByVal strValues() As String = Nothing) As Boolean
+        Using rs As DbDataReader = ExecuteSQL(refConn, strSelectSQL, True, strNames, strValues)
             Return rs.HasRows()
         End Using
     End Function
@@ -170,10 +161,27 @@ Public Module modDataLayerFunctions
         End Using
     End Function
 
-    Public Function ExecuteSQL(ByRef refConn As DbConnection, ByVal strSql As String, ByVal isQuery As Boolean) As DbDataReader
+    ''' <summary>
+    ''' Adds the values, in order, as the parameters that the command's markers name.
+    ''' </summary>
+    Friend Sub AddSqlParameters(ByVal cmd As DbCommand, ByVal strNames() As String, ByVal strValues() As String)
+        For i As Integer = 0 To strNames.Length - 1
+            Dim oParam As DbParameter = cmd.CreateParameter()
+            If TypeOf cmd Is SqlCommand Then
+                oParam.ParameterName = "@" & strNames(i)
+            Else
+                oParam.ParameterName = strNames(i)
+            End If
+            oParam.Value = If(strValues(i), "")
+            cmd.Parameters.Add(oParam)
+        Next
+    End Sub
+
+    Public Function ExecuteSQL(ByRef refConn As DbConnection, ByVal strSql As String, ByVal isQuery As Boolean, Optional ByVal strNames() As String = Nothing, Optional ByVal strValues() As String = Nothing) As DbDataReader
         Using cmd As DbCommand = refConn.CreateCommand
             TransactionScope.Enlist(cmd)
             cmd.CommandText = strSql
+            If Not strNames Is Nothing Then AddSqlParameters(cmd, strNames, strValues)
 
             Dim logEntry As Boolean
             Dim timer As New Utility.Watch
