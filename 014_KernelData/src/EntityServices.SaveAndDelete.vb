@@ -211,18 +211,17 @@ Partial Public Class EntityServices
         Using timer = New NodeTimer
             Using refConn = DirectCast(GetConnection(strApplication, strDatabaseGUID, String.Empty, String.Empty, String.Empty, False, String.Empty, String.Empty, -1, "", fPublicCall), DbConnection)
                 'Build the SQL query looking up link keys
-                strSql = "SELECT * FROM ChildLinks WHERE RootProjectGUID='" & strProjectGUID & "' AND RootEntityGUID='" & strEntityGUID & "' "
+                Dim strNames As New List(Of String)({"ProjectGUID", "EntityGUID"})
+                Dim strValues As New List(Of String)({strProjectGUID, strEntityGUID})
+                strSql = "SELECT * FROM ChildLinks WHERE RootProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND RootEntityGUID=" & SqlParameterMarker(refConn, "EntityGUID") & " "
                 ' Only create link items from listed link types
                 If Len(strRoleKeys) > 0 Then
-                    If InStr(strRoleKeys, "'") = 0 Then
-                        strRoleKeys = "'" & strRoleKeys & "'"
-                    End If
-                    strSql &= " AND RoleType In (" & strRoleKeys & ") "
+                    strSql &= " AND RoleType In (" & p_KeyListMarkers(refConn, strRoleKeys, "RoleType", strNames, strValues) & ") "
                 End If
 
                 strSql &= "ORDER BY SortOrder ASC"
 
-                Return ReturnDisconnectedSQL(refConn, strSql, 0, 10, -1)
+                Return ReturnDisconnectedParameterSQL(refConn, strSql, strNames.ToArray(), strValues.ToArray())
             End Using
         End Using
 
