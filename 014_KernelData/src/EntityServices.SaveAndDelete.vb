@@ -142,16 +142,18 @@ Partial Public Class EntityServices
         Using refConn = DirectCast(GetConnection(strApplication, strDatabaseGUID, String.Empty, String.Empty, String.Empty, False, String.Empty, String.Empty, 0, "", fPublicCall), DbConnection)
             Using tx = New TransactionScope(refConn)
 
-                ExecuteSQL(refConn, "UPDATE ChildLinks SET ParentLinkGUID=Null, ParentProjectGUID=Null WHERE ProjectGUID='" & strProjectGUID & "'", False)
-                ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE ProjectGUID='" & strProjectGUID & "'", False)
+                Dim strNames() As String = {"ProjectGUID"}
+                Dim strValues() As String = {strProjectGUID}
+                ExecuteSQL(refConn, "UPDATE ChildLinks SET ParentLinkGUID=Null, ParentProjectGUID=Null WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
+                ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
 
-                ExecuteSQL(refConn, "DELETE FROM EntityProperties Where ProjectGUID='" & strProjectGUID & "'", False)
-                ExecuteSQL(refConn, "DELETE FROM EntityProperties Where ValueProjectGUID='" & strProjectGUID & "'", False)
+                ExecuteSQL(refConn, "DELETE FROM EntityProperties Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
+                ExecuteSQL(refConn, "DELETE FROM EntityProperties Where ValueProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
 
-                ExecuteSQL(refConn, "DELETE FROM ProjectRegister Where ProjectGUID='" & strProjectGUID & "'", False)
-                ExecuteSQL(refConn, "DELETE FROM Entities Where ProjectGUID='" & strProjectGUID & "'", False)
-                ExecuteSQL(refConn, "DELETE FROM ProjectUsers Where ProjectGUID='" & strProjectGUID & "'", False)
-                ExecuteSQL(refConn, "DELETE FROM Projects WHERE ProjectGUID='" & strProjectGUID & "'", False)
+                ExecuteSQL(refConn, "DELETE FROM ProjectRegister Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
+                ExecuteSQL(refConn, "DELETE FROM Entities Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
+                ExecuteSQL(refConn, "DELETE FROM ProjectUsers Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
+                ExecuteSQL(refConn, "DELETE FROM Projects WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, strNames, strValues)
 
                 tx.Complete()
             End Using 'transaction
