@@ -182,16 +182,19 @@ Partial Public Class EntityServices
                 'Update all links with this link to be parented by our parent link
                 If Len(strParentLinkID) = 0 Then
                     ExecuteSQL(refConn, "UPDATE ChildLinks SET ParentLinkGUID=NULL, ParentProjectGUID=NULL" & _
-                                " WHERE ParentLinkGUID='" & strLinkID & _
-                                "' AND ParentProjectGUID='" & strProjectGUID & "'", False)
+                                " WHERE ParentLinkGUID=" & SqlParameterMarker(refConn, "LinkGUID") & _
+                                " AND ParentProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, _
+                                New String() {"LinkGUID", "ProjectGUID"}, New String() {strLinkID, strProjectGUID})
                 Else
-                    ExecuteSQL(refConn, "UPDATE ChildLinks SET ParentLinkGUID='" & strParentLinkID & _
-                                "', ParentProjectGUID='" & strParentProjectGUID & _
-                                "' WHERE ParentLinkGUID='" & strLinkID & _
-                                "' AND ParentProjectGUID='" & strProjectGUID & "'", False)
+                    ExecuteSQL(refConn, "UPDATE ChildLinks SET ParentLinkGUID=" & SqlParameterMarker(refConn, "ParentLinkGUID") & _
+                                ", ParentProjectGUID=" & SqlParameterMarker(refConn, "ParentProjectGUID") & _
+                                " WHERE ParentLinkGUID=" & SqlParameterMarker(refConn, "LinkGUID") & _
+                                " AND ParentProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, _
+                                New String() {"ParentLinkGUID", "ParentProjectGUID", "LinkGUID", "ProjectGUID"}, New String() {strParentLinkID, strParentProjectGUID, strLinkID, strProjectGUID})
                 End If
 
-                ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE LinkGUID='" & strLinkID & "' And ProjectGUID='" & strProjectGUID & "'", False)
+                ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE LinkGUID=" & SqlParameterMarker(refConn, "LinkGUID") & " And ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, _
+                           New String() {"LinkGUID", "ProjectGUID"}, New String() {strLinkID, strProjectGUID})
 
                 tx.Complete()
             End Using 'transaction
