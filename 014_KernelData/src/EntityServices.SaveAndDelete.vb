@@ -23,22 +23,32 @@ Partial Public Class EntityServices
 
         Dim strSql As String
         Dim strSelect As String
+        Dim strNames() As String
+        Dim strValues() As String
         Using refConn = DirectCast(GetConnection(strApplication, strDatabaseGUID, String.Empty, String.Empty, String.Empty, False, String.Empty, String.Empty, -1, "", fPublicCall), DbConnection)
             strSelect = " count(*) "
 
             If Len(strEntreprise) > 0 Then
                 If Len(strEntityType) > 0 Then
-                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, EntityProperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID='" & strProjectGUID & "' AND ep1.EntityType='" & strEntityType & "' AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = '" & strEntreprise & "' GROUP BY ep1.ValueNodeKey "
+                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, EntityProperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode=" & SqlParameterMarker(refConn, "LanguageCode") & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND ep1.EntityType=" & SqlParameterMarker(refConn, "EntityType") & " AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = " & SqlParameterMarker(refConn, "Entreprise") & " GROUP BY ep1.ValueNodeKey "
+                    strNames = New String() {"LanguageCode", "ProjectGUID", "EntityType", "Entreprise"}
+                    strValues = New String() {strLanguageCode, strProjectGUID, strEntityType, strEntreprise}
                 Else
-                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, entityproperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID='" & strProjectGUID & "' AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = '" & strEntreprise & "' GROUP BY ep1.ValueNodeKey "
+                    strSql = "SELECT ep1.ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, entityproperties ep1, EntityProperties ep2 WHERE ep1.LanguageCode=" & SqlParameterMarker(refConn, "LanguageCode") & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND ep1.PropertyTagCode='PROP_SFBCLASS' AND ep1.ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND ep1.ProjectGUID = ep2.ProjectGUID AND ep1.EntityGUID = ep2.EntityGUID AND ep1.LanguageCode = ep2.LanguageCode AND ep2.PropertyTagCode = 'PROP_ENTERPRISE' AND ep2.ValueNodeKey = " & SqlParameterMarker(refConn, "Entreprise") & " GROUP BY ep1.ValueNodeKey "
+                    strNames = New String() {"LanguageCode", "ProjectGUID", "Entreprise"}
+                    strValues = New String() {strLanguageCode, strProjectGUID, strEntreprise}
                 End If
             ElseIf Len(strEntityType) > 0 Then
-                strSql = "SELECT ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, EntityProperties ep1 WHERE LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND PropertyTagCode='PROP_SFBCLASS' AND e2.ProjectGUID='" & strProjectGUID & "' AND e2.EntityType='" & strEntityType & "' GROUP BY ValueNodeKey "
+                strSql = "SELECT ValueNodeKey, " + strSelect + " as countvalue FROM Entities e2, EntityProperties ep1 WHERE LanguageCode=" & SqlParameterMarker(refConn, "LanguageCode") & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND PropertyTagCode='PROP_SFBCLASS' AND e2.ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND e2.EntityType=" & SqlParameterMarker(refConn, "EntityType") & " GROUP BY ValueNodeKey "
+                strNames = New String() {"LanguageCode", "ProjectGUID", "EntityType"}
+                strValues = New String() {strLanguageCode, strProjectGUID, strEntityType}
             Else
-                strSql = "SELECT ValueNodeKey, " + strSelect + " as countvalue from Entities e2, EntityProperties ep1 WHERE e2.ProjectGUID='" & strProjectGUID & "'" & " AND LanguageCode='" & strLanguageCode & "'" & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND PropertyTagCode='PROP_SFBCLASS' GROUP BY ValueNodeKey "
+                strSql = "SELECT ValueNodeKey, " + strSelect + " as countvalue from Entities e2, EntityProperties ep1 WHERE e2.ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND LanguageCode=" & SqlParameterMarker(refConn, "LanguageCode") & " AND e2.ProjectGUID = ep1.ProjectGUID AND e2.EntityGUID = ep1.EntityGUID AND e2.StatusType<>'STATUS_DELETED' AND PropertyTagCode='PROP_SFBCLASS' GROUP BY ValueNodeKey "
+                strNames = New String() {"ProjectGUID", "LanguageCode"}
+                strValues = New String() {strProjectGUID, strLanguageCode}
             End If
 
-            Return ReturnDisconnectedSQL(refConn, strSql, 0, 10, -1)
+            Return ReturnDisconnectedParameterSQL(refConn, strSql, strNames, strValues)
         End Using ' refConn
     End Function
 
@@ -254,8 +264,9 @@ Partial Public Class EntityServices
                 Dim oRowLink As DataRow
                 Dim cmdChildLink As DbDataAdapter
 
-                cmdChildLink = GetDataAdapter("SELECT * FROM ChildLinks WHERE LinkGUID = '" & strLinkID & "' AND ProjectGUID='" & strProjectGUID & "'", refConn, Nothing)
+                cmdChildLink = GetDataAdapter("SELECT * FROM ChildLinks WHERE LinkGUID = " & SqlParameterMarker(refConn, "LinkGUID") & " AND ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), refConn, Nothing)
                 Using cmdChildLink
+                    AddSqlParameters(cmdChildLink.SelectCommand, New String() {"LinkGUID", "ProjectGUID"}, New String() {strLinkID, strProjectGUID})
                     cmdChildLink.Fill(oLinksDataTable)
 
                     strParentLinkGUID = Trim(strParentLinkGUID)
@@ -307,13 +318,13 @@ Partial Public Class EntityServices
 
         Using timer = New NodeTimer
             'Delete all child links
-            strSql = "SELECT LinkGUID From ChildLinks WHERE ProjectGUID='" & strProjectGUID & _
-               "' AND RootEntityGUID='" & strRootEntityGUID & "'"
-            oReader = ExecuteSQL(refConn, strSql, True)
+            strSql = "SELECT LinkGUID From ChildLinks WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & _
+               " AND RootEntityGUID=" & SqlParameterMarker(refConn, "RootEntityGUID")
+            oReader = ExecuteSQL(refConn, strSql, True, New String() {"ProjectGUID", "RootEntityGUID"}, New String() {strProjectGUID, strRootEntityGUID})
 
             Try
                 Do While oReader.Read
-                    ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE ProjectGUID='" & strProjectGUID & "' AND LinkGUID='" & oReader.Item("LinkGUID") & "'", False)
+                    ExecuteSQL(refConn, "DELETE FROM ChildLinks WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & " AND LinkGUID=" & SqlParameterMarker(refConn, "LinkGUID"), False, New String() {"ProjectGUID", "LinkGUID"}, New String() {strProjectGUID, CStr(oReader.Item("LinkGUID"))})
                 Loop
             Finally
                 If Not oReader Is Nothing Then
@@ -368,7 +379,7 @@ Partial Public Class EntityServices
                         ElseIf strRootEntityType = "ET_PROJECT" Then
 
                             'Get permissions for saving project information or set up new project
-                            If Exists(refConn, "SELECT * FROM Projects Where ProjectGUID='" & rootEntityGuid & "'") = False Then
+                            If Exists(refConn, "SELECT * FROM Projects Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), New String() {"ProjectGUID"}, New String() {rootEntityGuid}) = False Then
                                 'New project
 
                                 'check for create project security
@@ -376,13 +387,13 @@ Partial Public Class EntityServices
 
                                 If dwSecurityDatabase > 0 Then
 
-                                    ExecuteSQL(refConn, "INSERT INTO Projects (ProjectGUID, InternetShared, ApplicationName) VALUES ('" & rootEntityGuid & "', 0,'" & strApplication & "')", False)
-                                    ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES ('" & rootEntityGuid & "','" & strUserGUID & "', 4)", False)
+                                    ExecuteSQL(refConn, "INSERT INTO Projects (ProjectGUID, InternetShared, ApplicationName) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & ", 0," & SqlParameterMarker(refConn, "ApplicationName") & ")", False, New String() {"ProjectGUID", "ApplicationName"}, New String() {rootEntityGuid, strApplication})
+                                    ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & "," & SqlParameterMarker(refConn, "UserGUID") & ", 4)", False, New String() {"ProjectGUID", "UserGUID"}, New String() {rootEntityGuid, strUserGUID})
 
                                     strProjectTemplateIsUsers = "{4513D1CE-3D9B-448F-A5BF-1FDD1075E1E0}"
                                     If strUserGUID <> strProjectTemplateIsUsers Then
                                         'Give template user full permissions to add reports to this project
-                                        ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES ('" & rootEntityGuid & "','" & strProjectTemplateIsUsers & "', 4)", False)
+                                        ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & "," & SqlParameterMarker(refConn, "UserGUID") & ", 4)", False, New String() {"ProjectGUID", "UserGUID"}, New String() {rootEntityGuid, strProjectTemplateIsUsers})
                                     End If
                                 Else
                                     Throw New Exception("SaveRootEntity: Mangler rettigheder for at oprette projekt/produktbank")
@@ -398,18 +409,18 @@ Partial Public Class EntityServices
                             'folders are always saved in templateproject - on the same level as projects. These are not really part of the normal database, this is added for publicwebservice purposes. 
 
                             'Get permissions for saving project information or set up new project
-                            If Exists(refConn, "SELECT * FROM Projects Where ProjectGUID='" & rootEntityGuid & "'") = False Then
+                            If Exists(refConn, "SELECT * FROM Projects Where ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), New String() {"ProjectGUID"}, New String() {rootEntityGuid}) = False Then
 
                                 'check for create project security
                                 ReadProjectUserInfo(refConn, strUserLogon, strUserPassword, String.Empty, strUserGUID, strStamp, dwSecurityProject, dwSecurityDatabase, strProjectTemplateIsUsers)
 
-                                ExecuteSQL(refConn, "INSERT INTO Projects (ProjectGUID, InternetShared, ApplicationName) VALUES ('" & rootEntityGuid & "', 0,'" & strApplication & "')", False)
-                                ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES ('" & rootEntityGuid & "','" & strUserGUID & "', 4)", False)
+                                ExecuteSQL(refConn, "INSERT INTO Projects (ProjectGUID, InternetShared, ApplicationName) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & ", 0," & SqlParameterMarker(refConn, "ApplicationName") & ")", False, New String() {"ProjectGUID", "ApplicationName"}, New String() {rootEntityGuid, strApplication})
+                                ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & "," & SqlParameterMarker(refConn, "UserGUID") & ", 4)", False, New String() {"ProjectGUID", "UserGUID"}, New String() {rootEntityGuid, strUserGUID})
 
                                 strProjectTemplateIsUsers = "{4513D1CE-3D9B-448F-A5BF-1FDD1075E1E0}"
                                 If strUserGUID <> strProjectTemplateIsUsers Then
                                     'Give template user full permissions to add documents to templateproject
-                                    ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES ('" & rootEntityGuid & "','" & strProjectTemplateIsUsers & "', 4)", False)
+                                    ExecuteSQL(refConn, "INSERT INTO ProjectUsers (ProjectGUID, UserGUID, SecurityLevel) VALUES (" & SqlParameterMarker(refConn, "ProjectGUID") & "," & SqlParameterMarker(refConn, "UserGUID") & ", 4)", False, New String() {"ProjectGUID", "UserGUID"}, New String() {rootEntityGuid, strProjectTemplateIsUsers})
                                 End If
                             Else
                                 ' get permissions for saving existing project
@@ -432,8 +443,8 @@ Partial Public Class EntityServices
                             p_DeleteEntityLinks(refConn, strProjectGUID, rootEntityGuid)
 
                             'Delete all property value, lookup, ord and hierarchy values 
-                            ExecuteSQL(refConn, "DELETE FROM EntityProperties WHERE ProjectGUID='" & strProjectGUID & "'" & _
-                           " AND EntityGUID='" & rootEntityGuid & "'", False)
+                            ExecuteSQL(refConn, "DELETE FROM EntityProperties WHERE ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID") & _
+                           " AND EntityGUID=" & SqlParameterMarker(refConn, "EntityGUID"), False, New String() {"ProjectGUID", "EntityGUID"}, New String() {strProjectGUID, rootEntityGuid})
 
                         End If
 
@@ -491,7 +502,7 @@ Partial Public Class EntityServices
 
 
             Using refConn = DirectCast(GetConnection(strApplication, strDatabaseGUID, String.Empty, String.Empty, String.Empty, False, String.Empty, String.Empty, -1, "", fPublicCall), DbConnection)
-                ExecuteSQL(refConn, "UPDATE Entities SET StatusType='STATUS_DELETED' WHERE EntityGUID='" & strEntityGUID & "' AND ProjectGUID='" & strProjectGUID & "'", False)
+                ExecuteSQL(refConn, "UPDATE Entities SET StatusType='STATUS_DELETED' WHERE EntityGUID=" & SqlParameterMarker(refConn, "EntityGUID") & " AND ProjectGUID=" & SqlParameterMarker(refConn, "ProjectGUID"), False, New String() {"EntityGUID", "ProjectGUID"}, New String() {strEntityGUID, strProjectGUID})
                 'Return success
                 fResult = True
             End Using
