@@ -197,6 +197,24 @@ Public Class KernelDataTests
     End Sub
 
     <Fact>
+    Public Sub DetailSearchReturnsOnlyTheEntitiesMatchingEveryCriterion()
+        Using conn As DbConnection = GetConnection(KernelDataDatabase.App, mDb.DatabaseGUID)
+            ExecuteSQL(conn, "INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_NAME',1), ('ET_WORK','PROP_DESCRIPTION',2)", False)
+        End Using
+        Dim projectGUID = NewGuid()
+        Dim wallGUID = SaveWork(projectGUID, "Mur")
+        SaveWork(projectGUID, "Tag")
+        ' Two criteria, 1-based as Velvotro's Properties.GetCompareData builds them: the wall meets both, the roof only the second.
+        Dim criteria = New Object() {Nothing, New Object() {Nothing, "FT_TEXT", "PROP_NAME", "CP_EQUAL", "Mur"}, New Object() {Nothing, "FT_TEXT", "PROP_DESCRIPTION", "CP_EQUAL", "Beskrivelse"}}
+
+        Using found = mEntities.SearchDetails(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, "", "", "", "DK", "ET_WORK", "", criteria, "", 1, 0, 0)
+            Assert.True(found.Read())
+            Assert.Equal(wallGUID, found("EntityGUID"))
+            Assert.False(found.Read())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HardDeleteRemovesTheEntityAndReportsIt()
         Dim projectGUID = NewGuid()
         Dim workGUID = SaveWork(projectGUID, "Fundament")
