@@ -215,6 +215,15 @@ Public Class KernelDataTests
     End Sub
 
     <Fact>
+    Public Sub TenderListWithoutAStatusRuns()
+        Dim projectGUID = NewGuid()
+        SaveWork(projectGUID, "Udbud")
+        Using found = mEntities.SearchTenderList(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, "", "", "", "", "DK", "", "", "", 0, 0, 0)
+            Assert.False(found.Read())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HardDeleteRemovesTheEntityAndReportsIt()
         Dim projectGUID = NewGuid()
         Dim workGUID = SaveWork(projectGUID, "Fundament")
