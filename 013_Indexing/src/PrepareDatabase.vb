@@ -31,7 +31,7 @@ Public Class PrepareDatabase
   Public Overridable Function IndexExists(ByVal dataContext As System.Data.Linq.DataContext)
     mWriteLog("PrepareDatabase:IndexExists()")
     ' True when the table has at least one row.
-    Return dataContext.GetTable(Of IndexTable).Count > 0
+    Return dataContext.GetTable(Of BufferTable).Count > 0
   End Function
 
 
