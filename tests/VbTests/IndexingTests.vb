@@ -118,6 +118,17 @@ Public Class IndexingTests
     End Sub
 
     <Fact>
+    Public Sub IndexExistsCountsTheBufferRows()
+        CreateDatabase()
+        Dim preparer = New PrepareDatabaseFactory(AddressOf Connect, AddressOf Log).GetPreparer(DatabaseGuid)
+        Using connection = IndexBuilder.ForLinq(Connect(DatabaseGuid)), db As New System.Data.Linq.DataContext(connection)
+            Assert.False(CBool(preparer.IndexExists(db)))
+            Run(connection, "INSERT INTO BufferTable (docdata, doccontent, state) VALUES ('doc', 'text', 'NEW')")
+            Assert.True(CBool(preparer.IndexExists(db)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UpdateReplacesTheDocumentAndDeleteRemovesIt()
         Dim indexer As New XapianIndexer(Path.Combine(Path.GetTempPath(), "ix_test_xapian_" & Guid.NewGuid.ToString("N")), 0, AddressOf Log)
         Try
