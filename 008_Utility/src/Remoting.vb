@@ -28,10 +28,10 @@ Public Class Remoting
         properties("MaxContentSize") = 160000000
         properties("MaxTotalSize") = 160000000
         properties("InvocationTimeout") = 1000000
-        'ми создаём провайдеры только для тогО, чтобы изменить TypeFilterLevel.
+        ' The server provider keeps TypeFilterLevel at Low: the server sends this client no objects by reference and no delegates.
         mRegisteredTypes = New Dictionary(Of String, Object)
         Dim serverProvider As New BinaryServerFormatterSinkProvider
-        serverProvider.TypeFilterLevel = TypeFilterLevel.Full
+        serverProvider.TypeFilterLevel = TypeFilterLevel.Low
         Dim clientProvider As New BinaryClientFormatterSinkProvider
         Dim channel As New GenuineTcpChannel(properties, clientProvider, serverProvider)
         ChannelServices.RegisterChannel(channel, False)

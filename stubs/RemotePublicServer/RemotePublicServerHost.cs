@@ -1,7 +1,7 @@
 // Stand-in for the server behind the remote public services, written for this project. It serves
 // the project's own KernelData.RemotePublicServices as a client-activated type over a
 // GenuineTcpChannel (the channel Utility.Remoting uses) on this machine, with the binary
-// formatter at full type filter level as the client sets it. The services read the databases
+// formatter at full type filter level. The services read the databases
 // shared on this machine (the machine-wide registry tree that sharing writes) and reach them
 // on the local MariaDB. Run as a program it listens at the address given as its first argument,
 // or at the default below, until it is stopped. A test runs it in an application domain of its
