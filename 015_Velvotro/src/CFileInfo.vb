@@ -257,7 +257,7 @@ Imports Microsoft.VisualBasic.Compatibility
     ''' gives "499 bytes", 1500 gives "1.5 Kb" and 2500000 gives "2.5 Mb".
     ''' </summary>
     Public Function FileSizeString() As String
-        Dim tmpSize As Integer
+        Dim tmpSize As Long
 
         tmpSize = FileSize()
 
@@ -281,7 +281,7 @@ Imports Microsoft.VisualBasic.Compatibility
     ''' Opens the file only to read its length, then closes it. FreeFile supplies an unused file
     ''' number. Throws if the file cannot be opened.
     ''' </summary>
-    Public Function FileSize() As Integer
+    Public Function FileSize() As Long
         Dim lngH As Integer
         lngH = FreeFile()
         FileOpen(lngH, mFileName, OpenMode.Binary)
