@@ -237,7 +237,7 @@ Imports System.Xml.Linq
         l = FreeFile()
         FileOpen(l, strFilename, OpenMode.Input)
         Do While Not EOF(l)
-            vLine = LineInput(1)
+            vLine = LineInput(l)
             ' Every line gets vbNewLine back, so the text ends with a line break, like an exported
             ' file.
             strData = strData & vLine & vbNewLine
