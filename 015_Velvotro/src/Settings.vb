@@ -47,7 +47,7 @@ Public Class Settings
         Public VelvotroFont As String
         Public VelvotroFontSize As Integer
         Public PrefetchBuildingParts As Boolean
-        Public ShowDatabaseIndexWarning As Boolean
+        Public ShowDatabaseIndexWarning As Object
     End Structure
 
     Public Enum EProgramVersion
