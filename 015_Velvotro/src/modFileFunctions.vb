@@ -373,9 +373,8 @@ Public Module modFileFunctions
 
             If lRetVal > 0 Then
 
-                lFFI = Utility.Pointer.GetPtr(udtFFI)
-                CopyMemory(lFFI, lpBuffer, lLen)
-                Utility.Pointer.FreePtr(lFFI)
+                lFFI = New IntPtr(lpBuffer)
+                udtFFI = Runtime.InteropServices.Marshal.PtrToStructure(lFFI, GetType(VS_FIXEDFILEINFO))
 
                 With sFFI
                     ' get the file info
@@ -460,7 +459,7 @@ Public Module modFileFunctions
             lRetVal = VerQueryValue(bBuffer(0), "\VarFileInfo\Translation", lpBuffer, lLen)
 
             ' get the value from translation
-            CopyMemory(bBytes(0), lpBuffer, 4)
+            Runtime.InteropServices.Marshal.Copy(New IntPtr(lpBuffer), bBytes, 0, 4)
 
             ' language is in word-reversed byte order.
 
