@@ -63,4 +63,22 @@ Public Class FileTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FileOfTwoGigabytesOrMoreIsSizedInGb()
+        Dim file As String = Path.GetTempFileName()
+        Try
+            ' Its length is set and nothing written, so the file takes no room on the disk.
+            Using s As New FileStream(file, FileMode.Open)
+                s.SetLength(2500000000L)
+            End Using
+            Dim info As New CFileInfo(f.Desktop)
+            GetType(CFileInfo).GetMethod("x_Initialize", All).Invoke(info, New Object() {file})
+            Assert.Equal(2500000000L, info.FileSize())
+            Assert.EndsWith(" Gb", info.FileSizeString())
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
