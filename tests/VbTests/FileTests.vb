@@ -81,4 +81,23 @@ Public Class FileTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ChapterImportReadsItsOwnFileWhileAnotherFileIsOpen()
+        Dim doc As Document = CType(f.NewProject(0, "chapters").CreateRootEntity("ET_DOCUMENT"), Document)
+        Dim other As String = Path.GetTempFileName()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllText(other, "anden" & vbCrLf)
+        IO.File.WriteAllText(file, "1,RL_DOCCHAPTER,ET_STATICCHAPTER,Omfang" & vbCrLf)
+        ' The other file holds the first free number, so the import gets the next one.
+        Dim n As Integer = FreeFile()
+        FileOpen(n, other, OpenMode.Input)
+        Try
+            doc.ImportChapters(file)
+            Assert.Equal("anden", LineInput(n))
+        Finally
+            FileClose(n)
+            IO.File.Delete(other)
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
