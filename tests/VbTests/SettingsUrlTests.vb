@@ -59,4 +59,14 @@ Public Class SettingsUrlTests
             stored.Save()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub IndexWarningSavedOnIsReadOnInALaterSession()
+        Try
+            Dim earlier As New Velvotro.Settings With {.ShowDatabaseIndexWarning = True}
+            Assert.True(New Velvotro.Settings().ShowDatabaseIndexWarning)
+        Finally
+            Dim reset As New Velvotro.Settings With {.ShowDatabaseIndexWarning = False}
+        End Try
+    End Sub
 End Class
