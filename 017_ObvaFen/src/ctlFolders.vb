@@ -163,8 +163,8 @@ Friend Class ctlFolders
         RaiseEvent DblClick(Me, Nothing)
     End Sub
 
-    Private Sub ctlFoldersControlProjects_FilesDropped(ByVal refProject As Velvotro.Project, ByVal refFiles As Object)
-        RaiseEvent FilesDropped(Me, New FilesDroppedEventArgs(refProject, refFiles))
+    Private Sub ctlFoldersControlProjects_FilesDropped(ByVal Sender As Object, ByVal e As ctlTree.FilesDroppedEventArgs) Handles ctlFoldersControlProjects.FilesDropped
+        RaiseEvent FilesDropped(Sender, New FilesDroppedEventArgs(e))
     End Sub
 
     Private Sub ctlFoldersControlProjects_ItemSelected(ByVal sender As Object, ByVal refItem As ctlTree.ItemSelectedEventArgs) Handles ctlFoldersControlProjects.ItemSelected
