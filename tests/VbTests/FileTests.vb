@@ -41,6 +41,51 @@ Public Class FileTests
         Assert.Equal("tegning", Text.Encoding.ASCII.GetString(CType(found.Item(1).Properties.Item("PROP_FILECONTENT").Value, Byte())))
     End Sub
 
+    ''' <summary>
+    ''' A file dropped on a project in the lower projects tree (the split folder view), as a user
+    ''' drags it over the project and lets go, is added to that project.
+    ''' </summary>
+    <Fact>
+    Public Sub FileDroppedOnAProjectInTheLowerProjectsTreeIsAddedToTheProject()
+        Dim p As Project = f.NewProject(0, "nedre")
+        Dim file As String = Path.Combine(Path.GetTempPath(), "drop_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".txt")
+        IO.File.WriteAllText(file, "nedre tegning")
+        Dim app As New ClientMain
+        Dim main As Form = app.Form
+        ' The folder trees shown on a form of their own, since the main form shown asks for a licence.
+        Dim host As New Form With {.Size = New Drawing.Size(300, 600)}
+        Try
+            Dim folders As Control = main.Controls.Find("ctlFolders", True)(0)
+            folders.Dock = DockStyle.Fill
+            host.Controls.Add(folders)
+            host.Show()
+            Dim lower As Control = folders.Controls.Find("ctlFoldersControlProjects", True)(0)
+            ' The split view roots the lower tree at the database whose projects it lists.
+            lower.GetType().GetProperty("RootItem").SetValue(lower, f.Database)
+            Dim tree As TreeView = CType(lower.Controls.Find("ctlTree_Renamed", True)(0), TreeView)
+            ' The lower panel is opened, as the split view opens it.
+            CType(lower.Parent.Parent, SplitContainer).Panel2Collapsed = False
+            Application.DoEvents()
+            Dim node As TreeNode = tree.Nodes.Find(CType(p, NodeLib.INode).Key, True)(0)
+            ' Scrolled into view, as the user sees it before dragging onto it.
+            node.EnsureVisible()
+            Dim over As Drawing.Point = tree.PointToScreen(New Drawing.Point(node.Bounds.X + 2, node.Bounds.Y + 2))
+            Dim data As New DataObject(DataFormats.FileDrop, New String() {file})
+            Dim drag As New DragEventArgs(data, 0, over.X, over.Y, DragDropEffects.Copy, DragDropEffects.None)
+            lower.GetType().GetMethod("ctlTree_OLEDragOver", All).Invoke(lower, New Object() {tree, drag})
+            Assert.Equal(DragDropEffects.Copy, drag.Effect)
+            Assert.Same(p, tree.SelectedNode.Tag)
+            lower.GetType().GetMethod("ctlTree_OLEDragDrop", All).Invoke(lower, New Object() {tree, New DragEventArgs(data, 0, over.X, over.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Finally
+            host.Dispose()
+            app.Dispose()
+            IO.File.Delete(file)
+        End Try
+        Dim found As Entities = VelvotroDatabase.Find(p, Path.GetFileName(file))
+        Assert.Equal(1, found.Count)
+        Assert.Equal("nedre tegning", Text.Encoding.ASCII.GetString(CType(found.Item(1).Properties.Item("PROP_FILECONTENT").Value, Byte())))
+    End Sub
+
     <Fact>
     Public Sub FileToBinReadsTheFileWhole()
         Dim file As String = Path.GetTempFileName()
