@@ -379,18 +379,18 @@ Partial Friend Class ctlEditPrice
         Next i
     End Sub
     ''' <summary>
-    ''' Keeps only the digits 0-9. Text with no digits becomes an empty string, and callers treat
-    ''' that as "no value".
+    ''' Keeps only the digits 0-9 and the decimal comma, and rounds to a whole number. Text with
+    ''' nothing left becomes an empty string, and callers treat that as "no value".
     ''' </summary>
     Private Function FormatText(ByVal strText As String) As String
         Dim decNumber As Double
 
-        strText = Regex.Replace(strText, "[^0-9]|^,", "")
+        strText = Regex.Replace(strText, "[^0-9,]|^,", "")
 
         If strText = "" Then
             FormatText = strText
         Else
-            decNumber = CDbl(strText)
+            decNumber = Val(Replace(strText, ",", "."))
             decNumber = Math.Round(decNumber, 0)
             FormatText = CStr(decNumber)
         End If
