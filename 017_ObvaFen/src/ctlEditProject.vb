@@ -218,7 +218,7 @@ Friend Class ctlEditProject
         End If
     End Sub
 
-    Private Sub txtComments_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtComments.TextChanged
+    Private Sub txtComments_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles txtComments.Change
         If Not mFillingControls Then
             mEntity.Properties.Item("PROP_COMMENT").value = txtComments.Text
         End If
