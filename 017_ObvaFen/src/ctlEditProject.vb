@@ -310,10 +310,10 @@ Friend Class ctlEditProject
             Dim refProjectype As Velvotro.RegistryNode
             refProjectype = mEntity.Properties.Item("PROP_PROJECTYPE").value
             ' Projects and folders get the general tab with the project illustration chosen. Any
-            ' other type starts on position 1.
+            ' other type starts on the comments tab.
             If refProjectype.Key = "PT_PROJECT" Or refProjectype.Key = "ET_FOLDER" Then
                 TabVisible(0, True)
-                tabMain.SelectedIndex = 0
+                tabMain.SelectedTab = mTabPages(0)
                 cmbPicturesTypes.SelectedIndex = 0
                 With tabMain
                     Me.ctlEditDocument.Visible = True
@@ -323,12 +323,12 @@ Friend Class ctlEditProject
                 ' Hides the external references page. This method never shows it again, so once
                 ' hidden it stays hidden for this control.
                 TabVisible(3, False)
-                tabMain.SelectedIndex = 1
+                tabMain.SelectedTab = mTabPages(1)
             End If
             ' The document chapters page is shown only for the two security levels tested here.
             TabVisible(2, MACRO_ITEMPROJECT(refEntity).ProjectUser.SecurityLevel = 4 Or MACRO_ITEMDATABASE(refEntity).UserSecurityLevel = 2)
             ' The tab must be chosen before this call, because SetTabProperties loads whichever
-            ' page SelectedIndex names. UpdateGeneralTab and the comments case clear mFillingControls
+            ' page SelectedTab names. UpdateGeneralTab and the comments case clear mFillingControls
             ' themselves, so any step added after this call runs with the handlers live.
             SetTabProperties()
             mFillingControls = False
@@ -487,7 +487,7 @@ Friend Class ctlEditProject
     End Sub
     Private Sub SetTabProperties()
         If Not mEntity Is Nothing Then
-            Select Case tabMain.SelectedIndex
+            Select Case mTabPages.IndexOf(tabMain.SelectedTab)
                 Case 0
                     UpdateGeneralTab()
                 Case 1
