@@ -114,4 +114,27 @@ Public Class EditorTests
             CType(editor, Control).Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A unit price typed the Danish way, with a decimal comma, is read as kroner and øre when the
+    ''' field is left: 12,75 becomes 13, not 1275.
+    ''' </summary>
+    <Fact>
+    Public Sub PriceTypedWithADecimalCommaKeepsItsSize()
+        Dim host As New Form
+        Dim panel = CType(Activator.CreateInstance(Client.GetType("ObvaFen.ctlEditPrice"), True), UserControl)
+        Try
+            host.Controls.Add(panel)
+            host.Show()
+            host.Activate()
+            Dim unitPrice As Control = panel.Controls.Find("ctlUnitPrice", False)(0).Controls.Find("txtCtrl", False)(0)
+            Assert.True(unitPrice.Focus())
+            unitPrice.Text = "12,75"
+            Assert.True(panel.Controls.Find("ctlQuantity", False)(0).Controls.Find("txtCtrl", False)(0).Focus())
+            Application.DoEvents()
+            Assert.Equal("13", CallByName(panel, "UnitPrice", CallType.Get))
+        Finally
+            host.Dispose()
+        End Try
+    End Sub
 End Class
