@@ -116,6 +116,25 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
+    ''' A product bank, which has no general tab, opens in its editor on its comments tab with its
+    ''' comment shown.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductBankOpensOnItsCommentsTab()
+        Dim bank As IEntity = f.NewProject(1, "Kommentarbank")
+        bank.Properties.Item("PROP_COMMENT").Value = "Bankens kommentar"
+        Assert.True(bank.Save())
+        Dim form = ClientTests.OpenInItsWindow(bank)
+        Try
+            Dim editor As Control = form.Controls.Find("ctlEditProject", True)(0)
+            Assert.Equal("Projekt kommentarer", CType(editor.Controls.Find("tabMain", False)(0), TabControl).SelectedTab.Text)
+            Assert.Equal("Bankens kommentar", editor.Controls.Find("txtComments", True)(0).Text)
+        Finally
+            CallByName(form, "FormHide", CallType.Method)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A unit price typed the Danish way, with a decimal comma, is read as kroner and øre when the
     ''' field is left: 12,75 becomes 13, not 1275.
     ''' </summary>
