@@ -134,6 +134,22 @@ Public Class EditorTests
         End Try
     End Sub
 
+    ''' <summary>A comment typed on a product bank's comments tab is stored by Gem.</summary>
+    <Fact>
+    Public Sub ProductBankCommentTypedIsStored()
+        Dim bank As IEntity = f.NewProject(1, "Kommentarbank 2")
+        Dim form = ClientTests.OpenInItsWindow(bank)
+        Try
+            Dim editor As Control = form.Controls.Find("ctlEditProject", True)(0)
+            editor.Controls.Find("txtComments", True)(0).Controls.Find("txtCtrl", False)(0).Text = "Bankens nye kommentar"
+            Assert.True(bank.Save())
+        Finally
+            CallByName(form, "FormHide", CallType.Method)
+        End Try
+        f.Reconnect()
+        Assert.Equal("Bankens nye kommentar", CType(f.FindProject("Kommentarbank 2"), IEntity).Properties.Item("PROP_COMMENT").Value)
+    End Sub
+
     ''' <summary>
     ''' A unit price typed the Danish way, with a decimal comma, is read as kroner and øre when the
     ''' field is left: 12,75 becomes 13, not 1275.
