@@ -429,21 +429,27 @@ Partial Public Class EntityServices
     End Function
 
     ' Turns a comma-separated list of (optionally quoted) values into a list of SQL string literals.
-    Private Function p_QuoteValueList(ByVal strList As String) As String
+    Private Shared Function p_QuoteValueList(ByVal strList As String) As String
         ' The list is split on every comma, including commas inside quoted items. An empty string
         ' yields one item and results in ''.
         Dim astrItems() As String = Split(strList, ",")
+        ' Already-quoted and bare items give the same result. Example: 'a', b ,'it''s' becomes
+        ' 'a','b','it''s'.
         For n As Integer = 0 To UBound(astrItems)
-            Dim strItem As String = Trim(astrItems(n))
-            ' Requiring at least two characters keeps a lone quote from being stripped. An outer
-            ' pair of quotes is removed and inner doubled quotes are undone, so already-quoted and
-            ' bare items give the same result. Example: 'a', b ,'it''s' becomes 'a','b','it''s'.
-            If Len(strItem) >= 2 AndAlso Left(strItem, 1) = "'" AndAlso Right(strItem, 1) = "'" Then
-                strItem = Replace(Mid(strItem, 2, Len(strItem) - 2), "''", "'")
-            End If
-            astrItems(n) = "'" & Replace(strItem, "'", "''") & "'"
+            astrItems(n) = "'" & Replace(p_UnquoteItem(astrItems(n)), "'", "''") & "'"
         Next
         Return Join(astrItems, ",")
+    End Function
+
+    ' Trims a list item and, where it is quoted, removes the outer pair of quotes and undoes inner
+    ' doubled quotes, as SQL reads them. Requiring at least two characters keeps a lone quote from
+    ' being stripped.
+    Private Shared Function p_UnquoteItem(ByVal strItem As String) As String
+        strItem = Trim(strItem)
+        If Len(strItem) >= 2 AndAlso Left(strItem, 1) = "'" AndAlso Right(strItem, 1) = "'" Then
+            strItem = Replace(Mid(strItem, 2, Len(strItem) - 2), "''", "'")
+        End If
+        Return strItem
     End Function
 
 

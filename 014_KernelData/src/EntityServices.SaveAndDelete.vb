@@ -128,8 +128,7 @@ Partial Public Class EntityServices
             ' Each key loses its outer quotes and its doubled quotes are undone, as SQL read them.
             astrKeys = Split(strKeys, ",")
             For n As Integer = 0 To UBound(astrKeys)
-                astrKeys(n) = Trim(astrKeys(n))
-                If Len(astrKeys(n)) >= 2 AndAlso Left(astrKeys(n), 1) = "'" AndAlso Right(astrKeys(n), 1) = "'" Then astrKeys(n) = Replace(Mid(astrKeys(n), 2, Len(astrKeys(n)) - 2), "''", "'")
+                astrKeys(n) = p_UnquoteItem(astrKeys(n))
             Next
         End If
         Dim astrMarkers(UBound(astrKeys)) As String

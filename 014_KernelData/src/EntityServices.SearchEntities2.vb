@@ -55,10 +55,10 @@ Partial Public Class EntityServices
                     End If
 
                     If InStr(strEntityType, ",") > 0 Then
-                        strEntityTypeFilter = "AND E.EntityType In (" & p_QuoteEntityTypeList(strEntityType) & ") "
+                        strEntityTypeFilter = "AND E.EntityType In (" & p_QuoteValueList(strEntityType) & ") "
                     Else
                         If InStr(strEntityType, "'") Then
-                            strEntityTypeFilter = "AND E.EntityType = " & p_QuoteEntityTypeList(strEntityType) & " "
+                            strEntityTypeFilter = "AND E.EntityType = " & p_QuoteValueList(strEntityType) & " "
                         Else
                             strEntityTypeFilter = "AND E.EntityType = '" & strEntityType & "' "
                         End If
@@ -226,18 +226,6 @@ Partial Public Class EntityServices
             log.Error(ex)
             Throw
         End Try
-    End Function
-
-    Private Shared Function p_QuoteEntityTypeList(ByVal strList As String) As String
-        Dim astrItems() As String = Split(strList, ",")
-        For i As Integer = 0 To UBound(astrItems)
-            Dim strItem As String = Trim(astrItems(i))
-            If Len(strItem) >= 2 AndAlso Left(strItem, 1) = "'" AndAlso Right(strItem, 1) = "'" Then
-                strItem = Replace(Mid(strItem, 2, Len(strItem) - 2), "''", "'")
-            End If
-            astrItems(i) = "'" & Replace(strItem, "'", "''") & "'"
-        Next
-        Return Join(astrItems, ",")
     End Function
 
 End Class
