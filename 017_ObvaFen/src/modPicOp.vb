@@ -165,6 +165,8 @@ Public Function BinToFile(ByRef b() As Byte, ByRef sFilename As String) As Boole
 	On Error GoTo ERR_
 	e = FreeFile
 
+	' Binary mode keeps the bytes of an existing file past the new end, so an older file is removed first.
+	If Dir(sFilename, FileAttribute.Normal) <> "" Then Kill(sFilename)
 	FileOpen(e, sFilename, OpenMode.Binary)
 
 	FilePut(e, b)
