@@ -99,6 +99,19 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub BinToFileOverAnOlderLongerFileLeavesOnlyTheNewBytes()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllBytes(file, New Byte() {65, 67, 49, 48, 49, 52})
+        Try
+            Dim written = Client.GetType("ObvaFen.modPicOp").GetMethod("BinToFile", All).Invoke(Nothing, New Object() {New Byte() {66, 67}, file})
+            Assert.True(CBool(written))
+            Assert.Equal(New Byte() {66, 67}, IO.File.ReadAllBytes(file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FileDataPickedForAPropertyIsTheFileWhole()
         Dim file As String = Path.GetTempFileName()
         IO.File.WriteAllBytes(file, New Byte() {65, 67, 49})
