@@ -278,6 +278,7 @@ End Function
 		' Prepare PicDesc structure
 		'
 		PicDesc.Size = Len(PicDesc)
+		PicDesc.Type = 1 '' PICTYPE_BITMAP
 		PicDesc.hBmp = hBmp
 		PicDesc.hPal = hPal
 
