@@ -358,6 +358,8 @@ End Function
 			' ** Realize the palette in the memory DC
 			r = RealizePalette(hDCMemory)
 		End If
+		''    ** Copy the source rectangle into the memory DC
+		r = BitBlt(hDCMemory, 0, 0, nWidth, nHeight, hDCSrc, nLeft, nTop, SRCCOPY)
 
         ''
         ''    ** For Win9X re-select the bitmap out of the device context
