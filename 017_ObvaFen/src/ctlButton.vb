@@ -95,7 +95,7 @@ Friend Class ctlButton
     End Sub
 
     Private Sub UserControl_ReadProperties()
-        mButtonStyle = ctlButtonStyles.Normal_Button
+        ButtonStyle = ctlButtonStyles.Normal_Button
         Checked = False
         Enabled = True
     End Sub
