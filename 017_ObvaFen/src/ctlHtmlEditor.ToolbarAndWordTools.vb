@@ -383,6 +383,8 @@ Partial Friend Class ctlHtmlEditor
             On Error GoTo 0
 
         End If
+        ' A cancelled dialog leaves the document blank, so nothing is copied or pasted.
+        If (StartPos <> -1) Then GoTo CloseWord
 
         ' The symbol is the first character of the new document, so range(0, 1) copies just that
         ' character to the clipboard.
@@ -405,6 +407,7 @@ PasteSymbol:
 
         End If
 
+CloseWord:
         If WinWord Is Nothing Then Exit Sub
         ' Closing without saving and quitting ends the hidden Word process on the normal path.
         WordDocument.Close(SaveChanges:=False)
