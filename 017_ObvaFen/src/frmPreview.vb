@@ -73,7 +73,7 @@ Friend Class frmPreview
 		ElseIf LCase(m.parent_Renamed.FileExtension2) = "gif" Then
 			m.parent_Renamed.PictureTypeSource = ctlPicture.enmPicTypeSource.GIFtype
 		End If
-		' For drawings, tempImage is never assigned, so Picture1 ends up showing no image.
+		' For drawings, tempImage is the picture the drawing was rasterised to.
 		Dim tempImage As image
 		If m.parent_Renamed.PictureTypeSource = ctlPicture.enmPicTypeSource.DWGtype Then
 			Me.ToolTip1.SetToolTip(Me.Picture1, "Dobbelklik billed for at åbne tegning i AutoCad")
@@ -99,6 +99,7 @@ Friend Class frmPreview
                     ' extension.
                     m.parent_Renamed.FilenamePNGlRes = Microsoft.VisualBasic.Left(m.parent_Renamed.FilenamePNGlRes, Len(m.parent_Renamed.FilenamePNGlRes) - 4) & "-model.png"
                 End If
+                tempImage = System.Drawing.Image.FromFile(m.parent_Renamed.FilenamePNGlRes)
             ElseIf m.parent_Renamed.PictureTypeSource = ctlPicture.enmPicTypeSource.PNGtype Or m.parent_Renamed.PictureTypeSource = ctlPicture.enmPicTypeSource.BMPtype Or m.parent_Renamed.PictureTypeSource = ctlPicture.enmPicTypeSource.GIFtype Then
             Me.ToolTip1.SetToolTip(Me.Picture1, "")
             ' Image.FromFile keeps the source file open for as long as the image is alive.
