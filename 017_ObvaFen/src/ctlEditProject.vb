@@ -299,10 +299,11 @@ Friend Class ctlEditProject
         mEntity = refEntity
         ctlPicture1.PictureType = ctlPicture.enmPicType.PNGthumb
 
-        ' With no entity, only the document editor is cleared. The tabs keep their visibility and
-        ' the previous entity's values.
+        ' With no entity, the document editor is cleared and the tabs are hidden, as before the
+        ' first entity. They keep the previous entity's values.
         If refEntity Is Nothing Then
             Me.ctlEditDocument.SetEntity(Nothing, "", True)
+            tabMain.Visible = False
         Else
             mFillingControls = True
             tabMain.Visible = False
