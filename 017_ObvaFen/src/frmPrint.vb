@@ -88,7 +88,7 @@ Partial Friend Class frmPrint
             Next upLevel
             e = e.AddChild(refItem)
             ' Copies the item's whole subtree under it, so the preview shows the children too.
-            If Not (refItem.SubNodes("") Is Nothing Or refItem.SubNodes("").Count <= 0) Then
+            If Not (refItem.SubNodes("") Is Nothing OrElse refItem.SubNodes("").Count <= 0) Then
                 AddChildren(refItem.SubNodes(""), e)
             End If
             ' The temporary document is previewed only when its count at all levels exceeds n - 1;
