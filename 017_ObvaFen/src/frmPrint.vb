@@ -385,6 +385,9 @@ Partial Friend Class frmPrint
         If Me.mEntityDoc Is Nothing Then
             Me.mEntityDoc = Desktop.DefaultInstance.CreateDocument(New Utility.Reflection, refEntity)
         End If
+        ' Set first, as the document may be reused: IsTortalin below and p_GUIPrinting read the
+        ' entity to decide which controls to show and enable.
+        Me.mEntityDoc.Entity = refEntity
 
         ' A revision number is used only when the property exists, holds a value, and a complete
         ' export was not requested.
@@ -443,10 +446,6 @@ Partial Friend Class frmPrint
         End If
 
         mInit = False
-
-        ' Must be set before p_GUIPrinting, which reads the entity type to decide which controls
-        ' to enable.
-        Me.mEntityDoc.Entity = refEntity
 
         p_GUIPrinting(False)
         tabMain.SelectedIndex = 0
