@@ -150,6 +150,22 @@ Public Class EditorTests
         Assert.Equal("Bankens nye kommentar", CType(f.FindProject("Kommentarbank 2"), IEntity).Properties.Item("PROP_COMMENT").Value)
     End Sub
 
+    ''' <summary>A project editor given no entity after a product bank hides its tabs, so nothing is typed for no entity.</summary>
+    <Fact>
+    Public Sub ProjectEditorWithNoEntityHidesItsTabs()
+        Dim host As New Form
+        Dim editor As Object = Activator.CreateInstance(Client.GetType("ObvaFen.ctlEditProject"), True)
+        Try
+            host.Controls.Add(editor)
+            host.Show()
+            editor.SetEntity(f.NewProject(1, "Tom bank"))
+            editor.SetEntity(Nothing)
+            Assert.False(CType(editor, Control).Controls.Find("tabMain", False)(0).Visible)
+        Finally
+            host.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' A unit price typed the Danish way, with a decimal comma, is read as kroner and øre when the
     ''' field is left: 12,75 becomes 13, not 1275.
