@@ -36,4 +36,20 @@ Public Class PrintDialogTests
             print.Dispose()
         End Try
     End Sub
+
+    ''' <summary>The dialog given a project after a work description reads the project: its text column choice is shown.</summary>
+    <Fact>
+    Public Sub ProjectAfterWorkDescriptionShowsItsColumnChoice()
+        Dim print = CType(Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.frmPrint"), True), Form)
+        Dim obj As Object = print
+        Dim p As Velvotro.Project = f.NewProject(0, "pd to")
+        Try
+            obj.SetEntity(p.CreateRootEntity("ET_BIPSBA"), True)
+            obj.SetEntity(p, True)
+            print.Show()
+            Assert.True(print.Controls.Find("PanelUserExp", True)(0).Visible)
+        Finally
+            print.Dispose()
+        End Try
+    End Sub
 End Class
