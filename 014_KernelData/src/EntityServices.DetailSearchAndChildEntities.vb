@@ -219,7 +219,7 @@ Partial Public Class EntityServices
                     ' the results.
                     strSql = strSql & "AND   (EPSORT.PropertyTagCode IS NULL OR  EPSORT.PropertyTagCode='" & strSortPropertyTagCode & "') "
 
-                    strSql = strSql & "AND " & strPropertyString & " "
+                    strSql = strSql & "AND (" & strPropertyString & ") "
 
                     ' Each group is one entity with its sort value. COUNT(*) counts the criterion
                     ' rows that passed the WHERE clause.
