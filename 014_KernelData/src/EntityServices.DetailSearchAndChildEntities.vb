@@ -196,9 +196,8 @@ Partial Public Class EntityServices
                     strSql = strSql & "WHERE E1.ProjectGUID='" & strProjectGUID & "' "
                     strSql = strSql & "AND   EP1.PropertyTagCode In (" & strPropertyTagsSelect & ") "
 
-                    ' This compares against the whole strEntityType, so a comma-separated list is
-                    ' matched as one literal value.
-                    strSql = strSql & "AND   E1.EntityType = '" & Replace(strEntityType, "'", "''") & "' "
+                    ' p_QuoteValueList quotes a single type or each type of a comma-separated list.
+                    strSql = strSql & "AND   E1.EntityType In (" & p_QuoteValueList(strEntityType) & ") "
 
                     strSql = strSql & "     ) AS AEP " & _
                                               "LEFT JOIN EntityProperties AS EP ON  (AEP.ProjectGUID = EP.ProjectGUID " & _
