@@ -12,7 +12,7 @@ Partial Public Class SaveEntityHelper
 
     ''' <summary>
     ''' Saves the entity tree breadth-first, then writes all link rows, then raises the
-    ''' collected events. Exceptions are logged and not rethrown, so a failure part-way leaves
+    ''' collected events. Exceptions are logged and rethrown, so the caller's transaction rolls back
     ''' whatever was already written.
     ''' </summary>
     Public Function SaveEntity(ByVal refConn As DbConnection, ByVal strApplication As String, ByVal strProjectGUID As String, ByVal strLanguageCode As String, ByVal strUserGUID As String, ByVal strStamp As String, ByVal dwSecurityDatabase As Integer, ByVal dwSecurityProject As Integer, ByRef vEntityPackage As Object, ByVal dtChangedDate As DateTime, ByVal rootEntityGuid As IndexDocData, ByVal databaseGuid As String, Optional ByVal blnMySQL As Boolean = False) As Boolean
@@ -75,7 +75,7 @@ Partial Public Class SaveEntityHelper
         Catch ex As Exception
             Dim log As ILog = LogManager.GetLogger(System.Reflection.MethodBase.GetCurrentMethod().DeclaringType)
             log.Error(ex)
-            Return False
+            Throw
         End Try
     End Function
 
