@@ -204,7 +204,9 @@ Public Class KernelDataTests
         Dim projectGUID = NewGuid()
         Dim wallGUID = SaveWork(projectGUID, "Mur")
         SaveWork(projectGUID, "Tag")
-        ' Two criteria, 1-based as Velvotro's Properties.GetCompareData builds them: the wall meets both, the roof only the second.
+        SaveWork(projectGUID, "Vindue", "Beskrivelse")
+        ' Two criteria, 1-based as Velvotro's Properties.GetCompareData builds them: the wall meets both, the roof and the window
+        ' only the second (the window's other text holds the searched description as well).
         Dim criteria = New Object() {Nothing, New Object() {Nothing, "FT_TEXT", "PROP_NAME", "CP_EQUAL", "Mur"}, New Object() {Nothing, "FT_TEXT", "PROP_DESCRIPTION", "CP_EQUAL", "Beskrivelse"}}
 
         Using found = mEntities.SearchDetails(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, "", "", "", "DK", "ET_WORK", "", criteria, "", 1, 0, 0)
