@@ -217,6 +217,26 @@ Public Class KernelDataTests
     End Sub
 
     <Fact>
+    Public Sub DetailedSearchesTakeAListOfEntityTypes()
+        Using conn As DbConnection = GetConnection(KernelDataDatabase.App, mDb.DatabaseGUID)
+            ExecuteSQL(conn, "INSERT INTO EntityPropertyTypes (EntityType, PropertyTagCode, EPSortOrder) VALUES ('ET_WORK','PROP_SFBREVISIONNO',3)", False)
+        End Using
+        Dim projectGUID = NewGuid()
+        Dim workGUID = SaveWork(projectGUID, "Gulv")
+        Dim criteria = New Object() {Nothing, New Object() {Nothing, "FT_TEXT", "PROP_SFBREVISIONNO", "CP_EQUAL", "007"}}
+
+        Using found = mEntities.SearchDetails(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, "", "", "", "DK", "ET_WORK,ET_DETAIL", "", criteria, "", 1, 0, 0)
+            Assert.True(found.Read())
+            Assert.Equal(workGUID, found("EntityGUID"))
+        End Using
+        Using found = mEntities.SearchEntities3(KernelDataDatabase.App, mDb.DatabaseGUID, projectGUID, KernelDataDatabase.Logon, KernelDataDatabase.Password, "", "", "DK", "'ET_WORK','ET_DETAIL'",
+                                                criteria, "PROP_NAME", 1, 0, 0, False, "", Nothing, False)
+            Assert.True(found.Read())
+            Assert.Equal(workGUID, found("EntityGUID"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TenderListWithoutAStatusRuns()
         Dim projectGUID = NewGuid()
         SaveWork(projectGUID, "Udbud")
