@@ -157,6 +157,18 @@ Public Class KernelDataTests
     End Sub
 
     <Fact>
+    Public Sub SaveFailingInTheDatabaseThrowsAndKeepsNothing()
+        Dim projectGUID = NewGuid()
+        SaveWork(projectGUID, "Første")
+        ' A description longer than its column (2000 characters) fails in the database after the entity row is written.
+        Dim workGUID = NewGuid(), description = New String("x"c, 2001)
+        Assert.ThrowsAny(Of Exception)(Sub() mEntities.SaveRootEntity(KernelDataDatabase.App, mDb.DatabaseGUID, KernelDataDatabase.Logon, KernelDataDatabase.Password, "DK", projectGUID,
+            Package(workGUID, "ET_WORK", New Object() {Nothing, Prop("PROP_NAME", "FT_TEXT", "Lang", "Lang"), Prop("PROP_DESCRIPTION", "FT_TEXT", description, description)}, DBNull.Value, DBNull.Value), True, False,
+            New IndexDocData(projectGUID, workGUID, "ET_WORK", "STATUS_OK", "Lang", "", "", "", "", "", "", "ET_WORK", workGUID, "", "Projekt")))
+        Assert.True(IsDBNull(mEntities.CheckEntityExists(KernelDataDatabase.App, mDb.DatabaseGUID, "", "", projectGUID, workGUID)))
+    End Sub
+
+    <Fact>
     Public Sub SearchFindsTheEntityByNameUntilItIsDeleted()
         mEntities.CreateRegistryNode(KernelDataDatabase.App, mDb.DatabaseGUID, "ET_WORK", "REG_PROJECTENTITIES", "Arbejde", False)
         Dim projectGUID = NewGuid()
