@@ -119,9 +119,7 @@ Partial Public Class Revision
         objProp.x_Init("PROP_REVISIONDATE", revisionDate, refEntity, Nothing, Nothing, "")
         mobjCloned.Properties.x_Add(objProp)
       Else
-        If IsDBNull(mobjCloned.Properties.Item("PROP_REVISIONDATE").Value) Then
-          mobjCloned.Properties.Item("PROP_REVISIONDATE").x_SetValue(revisionDate)
-        End If
+        mobjCloned.Properties.Item("PROP_REVISIONDATE").x_SetValue(revisionDate)
       End If
     End If
 
