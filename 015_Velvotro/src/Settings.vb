@@ -420,10 +420,7 @@ Public Class Settings
         End Get
         Set(ByVal Value As String)
             m.DefaultWeb2 = Value
-            m.DefaultWeb2 = Replace(m.DefaultWeb2, "http", "")
-            m.DefaultWeb2 = Replace(m.DefaultWeb2, ":", "")
-            m.DefaultWeb2 = Replace(m.DefaultWeb2, "//", "")
-            m.DefaultWeb2 = "http://" & m.DefaultWeb2
+            If Not m.DefaultWeb2.Contains("://") Then m.DefaultWeb2 = "http://" & m.DefaultWeb2
         End Set
     End Property
     Public Property CheckVirus() As Boolean
