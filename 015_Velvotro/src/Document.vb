@@ -222,6 +222,7 @@ Imports System.Xml.Linq
         ' PrintLine adds a line break after the text.
         PrintLine(l, objLinks.DispData)
         FileClose(l)
+        ExportChapters = True
     End Function
 
     ''' <summary>
