@@ -459,7 +459,7 @@ Public Module modFileFunctions
             lRetVal = VerQueryValue(bBuffer(0), "\VarFileInfo\Translation", lpBuffer, lLen)
 
             ' get the value from translation
-            Runtime.InteropServices.Marshal.Copy(New IntPtr(lpBuffer), bBytes, 0, 4)
+            If lRetVal Then Runtime.InteropServices.Marshal.Copy(New IntPtr(lpBuffer), bBytes, 0, 4)
 
             ' language is in word-reversed byte order.
 
