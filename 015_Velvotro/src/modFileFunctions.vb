@@ -530,6 +530,7 @@ Public Module modFileFunctions
         ' file does not have to exist. With SHGFI_ICON, sSHFI.hIcon is a new handle that
         ' DestroyIcon releases.
         lResult = SHGetFileInfo(strFilename, FILE_ATTRIBUTE_ARCHIVE, sSHFI, Runtime.InteropServices.Marshal.SizeOf(sSHFI), lFlags)
+        GetSHFileInfo = lResult <> 0
 
     End Function
 
