@@ -74,6 +74,16 @@ Public Class EntityListRevisionTests
         Assert.Equal(1, VelvotroDatabase.Find(p, "el dokument").Count)
     End Sub
 
+    ''' <summary>A revision made from a dated revision takes the date given for it.</summary>
+    <Fact>
+    Public Sub el_RevisionOfADatedRevisionTakesTheNewDate()
+        Dim e As IEntity = f.NewProject(0, "el revisionsdato").CreateRootEntity("ET_DOCUMENT")
+        e.EntityName = "el dateret"
+        Assert.True(e.Save())
+        Dim first As IEntity = e.MakeRevision("A", #3/1/2024#)
+        Assert.Equal(#4/1/2024#, first.MakeRevision("B", #4/1/2024#).Properties.Item("PROP_REVISIONDATE").Value)
+    End Sub
+
     ''' <summary>
     ''' A chapter's marks for revision are kept under the entity its window was opened for: the
     ''' building part for a chapter of its work description, the document also for a subchapter.
