@@ -69,4 +69,10 @@ Public Class SettingsUrlTests
             Dim reset As New Velvotro.Settings With {.ShowDatabaseIndexWarning = False}
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SecondPortalKeepsASecureAddressAndItsPort()
+        Dim settings As New Velvotro.Settings With {.DefaultWeb2 = "https://www.other.example:8443"}
+        Assert.Equal("https://www.other.example:8443", settings.DefaultWeb2)
+    End Sub
 End Class
