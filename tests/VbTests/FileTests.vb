@@ -158,4 +158,15 @@ Public Class FileTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ChapterExportReportsSuccess()
+        Dim doc As Document = CType(f.NewProject(0, "eksport").CreateRootEntity("ET_DOCUMENT"), Document)
+        Dim file As String = Path.Combine(Path.GetTempPath(), "kapitler_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".dsp")
+        Try
+            Assert.True(doc.ExportChapters(file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
