@@ -169,4 +169,10 @@ Public Class FileTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FileTypeNameLookupReportsSuccess()
+        Dim info As New modFileFunctions.SHFILEINFO
+        Assert.True(modFileFunctions.GetSHFileInfo("plan.txt", info))
+    End Sub
 End Class
