@@ -97,14 +97,15 @@ Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As S
 
         End With
 
+        ' The form closes only once Connect has succeeded; after a failed Connect's alert it stays
+        ' open, so the login can be corrected and tried again.
+        Me.Close()
+
     Catch ex As Exception
         SHOWALERT(ex)
 
     Finally
         System.Windows.Forms.Cursor.Current = Cursors.Default
-        ' The form closes from Finally, so a failed Connect also closes the dialog once the alert
-        ' has been shown.
-        Me.Close()
     End Try
 
 End Sub
