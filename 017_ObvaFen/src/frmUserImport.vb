@@ -281,10 +281,10 @@ Friend Class frmUserImport
 		VB6.SetDefault(btnCopy, btnCopy.Enabled)
 	End Sub
 	
-	Private Sub lstBrugere_ItemCheck(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ItemCheckEventArgs) Handles lstBrugere.ItemCheck
+	Private Sub lstBrugere_ItemCheck(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ItemCheckedEventArgs) Handles lstBrugere.ItemChecked
 		Dim aryListItem As ListViewItem
 		
-		aryListItem = lstBrugere.Items.Item(eventArgs.Index)
+		aryListItem = eventArgs.Item
 		
 		CheckStartCopy()
 	End Sub
