@@ -137,6 +137,34 @@ Public Class DatabaseUiTests
         End Try
     End Sub
 
+    ''' <summary>A wrong password on CONNECT leaves the log-on open, so the right one can be given.</summary>
+    <Fact>
+    Public Sub ui_ConnectRetriesAfterAWrongPassword()
+        Dim app As New ClientMain
+        Dim main As Object = app.Form
+        Dim t As Timer = Nothing
+        Dim alert As Timer = Nothing
+        Dim logOns As Integer = 0
+        Try
+            Dim db As NodeLib.INode = Velvotro.Desktop.DefaultInstance.MyComputer.Databases(f.Database.DatabaseGUID)
+            ' The first log-on has a wrong password; a timer of its own closes the alert while OK runs.
+            t = Answer("frmConnect", Sub(c)
+                                         logOns += 1
+                                         If logOns > 1 Then LogOnAsAdmin(c) : Return
+                                         Ctl(c, "txtUsername").Text = VelvotroDatabase.Admin
+                                         Ctl(c, "txtPassword").Text = "forkert"
+                                         CType(Ctl(c, "btnOK"), Button).PerformClick()
+                                     End Sub)
+            alert = Answer("frmMessage", Sub(m) CType(Ctl(m, "btnAbort"), Button).PerformClick())
+            main.LocalAction(db, Velvotro.Enums.enmVelvotroFunctions.INTERNET_START_8)
+            Assert.True(CType(db, Database).Connected)
+        Finally
+            If t IsNot Nothing Then t.Dispose()
+            If alert IsNot Nothing Then alert.Dispose()
+            app.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' A database not yet connected offers in its popup to be taken off the list; disconnecting
     ''' on the main form (CONNECT on a connected database, the log-on that follows cancelled) keeps
