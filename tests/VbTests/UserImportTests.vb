@@ -66,6 +66,24 @@ Public Class UserImportTests
         Assert.Equal("Kopieret Bruger", target.UserFullname)
     End Sub
 
+    ''' <summary>Checking a row enables Kopier; unchecking the last checked row disables it again.</summary>
+    <Fact>
+    Public Sub CopyFollowsTheCheckedRows()
+        VelvotroDatabase.StartDesktop()
+        Dim frm As Object = Activator.CreateInstance(Client.GetType("ObvaFen.frmUserImport"), True)
+        Try
+            CType(frm, Form).Show()
+            frm.lstBrugere.CheckBoxes = True
+            Dim item As ListViewItem = frm.lstBrugere.Items.Add("bruger")
+            item.Checked = True
+            Assert.True(frm.btnCopy.Enabled)
+            item.Checked = False
+            Assert.False(frm.btnCopy.Enabled)
+        Finally
+            CType(frm, Form).Dispose()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' frmNewPopup.ShowPopup shows Deleksport where the item answers it enabled. A project is not
     ''' printed (GUI.CanPrint, the toolbar's Eksport), so its popup does not offer it; a building
