@@ -31,32 +31,7 @@ Public Class PictureTests
             picture.Browse((file))
             Assert.Equal(IO.File.ReadAllBytes(file), CType(picture.PictureDWG, Byte()))
             Assert.NotEmpty(CType(picture.PicturePNGhRes, Byte()))
-        Finally
-            pressOk.Dispose()
-            picture.Dispose()
-            IO.File.Delete(file)
-        End Try
-    End Sub
-
-    ''' <summary>A drawing browsed is shown as the picture it was rasterised to, which the control keeps on OK.</summary>
-    <Fact>
-    Public Sub DrawingBrowsedShowsItsPicture()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "vist_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".dwg")
-        IO.File.WriteAllBytes(file, Text.Encoding.ASCII.GetBytes("AC1027 tegning"))
-        Dim picture As Object = Activator.CreateInstance(Client.GetType("ObvaFen.ctlPicture"))
-        Dim pressOk As New Timer With {.Interval = 100}
-        AddHandler pressOk.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms
-                                         If frm.Name = "frmPreview" AndAlso frm.Visible Then
-                                             pressOk.Stop()
-                                             CType(frm.Controls.Find("cmdOk", True)(0), Button).PerformClick()
-                                             Exit For
-                                         End If
-                                     Next
-                                 End Sub
-        Try
-            pressOk.Start()
-            picture.Browse((file))
+            ' The preview shows the picture the drawing was rasterised to, and OK hands it over.
             Assert.NotNull(picture.Picture)
         Finally
             pressOk.Dispose()
