@@ -480,11 +480,10 @@ Partial Friend Class frmPrint
         Cancel = eventArgs.Cancel
         UnloadMode = eventArgs.CloseReason
 
-        ' Only a close by the user goes through; any other reason cancels the export and keeps the
-        ' form open.
+        ' A close for any other reason than the user's (the application, Windows or the owner form
+        ' closing) also cancels a running export, and the form closes.
         If UnloadMode <> System.Windows.Forms.CloseReason.UserClosing Then
-            btnCancel_Click(btnCancel, New System.EventArgs())
-            Cancel = True
+            Me.mEntityDoc.Cancelled = True
         End If
         eventArgs.Cancel = Cancel
 
