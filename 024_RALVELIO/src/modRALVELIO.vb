@@ -244,8 +244,9 @@ Module modRALVELIO
     End Function
     
     ''' <summary>
-    ''' The tag code is matched as a prefix, so "B" also finds "&lt;BR" and "&lt;BODY". Only the
-    ''' first valid match is tried: if it has no "&gt;", Nothing is returned.
+    ''' A tag code that ends in a letter or digit is matched as a whole name, so "B" does not find
+    ''' "&lt;BR" or "&lt;BODY"; one that ends in a sign, such as "!--", is matched as a prefix.
+    ''' Only the first valid match is tried: if it has no "&gt;", Nothing is returned.
     ''' </summary>
     Function HTML_FindTag(ByRef HTML As String, ByVal TAG As String, Optional ByVal dwStartPos As Integer = 0) As cElement
         Dim x As Integer
@@ -258,7 +259,7 @@ Module modRALVELIO
         Do
             x = InStr(x, HTML, "<" & TAG)
             If x > 0 Then
-                If HTML_ValidTagPos(HTML, x) Then
+                If HTML_ValidTagPos(HTML, x) And Not (TAG Like "*[A-Z0-9]" And Mid$(HTML, x + Len(TAG) + 1, 1) Like "[A-Z0-9]") Then
                     y = HTML_GetTagEnd(HTML, x)
                     If (y > x) Then
                         objElement = New cElement
