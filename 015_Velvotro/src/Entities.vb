@@ -545,14 +545,14 @@ Public Class Entities
     End Property
 
     ''' <summary>
-    ''' firstEntityName goes into the pattern unescaped, so regex characters in it act as pattern
-    ''' syntax. Matching ignores case only because both sides are lowercased. Every match is removed
+    ''' firstEntityName is escaped into the pattern, so regex characters in it match themselves.
+    ''' Matching ignores case only because both sides are lowercased. Every match is removed
     ''' and reinserted at position 1.
     ''' </summary>
     Public Sub ReOrderEntities(ByVal firstEntityName As String)
         ' Move all entities matching reg exp "EntityName" to the front of the list
 
-        Dim re As New Text.RegularExpressions.Regex(".*" & firstEntityName.ToLower & ".*") ' Ignorecase possible
+        Dim re As New Text.RegularExpressions.Regex(".*" & Text.RegularExpressions.Regex.Escape(firstEntityName.ToLower) & ".*") ' Ignorecase possible
         Dim oEntity As IEntity
 
         ' With fewer than two items there is nothing to reorder.
