@@ -314,6 +314,7 @@ Friend Class ctlEditProject
             ' other type starts on the comments tab.
             If refProjectype.Key = "PT_PROJECT" Or refProjectype.Key = "ET_FOLDER" Then
                 TabVisible(0, True)
+                TabVisible(3, True)
                 tabMain.SelectedTab = mTabPages(0)
                 cmbPicturesTypes.SelectedIndex = 0
                 With tabMain
@@ -321,8 +322,7 @@ Friend Class ctlEditProject
                 End With
             Else
                 TabVisible(0, False)
-                ' Hides the external references page. This method never shows it again, so once
-                ' hidden it stays hidden for this control.
+                ' Hides the external references page until a project or folder is loaded again.
                 TabVisible(3, False)
                 tabMain.SelectedTab = mTabPages(1)
             End If
