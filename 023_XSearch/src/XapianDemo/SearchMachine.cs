@@ -549,15 +549,14 @@ namespace XapianDemo
 
         public string[] GetIndexedTerms(uint documentId2)
         {
-            uint documentId = 1;
+            uint documentId = documentId2;
             if (database == null)
                 throw new ApplicationException("Create document index first");
 
             HashSet<string> hashset = new HashSet<string>();
 
-            // Walks every ID from 1 to the last one; the documentId2 argument plays no part in the
-            // result. Each term is listed once across all documents.
-            while (documentId <= database.GetLastDocId())
+            // Reads the terms of the document documentId2 alone; each term is listed once.
+            while (documentId <= documentId2)
             {
                 using (Document doc = database.GetDocument(documentId))
                 {
