@@ -52,4 +52,20 @@ Public Class PrintDialogTests
             print.Dispose()
         End Try
     End Sub
+
+    ''' <summary>Windows shutting down while the dialog is open is not held up by it.</summary>
+    <Fact>
+    Public Sub WindowsShutdownIsNotHeldUp()
+        Dim print = CType(Activator.CreateInstance(GetType(ObvaFen.LicenseReservedPersister).Assembly.GetType("ObvaFen.frmPrint"), True), Form)
+        Dim obj As Object = print
+        obj.SetEntity(f.NewProject(0, "pd luk ned"), True)
+        Try
+            print.Show()
+            Dim closing As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+            GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(print, New Object() {closing})
+            Assert.False(closing.Cancel)
+        Finally
+            print.Dispose()
+        End Try
+    End Sub
 End Class
