@@ -84,6 +84,20 @@ Public Class EntityListRevisionTests
         Assert.Equal(#4/1/2024#, first.MakeRevision("B", #4/1/2024#).Properties.Item("PROP_REVISIONDATE").Value)
     End Sub
 
+    ''' <summary>Reordering a list by a name with a bracket in it moves the entity of that name to the front.</summary>
+    <Fact>
+    Public Sub el_ReorderByANameWithABracket()
+        Dim p As Project = f.NewProject(0, "el rækkefølge")
+        Dim list As New Entities(f.Desktop, Nothing)
+        For Each name In {"el væg", "el dør (indv."}
+            Dim e As IEntity = p.CreateRootEntity("ET_ROOM")
+            e.EntityName = name
+            list.Add(e)
+        Next
+        list.ReOrderEntities("dør (indv.")
+        Assert.Equal("el dør (indv.", list.item(1).EntityName)
+    End Sub
+
     ''' <summary>
     ''' A chapter's marks for revision are kept under the entity its window was opened for: the
     ''' building part for a chapter of its work description, the document also for a subchapter.
