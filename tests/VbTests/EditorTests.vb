@@ -166,6 +166,25 @@ Public Class EditorTests
         End Try
     End Sub
 
+    ''' <summary>A project after a product bank in the same editor has its external references page back.</summary>
+    <Fact>
+    Public Sub ProjectAfterAProductBankShowsItsExternalReferences()
+        ' The page's folder tree shows the whole desktop: here the client's own, where only this database is connected.
+        Using New ClientMain
+            Dim db As Velvotro.Database = Velvotro.Desktop.DefaultInstance.MyComputer.Databases.Cast(Of Velvotro.Database)().First(Function(d) d.DatabaseGUID = f.Database.DatabaseGUID)
+            db.Connect(VelvotroDatabase.Admin, VelvotroDatabase.Password)
+            Dim host As New Form
+            Dim editor As Object = Activator.CreateInstance(Client.GetType("ObvaFen.ctlEditProject"), True)
+            host.Controls.Add(editor)
+            host.Show()
+            editor.SetEntity(db.CreateProject(1))
+            editor.SetEntity(db.CreateProject(0))
+            Dim tabs = CType(CType(editor, Control).Controls.Find("tabMain", False)(0), TabControl)
+            Dim references As Control = CType(editor, Control).Controls.Find("ctlEditExternalReferences", True)(0)
+            Assert.True(tabs.TabPages.Contains(CType(references.Parent, TabPage)))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A unit price typed the Danish way, with a decimal comma, is read as kroner and øre when the
     ''' field is left: 12,75 becomes 13, not 1275.
