@@ -128,6 +128,20 @@ Public Class IndexingTests
         End Using
     End Sub
 
+    ''' <summary>The search machine, indexing the entity texts, lists the terms of the one document asked for.</summary>
+    <Fact>
+    Public Sub SearchMachineListsTheTermsOfOneDocument()
+        CreateDatabase()
+        Using connection = IndexBuilder.ForLinq(Connect(DatabaseGuid)), db As New System.Data.Linq.DataContext(connection), machine As New XapianDemo.SearchMachine
+            Run(connection, "CREATE TABLE EntityProperties (EntityGUID varchar(50), PropertyTagCode varchar(50), ValueTextBlob longtext)")
+            Run(connection, "INSERT INTO EntityProperties VALUES ('house', 'PROP_TEXT', '{\\rtf1 Huset har et tag\\par}'), ('car', 'PROP_TEXT', '{\\rtf1 Bilen holder\\par}')")
+            machine.IndexFile(Nothing, Nothing, db)
+            Dim terms = machine.GetIndexedTerms(2)
+            Assert.Contains("bilen", terms)
+            Assert.DoesNotContain("huset", terms)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UpdateReplacesTheDocumentAndDeleteRemovesIt()
         Dim indexer As New XapianIndexer(Path.Combine(Path.GetTempPath(), "ix_test_xapian_" & Guid.NewGuid.ToString("N")), 0, AddressOf Log)
