@@ -549,26 +549,21 @@ namespace XapianDemo
 
         public string[] GetIndexedTerms(uint documentId2)
         {
-            uint documentId = documentId2;
             if (database == null)
                 throw new ApplicationException("Create document index first");
 
             HashSet<string> hashset = new HashSet<string>();
 
             // Reads the terms of the document documentId2 alone; each term is listed once.
-            while (documentId <= documentId2)
+            using (Document doc = database.GetDocument(documentId2))
             {
-                using (Document doc = database.GetDocument(documentId))
+                TermIterator te = doc.TermListEnd();
+                int i = 0;
+                for (TermIterator t = doc.TermListBegin(); t != te; t++)
                 {
-                    TermIterator te = doc.TermListEnd();
-                    int i = 0;
-                    for (TermIterator t = doc.TermListBegin(); t != te; t++)
-                    {
-                        hashset.Add(t.GetTerm());
-                        i++;
-                    }
+                    hashset.Add(t.GetTerm());
+                    i++;
                 }
-                documentId++;
             }
 
             return hashset.ToArray();
